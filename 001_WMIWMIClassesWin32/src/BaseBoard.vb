@@ -869,7 +869,7 @@ Public Class BaseBoard
 		parsedDate = parsedDate.AddTicks(ticks)
 		' The offset is taken for the parsed date itself, so daylight saving is applied as of
 		' that date and not as of today.
-		Dim tspan As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
+		Dim tspan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
 		Dim UTCOffset As Integer = 0
 		Dim UTCOffsetDouble As Long = 0
 		' 600,000,000 ticks is one minute (10,000,000 ticks per second times 60), so this is
@@ -909,7 +909,7 @@ Public Class BaseBoard
 		Dim tickstring As String = String.Empty
 		Dim UTC As Long = 0
 		Dim UTCShifted As Long = 0
-		Dim tspan As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim tspan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		UTC = (tspan.Ticks / 600000000)
 		UTCShifted = UTC
 		' Three digits cannot hold an offset above 999 minutes. In that case the date is

@@ -1040,7 +1040,7 @@ Public Class Battery
         ' The local offset is taken at the parsed wall-clock time, before any shift. The
         ' daylight-saving rule that applies is therefore the one for that moment, not for the
         ' current time.
-        Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(timeVal)
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(timeVal)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         Dim OffsetMins As Long = (tickOffset.Ticks / System.TimeSpan.TicksPerMinute)
@@ -1070,7 +1070,7 @@ Public Class Battery
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = String.Empty
-        Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = (tickOffset.Ticks / System.TimeSpan.TicksPerMinute)
         ' Only three digits are available for the offset. An offset beyond 999 minutes either way
         ' cannot be written, so the value is converted to UTC and tagged "+000" instead.

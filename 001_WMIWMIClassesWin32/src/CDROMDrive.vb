@@ -1506,7 +1506,7 @@ Public Class CDROMDrive
         datetimeValue = datetimeValue.AddTicks(millisec)
         ' The local offset is looked up at the parsed wall-clock time, before any adjustment.
         ' Near a daylight-saving change it can differ from the offset at the adjusted result.
-        Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(datetimeValue)
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(datetimeValue)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60). A local
@@ -1539,7 +1539,7 @@ Public Class CDROMDrive
     '''</summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
         ' The offset field has room for only three digits, so an offset beyond 999 minutes
         ' cannot be written. The time is then sent as UTC with "+000" instead.

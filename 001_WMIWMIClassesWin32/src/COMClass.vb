@@ -356,7 +356,7 @@ Public Class COMClass
 		initializer = New DateTime(year, month, day, hour, minute, second, 0)
 		dtRet = initializer
 		dtRet = dtRet.AddTicks(microsecond)
-		Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dtRet)
+		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtRet)
 		Dim UTOffset As Integer = 0
 		Dim OffsetToBeAdjusted As Long = 0
 		' There are 600,000,000 ticks in a minute, so a local offset of UTC+1 gives
@@ -387,7 +387,7 @@ Public Class COMClass
  '	Return: the converted datetime as a string in DMTF format.
 	Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 		Dim utcString As String = String.Empty
-		Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000,Long) 
 		Dim tempString As String
 		' The offset field holds only three digits. When the local offset is beyond ±999

@@ -529,7 +529,7 @@ Public Class ClassicCOMClass
         dtResult = dtResult.AddTicks(millisec)
         ' The local UTC offset is taken for the parsed wall-clock time before any adjustment,
         ' so daylight saving follows that date.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dtResult)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtResult)
         Dim OffsetToBeAdjusted As Int32 = 0
         Dim OffsetMins As Int64 = 0
         Dim OffsetToBeAdjustedInTicks As Int64 = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
@@ -559,7 +559,7 @@ Public Class ClassicCOMClass
         Dim utf As String = String.Empty
         ' The offset written into the string is the local zone's offset for this date. The
         ' date is therefore treated as local time.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Int64 = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute), Int64)
 
         'We can't represent the timezone in DMTF format if

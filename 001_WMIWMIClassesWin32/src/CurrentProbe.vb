@@ -1268,7 +1268,7 @@ Public Class CurrentProbe
 		' therefore taken for the time as written.
 		tempDateTime = returnValue
 		returnValue = returnValue.AddTicks(millisec)
-		Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
+		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
 		Dim UTCOffset As Integer = 0
 		Dim OffsetToBeAdjusted As Long = 0
 		' The "/" operator yields a Double, which Option Strict Off converts back to Long on
@@ -1344,7 +1344,7 @@ Public Class CurrentProbe
 		End If
 		ret = (ret + strMicrosec.PadLeft(6, "0"c))
 		Dim UTCString As String = String.Empty
-		Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		Dim OrgUtcOffset As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
 		Dim tempString As String
 		' The offset field holds only three digits. An offset beyond 999 minutes (16 hours 39

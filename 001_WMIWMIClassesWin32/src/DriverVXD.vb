@@ -764,7 +764,7 @@ Public Class DriverVXD
         dateResult = dateResult.AddTicks(microsec)
         ' The local offset is looked up for the parsed date itself, before the shift. The daylight
         ' saving rule in force on that date is therefore the one applied.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dateResult)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateResult)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60). The "/"
@@ -798,7 +798,7 @@ Public Class DriverVXD
     '''<returns>The converted DMTF datetime string.</returns>
     Public Shared Function ToDmtfDateTime([date] As DateTime) As String
         Dim tempString As String = ""
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
         Dim strTimezone As String = String.Empty
         ' The offset field holds only three digits, so an offset beyond ±999 minutes cannot be

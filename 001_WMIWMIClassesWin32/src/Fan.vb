@@ -1285,7 +1285,7 @@ Public Class Fan
         dtmRet = dtmRet.AddTicks(microsec)
         ' The machine's offset is taken at the parsed instant, not at the current time, so
         ' daylight saving rules for that date apply.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks is one minute (10,000,000 ticks per second times 60). The division
@@ -1322,7 +1322,7 @@ Public Class Fan
         ' date. The output reverses ToDateTime: yyyymmddHHMMSS, a dot, six microsecond digits,
         ' then a signed three-digit offset.
         Dim initializer As String = String.Empty
-        Dim utf As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim utf As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim dmtfDateTime As String = String.Empty
         Dim utcString As String = String.Empty
         Dim tempDate As Date = Date.MinValue

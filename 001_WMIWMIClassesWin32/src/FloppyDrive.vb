@@ -1099,7 +1099,7 @@ Public Class FloppyDrive
         dateResult = New Date(year, month, day, hour, minute, second, 0)
         
         dateResult = dateResult.AddTicks(ticks)
-        Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dateResult)
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateResult)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' This is the local UTC offset in whole minutes. One hour is 36,000,000,000 ticks /
@@ -1132,7 +1132,7 @@ Public Class FloppyDrive
         Dim utcString As String = String.Empty
         ' The input is treated as local time of this machine. Its offset is looked up at that
         ' instant, so daylight saving applies per date.
-        Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute),Long)
         Dim OffsetToBeAdjusted As String
         ' Three digits cannot hold an offset beyond ±999 minutes. In that case the date is

@@ -517,7 +517,7 @@ Public Class Group
         parsedDate = parsedDate.AddTicks(ticks)
         ' The local offset is taken for the parsed date itself, so the daylight saving rule in
         ' force on that date applies, not the one in force today.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = CType(0,Long)
         ' 600,000,000 ticks make one minute. For example, an offset of +5:30 (198,000,000,000
@@ -545,7 +545,7 @@ Public Class Group
     
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = System.String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
         Dim utcOffsetVal As String 
         ' The offset field holds only three digits, so an offset beyond 999 minutes cannot be

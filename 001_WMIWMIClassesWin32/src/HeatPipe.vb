@@ -999,7 +999,7 @@ Public Class HeatPipe
 
                     ' The local offset is looked up for the parsed wall-clock value before any
                     ' shift is applied.
-                    Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
+                    Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
                     Dim UTCOffset As Integer = 0
                     Dim OffsetToBeAdjusted As Long = 0
                     ' 600000000 ticks make one minute, so an offset of one hour gives 60.
@@ -1038,7 +1038,7 @@ Public Class HeatPipe
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000), Long)
 
         ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the value

@@ -841,7 +841,7 @@ Public Class IP4RouteTable
         result = New DateTime(year, month, day, hour, minute, second, 0)
         result = result.AddTicks(ticks)
         ' Taken at the parsed moment, so the local daylight-saving rule for that date applies.
-        Dim tmp As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(result)
+        Dim tmp As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(result)
         Dim tickOffset As Integer = 0
         Dim UTCOffset As Int64 = 0
         ' Whole-minute offsets divide exactly. For example, +2 hours gives 120.
@@ -871,7 +871,7 @@ Public Class IP4RouteTable
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim dmtfDateTime As String = String.Empty
-        Dim tmp As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tmp As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim utcOffset As Int64 = (tmp.Ticks / TimeSpan.TicksPerMinute)
         Dim strUtcOffset As String = String.Empty
         ' The offset field holds only three digits. Beyond 999 minutes the date is converted to

@@ -731,7 +731,7 @@ Public Class IRQResource
         ' constructor here, outside the Try block.
         resultDate = New DateTime(year, month, day, hour, minute, second, 0)
         resultDate = resultDate.AddTicks(ticks)
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
         Dim OffsetToBeAdjusted As Int64 = 0
         ' One minute is 600,000,000 ticks, so a local offset of two hours gives 120.
         Dim OffsetMins As Int64 = (tickOffset.Ticks / 600000000)
@@ -762,7 +762,7 @@ Public Class IRQResource
         Dim tempString As String = String.Empty
         ' Uses the local zone's offset at the given date, so daylight saving is applied only when
         ' it is in effect on that date.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Int64 = (tickOffset.Ticks / 600000000)
         ' The DMTF offset field holds only three digits. An offset beyond 999 minutes cannot be
         ' written, so the time is converted to UTC and tagged +000 instead.

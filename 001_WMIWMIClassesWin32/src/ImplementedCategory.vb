@@ -51,7 +51,7 @@ Public Class ImplementedCategory
     
     'Overload #1: Constructing a generic object. 
     Public Sub New()
-        Me.New(Nothing, Nothing, Nothing)
+        Me.New(CType(Nothing, ManagementScope), CType(Nothing, ManagementPath), CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Overload #2: Accepts a path as a direct parameter
@@ -60,7 +60,7 @@ Public Class ImplementedCategory
     Public Sub New(ByVal keyCategory As ManagementPath, ByVal keyComponent As ManagementPath)
         ' The keys are inserted as their path text, neither quoted nor escaped, so each must
         ' already be in valid path form.
-        Me.New(Nothing, New ManagementPath(ImplementedCategory.ConstructPath(keyCategory, keyComponent)), Nothing)
+        Me.New(CType(Nothing, ManagementScope), New ManagementPath(ImplementedCategory.ConstructPath(keyCategory, keyComponent)), CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Overload #3: Accepts scope as a direct parameter
@@ -69,7 +69,7 @@ Public Class ImplementedCategory
     '/// <param name="keyComponent">The Component reference represents the COM class using the associated category.</param>
     Public Sub New(ByVal mgmtScope As System.Management.ManagementScope, ByVal keyCategory As ManagementPath, ByVal keyComponent As ManagementPath)
         ' The built path carries root\CimV2 even when a different scope is passed here.
-        Me.New(mgmtScope, New ManagementPath(ImplementedCategory.ConstructPath(keyCategory, keyComponent)), Nothing)
+        Me.New(mgmtScope, New ManagementPath(ImplementedCategory.ConstructPath(keyCategory, keyComponent)), CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Overload #4: Accepts path and getOptions as direct parameters
@@ -79,12 +79,12 @@ Public Class ImplementedCategory
     
     'Overload #5: Accepts scope and path as parameters
     Public Sub New(ByVal mgmtScope As System.Management.ManagementScope, ByVal path As ManagementPath)
-        Me.New(mgmtScope, path, Nothing)
+        Me.New(mgmtScope, path, CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Overload #6: Accepts path as a parameter
     Public Sub New(ByVal path As ManagementPath)
-        Me.New(Nothing, path, Nothing)
+        Me.New(CType(Nothing, ManagementScope), path, CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Overload #7: Most complex constructor that allows setting all properties

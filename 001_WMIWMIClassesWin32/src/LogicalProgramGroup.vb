@@ -445,7 +445,7 @@ Public Class LogicalProgramGroup
         resultDate = resultDate.AddTicks(millisec)
         ' The local offset is taken at the parsed moment, so daylight saving applies for that
         ' date.
-        Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
+        Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' There are 600,000,000 ticks in a minute (10,000,000 per second times 60). A zone at
@@ -477,7 +477,7 @@ Public Class LogicalProgramGroup
         Dim tempString As String = String.Empty
         ' The date is treated as local time, and its offset is taken for that date so daylight
         ' saving applies.
-        Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = (tempTimeSpan.Ticks / 600000000)
         Dim utcStringVal As String
         ' The offset field holds only three digits, so an offset beyond ±999 minutes cannot be

@@ -423,7 +423,7 @@ Public Class LogicalProgramGroupItem
             almostThere = almostThere.AddTicks(udtVal)
             ' The offset is the local zone's offset at the parsed moment, so daylight saving at
             ' that date is taken into account.
-            utcOffset = TimeZone.CurrentTimeZone.GetUtcOffset(almostThere)
+            utcOffset = System.TimeZone.CurrentTimeZone.GetUtcOffset(almostThere)
             minuteOffsetKK = 0
             movetoyield = 0
             ' 600000000 ticks is one minute (10,000,000 ticks per second times 60).
@@ -460,7 +460,7 @@ Public Class LogicalProgramGroupItem
         Dim tempUs As Long
         Dim usString As String
         ' declare temp timespan variable
-        Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim minutes As Long = CType(tempTimeSpan.Ticks / 600000000, Long)
         ' An offset over 999 minutes does not fit in three digits, so the value is converted to
         ' UTC and written with "+000".

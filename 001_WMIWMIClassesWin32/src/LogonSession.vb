@@ -450,7 +450,7 @@ Public Class LogonSession
 		' now we have to process the UTC offset - WMI allows for sub-minute variations
 		' so we add in the difference as minutes such that ToUniversalTime will still function
 
-		Dim curTimeZone As TimeZone = TimeZone.CurrentTimeZone
+		Dim curTimeZone As System.TimeZone = System.TimeZone.CurrentTimeZone
 		Dim tsTimeOffset As TimeSpan = curTimeZone.GetUtcOffset(dtRet)
 		Dim minOffsetAdjust As Integer = 0
 		Dim minOffsetVariance As Long = 0
@@ -478,7 +478,7 @@ Public Class LogonSession
 	
 	Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 		Dim utcString As String = string.Empty
-		Dim tsOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim tsOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		Dim minOffset As Long = tsOffset.Ticks / 10000000 / 60 ' convert tz Offset to minutes
 		Dim strOffset As String
 		' The string has room for only three offset digits, so offsets beyond 999 minutes are

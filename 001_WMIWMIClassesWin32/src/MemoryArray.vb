@@ -1261,7 +1261,7 @@ Imports System.CodeDom
         ' The local offset is taken for the parsed date itself. A date that falls in
         ' daylight-saving time therefore gets that period's offset, not the one in force when
         ' the code runs.
-        Dim tickOffset As New TimeSpan(TimeZone.CurrentTimeZone.GetUtcOffset(dateResult).Ticks)
+        Dim tickOffset As New TimeSpan(System.TimeZone.CurrentTimeZone.GetUtcOffset(dateResult).Ticks)
         Dim UTCOffset As Long = 0
         Dim OffsetToBeAdjusted As Integer = 0
         ' This is the local offset in whole minutes, for example 330 for a zone five and a
@@ -1296,7 +1296,7 @@ Imports System.CodeDom
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim tempString As String = [String].Empty
-        Dim initializer As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim initializer As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         ' This is the offset in minutes, for example 60 for one hour ahead of UTC, which is
         ' written as "+060".
         Dim utcOffset As Long = System.Math.Round((initializer.Ticks / TimeSpan.TicksPerMinute))

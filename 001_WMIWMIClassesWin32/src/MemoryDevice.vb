@@ -1780,7 +1780,7 @@ Public Shared Function ToDateTime(ByVal dmtfDate As String) As DateTime
 	dtmRet = dtmRet.AddTicks(millisec)
 	' The local offset is taken for the parsed moment itself, so the daylight-saving rule in
 	' force at that date applies, not the current one.
-	Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
+	Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
 	Dim UTCOffset As Integer = 0
 	Dim OffsetToBeAdjusted As Long = 0
 	' 600000000 ticks make one minute, so this is the local UTC offset in minutes. Two hours
@@ -1812,7 +1812,7 @@ End Function
 ''' </summary>
 Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 	Dim utcString As String = String.Empty
-	Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+	Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 	Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
 	' Offset minutes get only three digits. An offset beyond 999 minutes is handled by
 	' converting the value to UTC and writing +000.

@@ -889,7 +889,7 @@ Public Class MotherboardDevice
 		Dim dateVal As DateTime = New DateTime(year, month, day, hour, minute, second, 0)
 		dateVal = dateVal.AddTicks(ticks)
 		' The local offset is looked up for the parsed wall time, not for the adjusted result.
-		Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dateVal)
+		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateVal)
 		Dim UTCOffset As Int64 = tickOffset.Ticks / TimeSpan.TicksPerMinute
 		Dim OffsetToBeAdjusted As Integer = 0
 		Dim sign As Int64 = 0
@@ -918,7 +918,7 @@ Public Class MotherboardDevice
 	' Helper method to convert a DateTime value to a DMTF Timestamp.
 	Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 		Dim utcString As String = String.Empty
-		Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		Dim UTCOffset As Int64 = tickOffset.Ticks / TimeSpan.TicksPerMinute
 		' The offset field holds only three digits, so an offset beyond 999 minutes cannot be
 		' written. In that case the date is converted to UTC and marked +000 instead.

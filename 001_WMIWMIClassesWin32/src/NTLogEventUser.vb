@@ -50,7 +50,7 @@ Public Class NTLogEventUser
     'will have no scope, path or key information set, and
     'default values will be used.
     Public Sub New()
-        Me.New(Nothing,Nothing,Nothing)
+        Me.New(CType(Nothing, ManagementScope),CType(Nothing, ManagementPath),CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Constructor to create an instance based on the given Path
@@ -60,7 +60,7 @@ Public Class NTLogEventUser
     ByVal keyUser As ManagementPath)
         
         ' Both key paths must be non-Nothing, because ConstructPath calls ToString on each.
-        Me.New(Nothing,New ManagementPath(ConstructPath(keyRecord,keyUser)),Nothing)
+        Me.New(CType(Nothing, ManagementScope),New ManagementPath(ConstructPath(keyRecord,keyUser)),CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Constructor to create an instance based on the given Key values and Path.
@@ -70,7 +70,7 @@ Public Class NTLogEventUser
     ByVal keyRecord As ManagementPath, _
     ByVal keyUser As ManagementPath)
         
-        Me.New(mgmtScope,New ManagementPath(ConstructPath(keyRecord,keyUser)),Nothing)
+        Me.New(mgmtScope,New ManagementPath(ConstructPath(keyRecord,keyUser)),CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Constructor that takes
@@ -86,14 +86,14 @@ Public Class NTLogEventUser
     'the object path.
     'Can be used to create bound instance.
     Public Sub New(ByVal mgmtScope As ManagementScope, ByVal path As ManagementPath)
-        Me.New(mgmtScope,path,Nothing)
+        Me.New(mgmtScope,path,CType(Nothing, ObjectGetOptions))
     End Sub
     
      'Constructor that takes
     'the path to the Wmi Object to bind to
     'Can be used to create bound instance.
      Public Sub New(ByVal path As ManagementPath)
-        Me.New(Nothing,path,Nothing)
+        Me.New(CType(Nothing, ManagementScope),path,CType(Nothing, ObjectGetOptions))
     End Sub
     
     'Constructor that takes

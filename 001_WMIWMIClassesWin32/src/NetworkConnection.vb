@@ -668,7 +668,7 @@ End Function
         retDt = retDt.AddTicks(microsec)
         ' The local zone offset is taken at the parsed wall-clock time, so it follows
         ' daylight-saving rules for that moment.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(retDt)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(retDt)
 
         Dim diff As Integer = 0
         Dim utcOffset As Long = 0
@@ -717,7 +717,7 @@ End Function
         Dim tempString As String
         ' The offset is taken for the given date, so it includes daylight saving in effect at
         ' that time.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim utcOffsetAsLong As Long
 
         Dim sign As String = string.Empty

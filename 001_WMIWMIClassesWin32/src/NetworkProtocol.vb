@@ -1011,7 +1011,7 @@ Public Class NetworkProtocol
 		parsedDate = parsedDate.AddTicks(ticks)
 		' The local offset is looked up for the parsed date itself, so the daylight-saving
 		' rule in force on that date is used.
-		Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
+		Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
 		Dim UTCOffset As Integer = 0
 		Dim OffsetToBeAdjusted As Long = 0
 		' Ticks are 100-nanosecond units, so dividing by 600,000,000 gives whole minutes. A
@@ -1045,7 +1045,7 @@ Public Class NetworkProtocol
 	''' </summary>
 	Public Shared Function ToDmtfDateTime([date] As System.DateTime) As String
 		Dim utcString As String = String.Empty
-		Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000,Long)
 		' Three digits hold at most 999 minutes. A larger offset cannot be written, so the
 		' value is converted to UTC and marked "+000".

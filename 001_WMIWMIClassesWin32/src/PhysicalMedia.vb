@@ -104,7 +104,7 @@ Public Class PhysicalMedia
         If (Not (path) Is Nothing) Then
             ' This runs before curObj is set, so ManagementClassName still answers
             ' "Win32_PhysicalMedia" and the check is always against that fixed name.
-            If (PhysicalMedia.CheckIfProperClass(mgmtScope, path, getOptions) <> True) Then
+            If (CheckIfProperClass(mgmtScope, path, getOptions) <> True) Then
                 Throw New System.ArgumentException("Class name does not match.")
             End If
         End If
@@ -797,7 +797,7 @@ Public Class PhysicalMedia
         parsedDate = parsedDate.AddTicks(ticks)
         ' The local offset is taken for the unshifted wall-clock value. Near a daylight-saving
         ' change it is therefore the offset at that wall time, not at the final result.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         Dim OffsetMins As Long = CType(tickOffset.Ticks / System.TimeSpan.TicksPerMinute, Long)
@@ -844,7 +844,7 @@ Public Class PhysicalMedia
         initializer = DateTime.MinValue
         Dim second As Integer = initializer.Second
         Dim ticks As Long = 0
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType(tickOffset.Ticks / System.TimeSpan.TicksPerMinute, Long)
         ' The DMTF offset field holds only three digits, so an offset beyond 999 minutes
         ' cannot be written. In that case the value is converted to UTC and stamped "+000".

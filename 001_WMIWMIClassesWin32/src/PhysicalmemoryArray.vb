@@ -608,7 +608,7 @@ Public Class PhysicalmemoryArray
         ' here.
         dateTimeValue = New DateTime(year, month, day, hour, minute, second, 0)
         dateTimeValue = dateTimeValue.AddTicks(ticks)
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dateTimeValue)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateTimeValue)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks equal one minute (10,000,000 per second × 60). A local offset of
@@ -643,7 +643,7 @@ Public Class PhysicalmemoryArray
         Dim dmtfDateTime As String = String.Empty
         Dim tempString As String = String.Empty
         Dim utcString As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         ' Offset in minutes from the current time zone, using the same 600,000,000 ticks per
         ' minute as ToDateTime.
         Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
@@ -821,7 +821,7 @@ Public Class PhysicalmemoryArray
 
     ' Enumerates all instances of this class on the default machine with default options
     Overloads Public Shared Function GetInstances() As PhysicalmemoryArrayCollection
-        Return GetInstances(Nothing, Nothing)
+        Return GetInstances(CType(Nothing, System.Management.ManagementScope), CType(Nothing, System.Management.EnumerationOptions))
     End Function
 
 

@@ -541,7 +541,7 @@ Public Class PortResource
         tempDateTime = tempDateTime.AddTicks(microsec)
         ' The local offset is taken for the parsed moment itself, so daylight saving at that date
         ' is applied.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' &H23C34600 is 600,000,000 ticks, which is one minute. An offset of +2 hours gives 120.
@@ -574,7 +574,7 @@ Public Class PortResource
         Dim tempString As String = String.Empty
         Dim initializer As DateTime = DateTime.MinValue
         Dim utcapsString As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / &H23C34600),Long)
         ' Three digits hold at most 999 minutes. Beyond that, the value is converted to UTC and
         ' written with "+000".

@@ -1210,7 +1210,7 @@ Public Class PortableBattery
 	value = value.AddTicks (millisec)
 	' This is the local zone's offset at that moment, daylight saving included, so the same string
 	' can convert differently at other times of year.
-	Dim tickOffset as TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(value)
+	Dim tickOffset as TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(value)
 	Dim signAdjustedOffsetMinutes as integer = 0
 	Dim UTCOffsetLong as long = 0
 	Dim UTCOffsetMinutes as long = tickOffset.Ticks / TimeSpan.TicksPerMinute
@@ -1239,7 +1239,7 @@ Public Class PortableBattery
 	''' </summary>
 	Public Shared Function ToDmtfDateTime([date] as DateTime) as String
 	Dim utcString as string = String.Empty
-	Dim tickOffset as TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+	Dim tickOffset as TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 	Dim UTCOffsetMinutes as long = tickOffset.Ticks / TimeSpan.TicksPerMinute
 	' Three digits hold at most 999 minutes of offset. A larger offset is dropped by converting to
 	' UTC and writing "+000".

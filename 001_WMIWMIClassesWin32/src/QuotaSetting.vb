@@ -575,7 +575,7 @@ Public Class QuotaSetting
     '''Enumerates all the instances of the current class
     '''</summary>
     Public Shared Function GetInstances() As QuotaSettingCollection
-        Return GetInstances(Nothing, Nothing)
+        Return GetInstances(CType(Nothing, ManagementScope), CType(Nothing, EnumerationOptions))
     End Function
 
     '''<summary>

@@ -1016,7 +1016,7 @@ Public Class Refrigeration
         dtRet = dtRet.AddTicks(microsec)
         ' The local offset is taken for the parsed wall-clock time, so daylight saving in
         ' force at that time applies.
-        Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dtRet)
+        Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtRet)
         Dim UTC As Integer = 0
         Dim UTCAsTimespan As Long = 0
         ' Ticks over TicksPerMinute gives the local offset in minutes. "/" yields a Double,
@@ -1048,7 +1048,7 @@ Public Class Refrigeration
     '''</summary>
     Public Overloads Shared Function ToDmtfDateTime([date] As DateTime) As String
         Dim tempString As String = String.Empty
-        Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         ' Holds the local offset in whole minutes.
         Dim offsetToUTCInMs As Long = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
         ' A DMTF offset has only three digits, so offsets beyond 999 minutes are written as

@@ -496,7 +496,7 @@ Public Class Registry
            returnDateTime = returnDateTime.AddTicks(millisec)
            ' The local offset is taken for the parsed moment, so it follows the daylight-saving
            ' rules in force on that date, not the current one.
-           Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(returnDateTime)
+           Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnDateTime)
            Dim diff As Int32 = 0
            Dim sign As Int64 = 0
            Dim offsetToBeAdjusted As Int64 = tickOffset.Ticks / System.TimeSpan.TicksPerMinute
@@ -523,7 +523,7 @@ Public Class Registry
        Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
            Dim initializer As DateTime = System.DateTime.MinValue
            Dim utcString As String = String.Empty
-           Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+           Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
            Dim offsetToBeAdjusted As Int64 = tickOffset.Ticks / System.TimeSpan.TicksPerMinute
            ' The offset field has room for only three digits. An offset over 999 minutes is
            ' written as UTC with +000.

@@ -1346,7 +1346,7 @@ Public Class SMBIOSMemory
     Public Shared Function ToDmtfDateTime(ByVal [date] As System.DateTime) As String
         Dim utcString As String = String.Empty
         ' The offset written into the string is the local zone's offset for this value, taken from
-        ' TimeZone.CurrentTimeZone.
+        ' System.TimeZone.CurrentTimeZone.
         Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CLng(tickOffset.Ticks / System.TimeSpan.TicksPerMinute)
         ' Three digits cannot hold an offset beyond 999 minutes. In that case the value is

@@ -741,7 +741,7 @@ Public Class ScheduledJob
         ' throws the DateTime constructor's own ArgumentOutOfRangeException.
         convertedDate = New DateTime(year, month, day, hour, minute, second, 0)
         convertedDate = convertedDate.AddTicks(ticks)
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(convertedDate)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(convertedDate)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600000000 ticks make one minute (60 seconds at 10,000,000 ticks per second), so this
@@ -775,7 +775,7 @@ Public Class ScheduledJob
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000, Long)
         Dim strbuilder As System.Text.StringBuilder
         ' The offset field holds only three digits, so beyond 999 minutes the value is converted

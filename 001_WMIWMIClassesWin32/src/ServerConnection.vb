@@ -665,7 +665,7 @@ Public Class ServerConnection
         returnValue = returnValue.AddTicks(microsec)
         ' The local offset is taken for the parsed date itself, so a daylight-saving offset
         ' applies only to dates that fall inside it.
-        Dim tukOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
+        Dim tukOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
         Dim offset As Integer = 0
         Dim tickOffset As Long = 0
         ' Ticks per minute is 600,000,000 (60 s x 10,000,000 ticks), so this is the local UTC
@@ -697,7 +697,7 @@ Public Class ServerConnection
         Dim utcString As String = String.Empty
         ' The suffix is the local zone's offset at the given date, so the same DateTime can
         ' produce a different suffix in another zone or season.
-        Dim tukOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tukOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim offsetToBeAdjusted As Long = (tukOffset.Ticks / 600000000)
         ' A suffix has room for only three digits of minutes. Beyond ±999 the date is converted to
         ' universal time and stamped "+000" instead.

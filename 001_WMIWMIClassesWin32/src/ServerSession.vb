@@ -579,7 +579,7 @@ Public Class ServerSession
         resultDate = resultDate.AddTicks(ticks)
         ' The local offset is taken for the parsed date itself, so the daylight saving rule in
         ' effect on that date applies, not the current one.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
         Dim OffsetMins As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks is one minute, so this is the local UTC offset in whole minutes.
@@ -621,7 +621,7 @@ Public Class ServerSession
         Dim OriginalDateTime As DateTime = [date]
         ' This is the offset of the local zone for this particular value. The next line
         ' converts it to minutes using the same 600,000,000 ticks per minute.
-        Dim UTCOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim UTCOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim tickOffset As Long = CType(Math.Round((UTCOffset.Ticks / 600000000)), Long)
         Dim OffsetToBeAdjusted As String = String.Empty
         ' The DMTF offset has only three digits, so an offset beyond 999 minutes cannot be

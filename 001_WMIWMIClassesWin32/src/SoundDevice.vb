@@ -938,7 +938,7 @@ Public Class SoundDevice
 
         ' The local offset is taken for the parsed moment itself. The daylight saving state in
         ' force at that moment applies, not the one in force now.
-        Dim tempSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
+        Dim tempSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
 
         Dim tickOffset As Integer = 0
         Dim tickOffsetLong As Long = 0
@@ -980,7 +980,7 @@ Public Class SoundDevice
 
         ' The offset is in whole minutes and must fit the three digits after the sign. For
         ' example, UTC+1 gives "+060" and UTC-5 gives "-300".
-        Dim tempSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tempSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim offsetToBeAdjusted As Long = tempSpan.Ticks \ TimeSpan.TicksPerMinute
         Dim strSign As String = String.Empty
 

@@ -46,7 +46,7 @@ Public Class SystemAccount
 
 
     Sub New()
-        MyClass.New(Nothing, Nothing, Nothing)
+        MyClass.New(CType(Nothing, ManagementScope), CType(Nothing, ManagementPath), CType(Nothing, ObjectGetOptions))
     End Sub
 
 
@@ -468,7 +468,7 @@ Public Class SystemAccount
         tempDate = tempDate.AddTicks(millisec)
         ' The local offset is taken for the parsed time before the UTC shift, so daylight
         ' saving is judged from the time as written.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
 
         'Convert the +/- UTC into number
         Dim diff As Integer = 0
@@ -502,7 +502,7 @@ Public Class SystemAccount
         Dim utcString As String = String.Empty
         ' Builds the same 25-character layout that ToDateTime reads, with the machine's offset
         ' for this date as the suffix.
-        Dim tempLocal As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tempLocal As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim isInt As Long = CLng(tempLocal.Ticks / 600000000)
         Dim tempString As String
         ' The suffix holds only three digits of minutes. An offset beyond 999 minutes either
@@ -607,7 +607,7 @@ Public Class SystemAccount
 
     'Enumerates all instances of the class
     Public Shared Function GetInstances() As SystemAccountCollection
-        Return GetInstances(Nothing, Nothing)
+        Return GetInstances(CType(Nothing, ManagementScope), CType(Nothing, EnumerationOptions))
     End Function
 
     'Enumerates instances of the class based on the WQL condition passed

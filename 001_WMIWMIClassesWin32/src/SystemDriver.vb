@@ -831,7 +831,7 @@ Public Class SystemDriver
         ' The parsed value is treated as local time, and the local offset is looked up for
         ' that moment. Daylight saving therefore applies as of the parsed time, not the time
         ' of the call.
-        Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(datetime1)
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(datetime1)
         Dim diff As Integer = 0
         Dim diffToAdd As Long = 0
         Dim convertToMinutes As Long = (tickOffset.Ticks \ TimeSpan.TicksPerMinute)
@@ -864,7 +864,7 @@ Public Class SystemDriver
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As Date) As String
         Dim utility As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim convertToMinutes As Long = (tickOffset.Ticks \ TimeSpan.TicksPerMinute)
         Dim dmtfDateTime As String
         ' The offset field has only three digits, so an offset beyond 999 minutes cannot be

@@ -645,7 +645,7 @@ Public Class SystemEnclosure
 		tempDateTime = tempDateTime.AddTicks(millisec)
 		' The offset is looked up for the parsed time itself, so daylight saving applies as of
 		' that moment, not as of now.
-		Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
+		Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
 		Dim UTC As Integer = 0
 		Dim UTCInMinutes As Long = 0
 		' 600,000,000 ticks are one minute (10,000,000 ticks per second times 60), so this is the
@@ -681,7 +681,7 @@ Public Class SystemEnclosure
 		Dim utcString As String = String.Empty
 		' The value is treated as local time, and its offset is the one this machine's zone has at
 		' that date.
-		Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		Dim tickOffsetInMinutes As Long = (tempTimeSpan.Ticks/600000000)
 		' The offset field has only three digits. An offset beyond 999 minutes cannot be written,
 		' so the time is converted to UTC and written with "+000".

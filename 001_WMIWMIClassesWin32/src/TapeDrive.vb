@@ -1333,7 +1333,7 @@ Public Class TapeDrive
         tempDate = tempDate.AddTicks(millisec)
         ' The local offset is taken for the parsed date itself, so the daylight-saving rule in
         ' force on that date applies rather than the current one.
-        Dim tempspan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
+        Dim tempspan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
         Dim UTCOffset As Integer = 0
         Dim UTCOffsetDifferenceInMinutes As Long = 0
         ' A tick is 100 nanoseconds, so 600,000,000 ticks make one minute. An offset of +5:30
@@ -1367,7 +1367,7 @@ Public Class TapeDrive
     Public Shared Function ToDmtfDateTime([date] As DateTime) As String
         Dim utcString As String = String.Empty
         ' This is the local zone's offset from UTC on the given date, in ticks.
-        Dim tempspan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tempspan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim UTCOffsetInMinutes As Long = (tempspan.Ticks / 600000000)
         ' The offset field has room for three digits only. An offset beyond 999 minutes in
         ' either direction cannot be written, so the date is converted to UTC and tagged

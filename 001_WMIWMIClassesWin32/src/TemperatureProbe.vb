@@ -1515,7 +1515,7 @@ Public Class TemperatureProbe
         dateRet = dateRet.AddTicks(millisec)
         ' The local offset is taken for the parsed wall-clock value before any shift. Near a
         ' daylight-saving change, it is the offset of that unshifted time.
-        Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dateRet)
+        Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateRet)
         Dim UTCOffset As Integer = 0
         Dim UTCOffsetInMin As Int64 = 0
         Dim UTCOffsetDifference As Int64 = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
@@ -1545,7 +1545,7 @@ Public Class TemperatureProbe
         ' local time and is tagged with this machine's UTC offset for that moment.
         Dim initializer As DateTime
         Dim utcString As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Int64 = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         Dim dmtfDateTime As String
         ' The offset field has room for three digits only, so an offset beyond 999 minutes

@@ -805,7 +805,7 @@ Public Class Thread
         datetime2 = datetime2.AddTicks(Microsecond)
         ' The local offset is looked up for the time as written, before the zone shift below
         ' is applied.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(datetime2)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(datetime2)
         Dim OffsetToBeAdjusted As Integer = 0
         Dim OffsetMins As Long = 0
         Dim OffsetToBeAdjustedTick As Long = CType(((tickOffset.Ticks / TimeSpan.TicksPerMinute)),Long)
@@ -839,7 +839,7 @@ Public Class Thread
         Dim dmtfDateTime As String
         Dim tempString As String
         Dim utcString As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType(((tickOffset.Ticks / TimeSpan.TicksPerMinute)),Long)
         ' The DMTF offset field holds only three digits, so an offset beyond ±999 minutes
         ' cannot be written. In that case the value is converted to UTC and tagged "+000"

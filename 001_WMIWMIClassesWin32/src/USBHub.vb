@@ -1043,7 +1043,7 @@ Public Class USBHub
         dtmRet = dtmRet.AddTicks(milliseconds)
         ' The local offset is taken at the parsed moment itself, so daylight saving in force
         ' at that moment is included.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
@@ -1071,7 +1071,7 @@ Public Class USBHub
     '''Converts a given System.Datetime object to DMTF datetime format.
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = String.Empty
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         Dim strTempBuff As String
         ' A DMTF offset has only three digits. A local offset beyond 999 minutes cannot be

@@ -1440,7 +1440,7 @@ Public Shared Function ToDateTime(dmtfDate As String) As DateTime
  ' This offset belongs to the machine running this code, taken at the parsed date. It is not the
  ' WMI server's offset, so the result is expressed in this machine's local time even when the
  ' string came from a remote scope.
- Dim utcOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
+ Dim utcOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
  ' Whole minutes of the local offset. For a local offset of two hours: 72,000,000,000 ticks /
  ' 600,000,000 ticks per minute = 120.
  Dim OffsetMins As Long = (utcOffset.Ticks / TimeSpan.TicksPerMinute)
@@ -1471,7 +1471,7 @@ End Function
 		DIM utcString As String = String.Empty
 		' The offset of this machine's time zone at [date] is used, so the string describes
 		' [date] as local time.
-		Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		Dim OffsetMins As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
 		' The offset field holds only three digits, so more than 999 minutes cannot be
 		' written. The date is then converted to UTC and tagged "+000" instead.

@@ -920,7 +920,7 @@ Public Class UserAccount
         tempDate = tempDate.AddTicks(millisec)
         ' The local offset is taken for the parsed wall-clock time itself, so near a daylight
         ' saving change it is the offset in force at that moment.
-        Dim tempTimespan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
+        Dim tempTimespan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' One minute is 600,000,000 ticks, so a local offset of one hour, 36,000,000,000 ticks,
@@ -956,7 +956,7 @@ Public Class UserAccount
         Dim dmtfDateTime As String = String.Empty
         Dim tempDate As DateTime
         Dim utcString As String = String.Empty
-        Dim tempTimespan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tempTimespan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tempTimespan.Ticks / Long.Parse("600000000")),Long)
         Dim tempString As String
         ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the value

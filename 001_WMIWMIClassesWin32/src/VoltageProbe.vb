@@ -1374,7 +1374,7 @@ Public Class VoltageProbe
         ' GetUtcOffset is asked about the parsed value as if it were already local time. The
         ' offset used is therefore the one in force at that instant, daylight saving included,
         ' not the offset at the moment of the call.
-        Dim utcOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
+        Dim utcOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
         Dim offsetToBeAdjusted As Integer = 0
         Dim differenceInMinutes As Long = 0
         ' Ticks divided by ticks per minute; a +2 hour offset gives 72,000,000,000 /
@@ -1406,7 +1406,7 @@ Public Class VoltageProbe
         ' Builds the 25-character form that ToDateTime reads back, stamped with the local UTC
         ' offset in force at the given date.
         Dim tempString As String = System.String.Empty
-        Dim utcOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim utcOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim utcOffsetInMinutes As Long = (utcOffset.Ticks / TimeSpan.TicksPerMinute)
         ' Three digits hold at most 999 minutes of offset. Beyond that the value is converted
         ' to UTC and labelled +000 so the field stays valid.

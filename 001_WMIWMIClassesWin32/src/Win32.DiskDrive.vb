@@ -1790,7 +1790,7 @@ Public Class DiskDrive
 		parsedDate = parsedDate.AddTicks(ticks)
 		' The offset is taken for the parsed date itself, so the daylight saving rule in force
 		' on that date decides the shift.
-		Dim tzOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
+		Dim tzOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
 		Dim tzDispOffset As Integer = 0
 		Dim tzDispSign As Long = 0
 		' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60), so this is
@@ -1825,7 +1825,7 @@ Public Class DiskDrive
 		Dim tempString As String = String.Empty
 		' This is the local zone's offset on the given date, daylight saving included. It
 		' becomes the last four characters of the result.
-		Dim span As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+		Dim span As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		Dim minWithinLimits As Long = (span.Ticks / 600000000)
 		' The offset field has room for only three digits, so an offset above 999 minutes
 		' cannot be written. The date is then converted to UTC and written with a +000 offset.

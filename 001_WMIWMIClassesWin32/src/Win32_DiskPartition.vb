@@ -1105,7 +1105,7 @@ Dim dtTemp As DateTime = dt
 dtTemp = dtTemp.AddTicks(microsecond)
 ' The local offset is taken at the parsed moment, not at the current time, so daylight
 ' saving is applied as it stood on that date.
-Dim tempTimeSpan As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dtTemp)
+Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtTemp)
 Dim utcOffset As Integer = 0
 Dim tickOffset As Long = 0
 ' Local offset in whole minutes, e.g. a +5:30 zone gives 330.
@@ -1137,7 +1137,7 @@ Public Shared Function ToDmtfDateTime(ByVal [date] As System.DateTime) As String
 ' and a signed three-digit offset in minutes. The offset is the local time zone's
 ' offset at the given date.
 Dim tempString As String = String.Empty
-Dim initializer As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+Dim initializer As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 Dim tickOffset As Long = CLng((initializer.Ticks / TimeSpan.TicksPerMinute))
 Dim tickOffsetStr As String = tickOffset.ToString
 ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the

@@ -492,7 +492,7 @@ Public Class ProgramGroupOrItem
         
         ' The local offset is taken at the parsed moment itself, so daylight saving in force
         ' on that date is counted, not the offset in force today.
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60), so an
@@ -529,7 +529,7 @@ Public Class ProgramGroupOrItem
         Dim microsec As Long = 0
         Dim strMicrosec As String = String.Empty
         Dim UTCOffset As Long = 0
-        Dim tickOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OrgDateInMinutes As Long = (tickOffset.Ticks / 600000000)
         ' An offset larger than 999 minutes cannot fit the three offset digits, so the value
         ' is converted to universal time and written with "+000" instead.
@@ -603,7 +603,7 @@ Public Class ProgramGroupOrItem
     '''<para>Enumerates all instances of the class.</para>
     '''</summary>
     Public Shared Function GetInstances() As ProgramGroupOrItemCollection
-        Return GetInstances(Nothing, Nothing)
+        Return GetInstances(CType(Nothing, ManagementScope), CType(Nothing, EnumerationOptions))
     End Function
     
     '''<summary>

@@ -1261,7 +1261,7 @@ Public Class VideoConfiguration
         resultDate = resultDate.AddTicks(ticks)
         ' The local offset is taken for the parsed date itself, so a date inside
         ' daylight-saving time gets the summer offset rather than the offset in force today.
-        Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (60 seconds × 10,000,000 ticks), so this is the
@@ -1298,7 +1298,7 @@ Public Class VideoConfiguration
         ' zone's offset for the given date. Every field is padded to a fixed width, so the
         ' result has exactly the length ToDateTime requires.
         Dim utcString As String = String.Empty
-        Dim tickOffset As System.TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = (tickOffset.Ticks \ CType(CType(600000000, Long), Long))
         ' The offset field has room for only three digits, so an offset beyond 999 minutes
         ' either way cannot be written. The date is then converted to UTC and labelled "+000"
