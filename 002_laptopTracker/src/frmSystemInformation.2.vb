@@ -11,7 +11,7 @@ Partial Public Class frmSystemInformation
     ''' TextBox1 collects the full detail. The summary is put in front of the detail only at the
     ''' very end.
     ''' </summary>
-    Private Sub btnGetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetInfo.Click
+    Private Sub btnGetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetInfo.Click, GetSystemInformationToolStripMenuItem.Click
         btnGetInfoBig.Visible = False
         btnRemoteAssBig.Visible = False
         ' All the work runs on the UI thread, so DoEvents is what lets the progress bar repaint
@@ -442,33 +442,33 @@ Partial Public Class frmSystemInformation
         btnRemoteAssistance_Click(sender, e)
     End Sub
 
-    Private Sub btnMonitorTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMonitorTest.Click
+    Private Sub btnMonitorTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMonitorTest.Click, LCDDeadPixelTestToolStripMenuItem.Click
         ' Show is non-modal, so the main window stays usable while a test window is open. The same
         ' applies to the other test buttons.
         frmLCDtest.Show()
     End Sub
 
-    Private Sub btnSoundTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSoundTest.Click
+    Private Sub btnSoundTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSoundTest.Click, SoundTestToolStripMenuItem.Click
         frmSoundTest.Show()
     End Sub
 
-    Private Sub btnInternetTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInternetTest.Click
+    Private Sub btnInternetTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInternetTest.Click, InternetCheckerToolStripMenuItem.Click
         frmInternetTest.Show()
     End Sub
 
-    Private Sub btnStressTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStressTest.Click
+    Private Sub btnStressTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStressTest.Click, NewComputerStressTestToolStripMenuItem.Click
         frmStressTest.Show()
     End Sub
 
-    Private Sub btnKeyboardTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKeyboardTest.Click
+    Private Sub btnKeyboardTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKeyboardTest.Click, KeyboardTestToolStripMenuItem.Click
         frmKeyboardTest.Show()
     End Sub
 
-    Private Sub btnVideoCardTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVideoCardTest.Click
+    Private Sub btnVideoCardTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVideoCardTest.Click, VideoCardTestToolStripMenuItem.Click
         frmVideoCardTest.Show()
     End Sub
 
-    Private Sub btnBatteryTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBatteryTest.Click
+    Private Sub btnBatteryTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBatteryTest.Click, BatteryTestToolStripMenuItem.Click
         frmBattery.Show()
     End Sub
 
@@ -486,9 +486,9 @@ Partial Public Class frmSystemInformation
     End Sub
 
     Private Sub ViewHelpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewHelpToolStripMenuItem.Click
-        ' The help file must sit next to the executable. A Nothing verb runs the default action
+        ' The help file must sit next to the executable. An empty verb runs the default action
         ' for .chm files. The last argument, 1, is SW_SHOWNORMAL.
-        Call ShellExecute(Me.Handle.ToInt32, Nothing, Application.StartupPath() + "\system-information.chm", Nothing, "C:\", 1)
+        Call ShellExecute(Me.Handle.ToInt32, "", Application.StartupPath() + "\system-information.chm", "", "C:\", 1)
     End Sub
 
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click

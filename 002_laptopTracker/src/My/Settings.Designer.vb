@@ -39,6 +39,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("www.google.com")> _
+        Public ReadOnly Property InternetTestHost() As String
+            Get
+                Return CType(Me("InternetTestHost"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -1,0 +1,180 @@
+Imports System.ComponentModel
+Imports System.Management
+Imports WMI.WMIClasses.Win32
+
+' The library's jobs through its own wrapper classes, over a repository that each test writes.
+Public Class WmiLibraryTests
+    Implements IDisposable
+
+    Private ReadOnly repositoryFile As String = Path.GetTempFileName()
+
+    Private Sub UseRepository(ByVal ParamArray instances As Xml.Linq.XElement())
+        Dim repository = <repository>
+                             <class name="Win32_LogicalDisk" superclass="CIM_LogicalDisk" keys="DeviceID">
+                                 <method name="Chkdsk"><out name="ReturnValue" type="uint32">2</out></method>
+                                 <method name="ScheduleAutoChk"><out name="ReturnValue" type="uint32">0</out></method>
+                             </class>
+                             <class name="CIM_LogicalDisk" superclass="CIM_StorageExtent"/>
+                         </repository>
+        repository.Add(instances)
+        repository.Save(repositoryFile)
+        Environment.SetEnvironmentVariable("WMI_REPOSITORY", repositoryFile)
+    End Sub
+
+    Private Shared Function Disk(ByVal deviceID As String, ByVal driveType As Integer, ByVal volumeName As String) As Xml.Linq.XElement
+        Return <instance class="Win32_LogicalDisk">
+                   <property name="DeviceID" type="string"><%= deviceID %></property>
+                   <property name="DriveType" type="uint32"><%= driveType %></property>
+                   <property name="VolumeName" type="string"><%= volumeName %></property>
+               </instance>
+    End Function
+
+    Private Shared Function Values(ByVal disks As LogicalDisk.LogicalDiskCollection, ByVal read As Func(Of LogicalDisk, String)) As String()
+        Dim found As New List(Of String)
+        For Each item As LogicalDisk In disks
+            found.Add(read(item))
+        Next
+        Return found.ToArray()
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("WMI_REPOSITORY", Nothing)
+        File.Delete(repositoryFile)
+    End Sub
+
+    <Fact>
+    Public Sub EnumeratesInstancesWithAndWithoutCondition()
+        UseRepository(Disk("C:", 3, "System"), Disk("D:", 5, "DVD"), Disk("E:", 3, "Backup"))
+
+        Assert.Equal({"C:", "D:", "E:"}, Values(LogicalDisk.GetInstances(), Function(d) d.DeviceID))
+        Assert.Equal({"C:", "E:"}, Values(LogicalDisk.GetInstances("DriveType = 3"), Function(d) d.DeviceID))
+        Assert.Equal({"E:"}, Values(LogicalDisk.GetInstances("DriveType = 3 AND VolumeName <> 'System'"), Function(d) d.DeviceID))
+    End Sub
+
+    <Fact>
+    Public Sub BindsByKeyAndReadsTypedPropertiesOrRaisesForNoMatch()
+        Dim systemDisk As Xml.Linq.XElement = Disk("C:", 3, "System")
+        systemDisk.Add(<property name="Size" type="uint64">500107862016</property>,
+                       <property name="InstallDate" type="datetime">20230915083012.000000+***</property>,
+                       <property name="PowerManagementCapabilities" type="uint16" array="true"><value>1</value><value>3</value></property>)
+        UseRepository(Disk("D:", 5, "DVD"), systemDisk)
+
+        Dim found As New LogicalDisk("C:")
+        Assert.Equal(500107862016UL, found.Size)
+        Assert.Equal(LogicalDisk.DriveTypeValues.Local_Disk, found.DriveType)
+        Assert.Equal(New DateTime(2023, 9, 15, 8, 30, 12), found.InstallDate)
+        Assert.Equal({LogicalDisk.PowerManagementCapabilitiesValues.Not_Supported, LogicalDisk.PowerManagementCapabilitiesValues.Enabled}, found.PowerManagementCapabilities)
+
+        Dim missing As New LogicalDisk("Q:")
+        Assert.Throws(Of ManagementException)(Function() missing.VolumeName)
+    End Sub
+
+    <Fact>
+    Public Sub CommitsChangedPropertyOnlyOnCommitObjectWhenAutoCommitIsOff()
+        UseRepository(Disk("C:", 3, "System"), Disk("E:", 3, "Backup"))
+        Dim backup As New LogicalDisk("E:")
+        backup.AutoCommit = False
+
+        backup.VolumeName = "Archive"
+        Assert.Equal({"Backup"}, Values(LogicalDisk.GetInstances("DeviceID = 'E:'"), Function(d) d.VolumeName))
+
+        backup.CommitObject()
+        Assert.Equal({"System", "Archive"}, Values(LogicalDisk.GetInstances(), Function(d) d.VolumeName))
+    End Sub
+
+    <Fact>
+    Public Sub CreatesCommitsAndDeletesAnInstance()
+        UseRepository(Disk("C:", 3, "System"))
+        Dim stick As LogicalDisk = LogicalDisk.CreateInstance()
+        stick.AutoCommit = False
+        stick.LateBoundObject("DeviceID") = "Z:"
+        stick.VolumeName = "Stick"
+
+        stick.CommitObject()
+        Assert.Equal("Stick", New LogicalDisk("Z:").VolumeName)
+
+        stick.Delete()
+        Assert.Equal({"C:"}, Values(LogicalDisk.GetInstances(), Function(d) d.DeviceID))
+    End Sub
+
+    <Fact>
+    Public Sub InvokesInstanceAndStaticMethodsAnsweringTheirReturnValue()
+        UseRepository(Disk("C:", 3, "System"))
+        Dim systemDisk As New LogicalDisk("C:")
+
+        Assert.Equal(2UI, systemDisk.Chkdsk(True, False, True, False, False, False))
+        Assert.Equal(0UI, LogicalDisk.ScheduleAutoChk({"C:"}))
+        Assert.Throws(Of ManagementException)(Function() systemDisk.Reset())
+    End Sub
+
+    <Fact>
+    Public Sub RefusesToWrapAnObjectOfAnotherClass()
+        UseRepository(<instance class="Win32_BaseBoard"><property name="Tag" type="string">Base Board</property></instance>)
+        Dim board As BaseBoard = Nothing
+        For Each found As BaseBoard In BaseBoard.GetInstances()
+            board = found
+        Next
+
+        Assert.Equal("Class name does not match.", Assert.Throws(Of ArgumentException)(Function() New LogicalDisk(board.LateBoundObject)).Message)
+        Assert.Equal("Class name does not match.", Assert.Throws(Of ArgumentException)(Function() New LogicalDisk(CType(board.LateBoundObject, ManagementObject))).Message)
+    End Sub
+
+    <Fact>
+    Public Sub ValueTypeConverterShowsNothingForAPropertyWithNoValue()
+        Dim systemDisk As Xml.Linq.XElement = Disk("C:", 3, "System")
+        systemDisk.Add(<property name="Size" type="uint64">500107862016</property>)
+        UseRepository(systemDisk)
+        Dim found As New LogicalDisk("C:")
+
+        Assert.Equal("", Shown(found, "BlockSize"))
+        Assert.Equal("500107862016", Shown(found, "Size"))
+    End Sub
+
+    Private Shared Function Shown(ByVal component As Object, ByVal propertyName As String) As Object
+        Dim descriptor As PropertyDescriptor = TypeDescriptor.GetProperties(component)(propertyName)
+        Return descriptor.Converter.ConvertTo(New Context(component, descriptor), Nothing, descriptor.GetValue(component), GetType(String))
+    End Function
+
+    ' What a property grid hands a converter: the component and the property shown.
+    Private Class Context
+        Implements ITypeDescriptorContext
+
+        Private ReadOnly component As Object
+        Private ReadOnly descriptor As PropertyDescriptor
+
+        Public Sub New(ByVal component As Object, ByVal descriptor As PropertyDescriptor)
+            Me.component = component
+            Me.descriptor = descriptor
+        End Sub
+
+        Public ReadOnly Property Instance() As Object Implements ITypeDescriptorContext.Instance
+            Get
+                Return component
+            End Get
+        End Property
+
+        Public ReadOnly Property PropertyDescriptor() As PropertyDescriptor Implements ITypeDescriptorContext.PropertyDescriptor
+            Get
+                Return descriptor
+            End Get
+        End Property
+
+        Public ReadOnly Property Container() As IContainer Implements ITypeDescriptorContext.Container
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Public Function OnComponentChanging() As Boolean Implements ITypeDescriptorContext.OnComponentChanging
+            Return True
+        End Function
+
+        Public Sub OnComponentChanged() Implements ITypeDescriptorContext.OnComponentChanged
+        End Sub
+
+        Public Function GetService(ByVal serviceType As Type) As Object Implements IServiceProvider.GetService
+            Return Nothing
+        End Function
+    End Class
+
+End Class
