@@ -71,6 +71,9 @@ Partial Public Class frmSystemInformation
     ''' printed on earlier pages, and asks for another page when a line doesn't fit.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        ' Mono places printed text in points rather than in the page's hundredths of an inch, and
+        ' keeps one Graphics for every page.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
         Dim lines() As String = TextBox1.Lines
         For i As Integer = 0 To lines.Length - 1
             readyPrint(sender, e, position, i, 0, mainPrintFont, lines(i))
