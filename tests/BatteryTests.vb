@@ -1,19 +1,15 @@
 Public Class BatteryTests
 
     Private Shared Function TextOfOpening(ByVal repository As String) As String
-        Dim file As String = Path.Combine(Path.GetTempPath(), "battery-test-repository.xml")
-        Dim previous As String = Environment.GetEnvironmentVariable("WMI_REPOSITORY")
-        System.IO.File.WriteAllText(file, repository)
-        Environment.SetEnvironmentVariable("WMI_REPOSITORY", file)
-        Try
-            Using frm As New laptopTracker.frmBattery
-                frm.Show()
-                Return frm.Controls("txtBatteries").Text
-            End Using
-        Finally
-            Environment.SetEnvironmentVariable("WMI_REPOSITORY", previous)
-            System.IO.File.Delete(file)
-        End Try
+        Dim text As String = Nothing
+        MainWindowTests.WithRepository(repository,
+            Sub()
+                Using frm As New laptopTracker.frmBattery
+                    frm.Show()
+                    text = frm.Controls("txtBatteries").Text
+                End Using
+            End Sub)
+        Return text
     End Function
 
     <Fact>

@@ -61,22 +61,30 @@ Public Class MainWindowTests
             "</repository>"
     End Function
 
-    ' Shows the main window on a repository file of its own, hands it to the test, then closes it.
-    Private Shared Sub WithWindow(ByVal repository As String, ByVal test As Action(Of laptopTracker.frmSystemInformation))
-        Dim file As String = Path.Combine(Path.GetTempPath(), "mainwindow-tests-" & Guid.NewGuid().ToString() & ".xml")
+    ' Runs a job with WMI_REPOSITORY pointing at a repository file of its own.
+    Friend Shared Sub WithRepository(ByVal repository As String, ByVal job As Action)
+        Dim file As String = Path.Combine(Path.GetTempPath(), "wmi-tests-" & Guid.NewGuid().ToString() & ".xml")
         Dim previous As String = Environment.GetEnvironmentVariable("WMI_REPOSITORY")
         System.IO.File.WriteAllText(file, repository)
         Environment.SetEnvironmentVariable("WMI_REPOSITORY", file)
         Try
-            Using frm As New laptopTracker.frmSystemInformation
-                frm.Show()
-                Application.DoEvents()
-                test(frm)
-            End Using
+            job()
         Finally
             Environment.SetEnvironmentVariable("WMI_REPOSITORY", previous)
             System.IO.File.Delete(file)
         End Try
+    End Sub
+
+    ' Shows the main window on a repository file of its own, hands it to the test, then closes it.
+    Private Shared Sub WithWindow(ByVal repository As String, ByVal test As Action(Of laptopTracker.frmSystemInformation))
+        WithRepository(repository,
+            Sub()
+                Using frm As New laptopTracker.frmSystemInformation
+                    frm.Show()
+                    Application.DoEvents()
+                    test(frm)
+                End Using
+            End Sub)
     End Sub
 
     Private Shared Function MenuItem(ByVal frm As Form, ByVal menu As String, ByVal item As String) As ToolStripItem
