@@ -198,7 +198,8 @@ Public Class MainWindowTests
         Next
         Dim pdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
         Dim started As DateTime = DateTime.Now.AddSeconds(-1)
-        Dim reportMark As String = "Report " & Guid.NewGuid().ToString()
+        ' Digits only: the PDF's font joins letter pairs such as "ff" into one glyph.
+        Dim reportMark As String = "Report " & DateTime.Now.Ticks.ToString()
         devices.Add(Instance("Win32_PNPEntity", Prop("DeviceID", "string", "ROOT\MARK"), Prop("Name", "string", reportMark)))
         WithWindow(Machine(devices.ToArray()),
             Sub(frm)
