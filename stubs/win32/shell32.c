@@ -3,7 +3,7 @@
  * writes the verb, file and show command it was asked for as one line to standard output, and
  * appends that line to the file named by WIN32_STAND_IN_LOG when that is set. */
 #include <stdio.h>
-#include <stdlib.h>
+#include "stand_in_log.h"
 #include <string.h>
 #include <unistd.h>
 
@@ -23,20 +23,11 @@ int ShellExecuteA(int hwnd, const char *verb, const char *file, const char *para
 {
     char line[4096];
     char path[4096];
-    const char *log = getenv("WIN32_STAND_IN_LOG");
     size_t i;
 
     snprintf(line, sizeof line, "ShellExecuteA verb=\"%s\" file=\"%s\" show=%d\n",
              verb ? verb : "", file ? file : "", show);
-    fputs(line, stdout);
-    fflush(stdout);
-    if (log != NULL && *log != '\0') {
-        FILE *f = fopen(log, "a");
-        if (f != NULL) {
-            fputs(line, f);
-            fclose(f);
-        }
-    }
+    write_stand_in_line(line);
 
     if (file == NULL)
         return SE_ERR_FNF;

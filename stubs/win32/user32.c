@@ -2,22 +2,12 @@
  * where Mono finds it for Declare ... Lib "user32". It presses no key: it writes the key code and
  * flags it was sent as one line to standard output, and appends that line to the file named by
  * WIN32_STAND_IN_LOG when that is set. */
-#include <stdio.h>
-#include <stdlib.h>
+#include "stand_in_log.h"
 
 void keybd_event(unsigned char vk, unsigned char scan, int flags, int extra_info)
 {
     char line[64];
-    const char *log = getenv("WIN32_STAND_IN_LOG");
 
     snprintf(line, sizeof line, "keybd_event key=0x%02X flags=0x%X\n", vk, flags);
-    fputs(line, stdout);
-    fflush(stdout);
-    if (log != NULL && *log != '\0') {
-        FILE *f = fopen(log, "a");
-        if (f != NULL) {
-            fputs(line, f);
-            fclose(f);
-        }
-    }
+    write_stand_in_line(line);
 }
