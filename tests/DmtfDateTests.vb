@@ -13,6 +13,8 @@ Public Class DmtfDateTests
         Assert.Equal(noon.AddMinutes(localOffset - 60), BaseBoard.ToDateTime("20240305123045.000000+060"))
         ' The round trip through this machine's own offset gives the same moment back.
         Assert.Equal(noon, BaseBoard.ToDateTime(BaseBoard.ToDmtfDateTime(noon)))
+        ' A fraction of a second is written in microseconds and comes back whole.
+        Assert.Equal(noon.AddTicks(1234560), COMClass.ToDateTime(COMClass.ToDmtfDateTime(noon.AddTicks(1234560))))
 
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() BaseBoard.ToDateTime("2024-03-05 12:30"))
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() BaseBoard.ToDateTime("2024AB05123045.000000+060"))

@@ -120,6 +120,57 @@ Public Class WmiLibraryTests
     End Sub
 
     <Fact>
+    Public Sub WritesAnEnumValueAsItsNumberSoAFreshBindReadsItBack()
+        UseRepository(<class name="Win32_IP4RouteTable" keys="Destination,NextHop"/>,
+                      <instance class="Win32_IP4RouteTable">
+                          <property name="Destination" type="string">10.0.0.0</property>
+                          <property name="NextHop" type="string">192.168.1.1</property>
+                      </instance>)
+
+        Dim route As New IP4RouteTable("10.0.0.0", "192.168.1.1")
+        route.Type = IP4RouteTable.TypeValues.direct
+
+        Assert.Equal(IP4RouteTable.TypeValues.direct, New IP4RouteTable("10.0.0.0", "192.168.1.1").Type)
+    End Sub
+
+    <Fact>
+    Public Sub AnswersAnEmbeddedSecurityDescriptorWithItsOwnerFromAMethod()
+        UseRepository(<class name="Win32_LogicalFileSecuritySetting" keys="Path">
+                          <method name="GetSecurityDescriptor">
+                              <out name="ReturnValue" type="uint32">0</out>
+                              <out name="Descriptor" type="object">
+                                  <instance class="Win32_SecurityDescriptor">
+                                      <property name="Owner" type="object">
+                                          <instance class="Win32_Trustee"><property name="Name" type="string">alice</property></instance>
+                                      </property>
+                                  </instance>
+                              </out>
+                          </method>
+                      </class>,
+                      <instance class="Win32_LogicalFileSecuritySetting"><property name="Path" type="string">C:\report.txt</property></instance>)
+        Dim descriptor As ManagementBaseObject = Nothing
+
+        Assert.Equal(0UI, New LogicalFileSecuritySetting("C:\report.txt").GetSecurityDescriptor(descriptor))
+        Dim sd As New SecurityDescriptor(descriptor)
+        Assert.Equal("alice", New Trustee(sd.Owner).Name)
+    End Sub
+
+    <Fact>
+    Public Sub ReplacesAnEmbeddedObjectInAStoredInstanceWithoutKeys()
+        UseRepository(<instance class="Win32_SecurityDescriptor">
+                          <property name="ControlFlags" type="uint32">4</property>
+                          <property name="Owner" type="object"><instance class="Win32_Trustee"><property name="Name" type="string">alice</property></instance></property>
+                      </instance>,
+                      <instance class="Win32_Trustee"><property name="Name" type="string">bob</property></instance>)
+        Dim owner As Trustee = CType(Assert.Single(Trustee.GetInstances()), Trustee)
+
+        CType(Assert.Single(SecurityDescriptor.GetInstances()), SecurityDescriptor).Owner = owner.LateBoundObject
+
+        Dim stored As SecurityDescriptor = CType(Assert.Single(SecurityDescriptor.GetInstances()), SecurityDescriptor)
+        Assert.Equal("bob", New Trustee(stored.Owner).Name)
+    End Sub
+
+    <Fact>
     Public Sub ValueTypeConverterShowsNothingForAPropertyWithNoValue()
         Dim systemDisk As Xml.Linq.XElement = Disk("C:", 3, "System")
         systemDisk.Add(<property name="Size" type="uint64">500107862016</property>)

@@ -410,7 +410,7 @@ Public Class COMClass
 		Dim dmtfDateTime As New String("*", 25)
 		Dim tempDate As DateTime = DateTime.MinValue
 		tempDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-		Dim ticksToAdd As Long = CType((CType(((([date].Ticks - tempDate.Ticks) * 1000) / 10000),Long) / 1000),Long) 
+		Dim ticksToAdd As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) / 10000),Long) 
 		Dim tempString01 As String = ticksToAdd.ToString
 		If tempString01.Length > 6 Then
 			tempString01 = tempString01.Substring(0, 6)

@@ -73,7 +73,7 @@ Public Class ManagementObject
     ' Takes an instance element of the repository as this object's content.
     Friend Sub Take(ByVal doc As XDocument, ByVal instance As XElement)
         Fill(doc, instance.@class, Repository.NamespaceOf(instance), instance.Elements("property"))
-        origin = Props.Items.Values.Where(Function(p) Not TypeOf p.Value Is Array AndAlso p.Value IsNot Nothing).
+        origin = Props.Items.Values.Where(Function(p) Not TypeOf p.Value Is Array AndAlso Not TypeOf p.Value Is ManagementBaseObject AndAlso p.Value IsNot Nothing).
             Select(Function(p) New KeyValuePair(Of String, String)(p.Name, Repository.ToText(p.Value))).ToList()
         Loaded = True
         pathObj = New ManagementPath(CStr(Item("__PATH")))

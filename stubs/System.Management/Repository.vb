@@ -1,6 +1,8 @@
 ' Stand-in for the Windows WMI service behind System.Management: the machine is described by an
 ' XML repository file named by the environment variable WMI_REPOSITORY, read afresh on every
-' call and written back by Put and Delete.
+' call and written back by Put and Delete. A value of CIM type "object" is an embedded object: its
+' <property> or <out> holds a nested <instance class="..."> with its own <property> elements, and
+' with array="true" each <value> holds one such <instance>.
 Friend Module Repository
 
     Public Const DefaultNamespace As String = "root\CimV2"
@@ -10,7 +12,7 @@ Friend Module Repository
         {"string", GetType(String)}, {"datetime", GetType(String)}, {"boolean", GetType(Boolean)},
         {"uint8", GetType(Byte)}, {"sint8", GetType(SByte)}, {"uint16", GetType(UInt16)}, {"sint16", GetType(Int16)},
         {"uint32", GetType(UInt32)}, {"sint32", GetType(Int32)}, {"uint64", GetType(UInt64)}, {"sint64", GetType(Int64)},
-        {"real32", GetType(Single)}, {"real64", GetType(Double)}, {"char16", GetType(Char)}}
+        {"real32", GetType(Single)}, {"real64", GetType(Double)}, {"char16", GetType(Char)}, {"object", GetType(ManagementBaseObject)}}
 
     Private Function FileName() As String
         Dim name As String = Environment.GetEnvironmentVariable("WMI_REPOSITORY")
@@ -85,15 +87,25 @@ Friend Module Repository
         Dim cimType As String = If(element.@type, "string")
         If Not ClrTypes.ContainsKey(cimType) Then Throw New ManagementException("Type mismatch: unknown CIM type " & cimType)
         If element.@array = "true" Then
-            Dim items As String() = element.Elements("value").Select(Function(v) v.Value).ToArray()
+            Dim items As XElement() = element.Elements("value").ToArray()
             Dim result As Array = Array.CreateInstance(ClrTypes(cimType), items.Length)
             For index As Integer = 0 To items.Length - 1
-                result.SetValue(FromText(items(index), cimType), index)
+                result.SetValue(FromElement(items(index), cimType), index)
             Next
             Return result
         End If
-        If element.Value = "" AndAlso ClrTypes(cimType) IsNot GetType(String) Then Return Nothing
-        Return FromText(element.Value, cimType)
+        If Not element.HasElements AndAlso element.Value = "" AndAlso ClrTypes(cimType) IsNot GetType(String) Then Return Nothing
+        Return FromElement(element, cimType)
+    End Function
+
+    ' An element's value: its text, or for an object the <instance> that it holds.
+    Private Function FromElement(ByVal element As XElement, ByVal cimType As String) As Object
+        If Not Same(cimType, "object") Then Return FromText(element.Value, cimType)
+        Dim instance As XElement = element.Element("instance")
+        If instance Is Nothing Then Return Nothing
+        Dim embedded As New ManagementBaseObject()
+        embedded.Fill(element.Document, instance.@class, NamespaceOf(instance), instance.Elements("property"))
+        Return embedded
     End Function
 
     Private Function FromText(ByVal text As String, ByVal cimType As String) As Object
@@ -101,26 +113,38 @@ Friend Module Repository
         Return Convert.ChangeType(text.Trim(), ClrTypes(cimType), CultureInfo.InvariantCulture)
     End Function
 
+    ' An enum value is written as its number, as WMI stores it.
     Public Function ToText(ByVal value As Object) As String
+        If TypeOf value Is [Enum] Then value = Convert.ChangeType(value, [Enum].GetUnderlyingType(value.GetType()))
         If TypeOf value Is Boolean Then Return If(CBool(value), "true", "false")
         Return Convert.ToString(value, CultureInfo.InvariantCulture)
     End Function
 
-    ' A <property> element for a value; a value never stored before gets the CIM type of its .NET type.
+    ' A <property> element for a value; a value never stored before gets the CIM type of its .NET type,
+    ' an enum's that of its underlying type.
     Public Function Write(ByVal data As PropertyData) As XElement
         Dim isArray As Boolean = TypeOf data.Value Is Array
         Dim clrType As Type = If(isArray, data.Value.GetType().GetElementType(), data.Value.GetType())
-        Dim cimType As String = If(data.CimType, ClrTypes.First(Function(t) t.Value Is clrType).Key)
+        If clrType.IsEnum Then clrType = [Enum].GetUnderlyingType(clrType)
+        Dim cimType As String = If(data.CimType, ClrTypes.First(Function(t) t.Value.IsAssignableFrom(clrType)).Key)
         Dim element As New XElement("property", New XAttribute("name", data.Name), New XAttribute("type", cimType))
         If isArray Then
             element.Add(New XAttribute("array", "true"))
             For Each item As Object In CType(data.Value, Array)
-                element.Add(New XElement("value", ToText(item)))
+                element.Add(New XElement("value", Content(item)))
             Next
         Else
-            element.Value = ToText(data.Value)
+            element.Add(Content(data.Value))
         End If
         Return element
+    End Function
+
+    ' A value as its element's content: its text, or for an object a nested <instance>.
+    Private Function Content(ByVal value As Object) As Object
+        Dim embedded As ManagementBaseObject = TryCast(value, ManagementBaseObject)
+        If embedded Is Nothing Then Return ToText(value)
+        Return New XElement("instance", New XAttribute("class", embedded.ClassName),
+            embedded.Props.Items.Values.Where(Function(p) p.Value IsNot Nothing).Select(Function(p) Write(p)))
     End Function
 
 End Module
