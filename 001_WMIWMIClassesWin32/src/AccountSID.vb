@@ -171,7 +171,7 @@ Public Class AccountSID
                 If Not (curObj.ClassPath Is Nothing) Then
                     strRet = CStr(curObj("__CLASS"))
                     ' If __CLASS has no value, the constant class name is used instead.
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -364,12 +364,12 @@ Public Class AccountSID
     '* Private Constructpath method
     '**********************************************
     Private Shared Function ConstructPath(ByVal keyElement As Management.ManagementPath, ByVal keySetting As Management.ManagementPath) As String
-        ' Example: keys A and B give "root\CimV2:Win32_AccountSID.Element=A,Setting=B". Each
-        ' key is inserted as its ToString() text, so both keys are required, and a Nothing key
-        ' throws here.
+        ' Example: keys A and B give "root\CimV2:Win32_AccountSID.Element="A",Setting="B"". Each
+        ' key is inserted as its ToString() text, quoted and with backslashes and quotes
+        ' escaped, so both keys are required, and a Nothing key throws here.
         Dim strPath As String = "root\CimV2:Win32_AccountSID"
-        strPath = String.Concat(strPath, ".Element=" + keyElement.ToString())
-        strPath = String.Concat(strPath, ",Setting=" + keySetting.ToString())
+        strPath = String.Concat(strPath, ".Element=""" + keyElement.ToString().Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = String.Concat(strPath, ",Setting=""" + keySetting.ToString().Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
 
@@ -549,8 +549,9 @@ Public Class AccountSID
 
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Dim last As Integer = index + ObjectCollection.Count
+            Do While (i < last)
                 ' The raw ManagementObjects copied in just before are replaced in place by
                 ' AccountSID wrappers. Every element must be a ManagementObject for the cast
                 ' to succeed.
