@@ -168,7 +168,7 @@ Public Class AssociatedBattery
                     ' A null or empty __CLASS, or an object without a class path, also falls
                     ' back to the fixed class name.
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = AssociatedBattery.CreatedClassName
                     End If
                 End If
@@ -362,14 +362,14 @@ Public Class AssociatedBattery
     End Sub
     
     ''' <summary>
-    ''' Both keys must be non-Nothing, because ToString is called on each. Their text is joined
-    ''' without quoting or escaping. For example, keys A and D give
-    ''' "root\CimV2:Win32_AssociatedBattery.Antecedent=A,Dependent=D".
+    ''' Both keys must be non-Nothing, because ToString is called on each. Their text is quoted,
+    ''' with backslashes and quotes escaped. For example, keys A and D give
+    ''' "root\CimV2:Win32_AssociatedBattery.Antecedent="A",Dependent="D"".
     ''' </summary>
     Private Shared Function ConstructPath(keyAntecedent As System.Management.ManagementPath, keyDependent As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_AssociatedBattery"
-        strPath = (strPath + ".Antecedent=" + keyAntecedent.ToString())
-        strPath = (strPath + ",Dependent=" + keyDependent.ToString())
+        strPath = (strPath + ".Antecedent=""" + keyAntecedent.ToString().Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = (strPath + ",Dependent=""" + keyDependent.ToString().Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
     
@@ -521,8 +521,8 @@ Public Class AssociatedBattery
         ''' </summary>
         Public Sub CopyTo(array As System.Array, index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 array.SetValue(New AssociatedBattery(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
