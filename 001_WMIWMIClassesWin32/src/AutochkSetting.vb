@@ -156,7 +156,7 @@ Public Class AutochkSetting
             If (Not (curObj) Is Nothing) Then
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -392,12 +392,12 @@ Public Class AutochkSetting
     '''</summary>
     Private Shared Function ConstructPath(ByVal keySettingID As String) As String
         Dim strPath As String
-        ' The key is placed between double quotes as given. For example, keySettingID "X"
-        ' yields root\CimV2:Win32_AutochkSetting.SettingID="X".
+        ' The key is placed between double quotes, with backslashes and quotes escaped. For
+        ' example, keySettingID "X" yields root\CimV2:Win32_AutochkSetting.SettingID="X".
         strPath = "root\CimV2:Win32_AutochkSetting"
         strPath = String.Concat(strPath, ".SettingID=")
         strPath = String.Concat(strPath, """")
-        strPath = String.Concat(strPath, keySettingID)
+        strPath = String.Concat(strPath, keySettingID.Replace("\", "\\").Replace("""", "\"""))
         strPath = String.Concat(strPath, """")
         Return strPath
     End Function
@@ -562,8 +562,9 @@ Public Class AutochkSetting
             ' place. The target array must therefore accept both ManagementObject and
             ' AutochkSetting elements, for example Object().
             ObjectCollection.CopyTo(array, index)
-            Dim i As System.Int32 = 0
-            While (i < array.Length)
+            Dim i As System.Int32 = index
+            Dim lastIndex As System.Int32 = index + ObjectCollection.Count
+            While (i < lastIndex)
                 Dim tempObject As System.Management.ManagementObject
                 tempObject = CType(array.GetValue(i), System.Management.ManagementObject)
                 array.SetValue(New AutochkSetting(tempObject), i)
