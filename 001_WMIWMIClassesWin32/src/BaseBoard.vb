@@ -949,7 +949,7 @@ Public Class BaseBoard
 		' microseconds; for example, 1,234,560 ticks gives 123456.
 		Dim ticks As Long = CType(((([date].Ticks - initializer.Ticks) _
 					* 1000) _
-					/ 10000), Long)
+					\ 10000), Long)
 		tickstring = ticks.ToString
 		' The fraction field has room for six digits only. Shorter values are left padded with
 		' zeros on the next line.
@@ -1033,7 +1033,7 @@ Public Class BaseBoard
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyTag as String) As String
 		Dim strPath As String = "root\CimV2:Win32_BaseBoard"
-		strPath = String.Concat(strPath, String.Concat(".Tag=", String.Concat("""", String.Concat(keyTag, """"))))
+		strPath = String.Concat(strPath, String.Concat(".Tag=", String.Concat("""", String.Concat(keyTag.Replace("\", "\\").Replace("""", "\"""), """"))))
 		return strPath
 	End Function
 	
@@ -1183,7 +1183,7 @@ Public Class BaseBoard
 			  index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			For i = 0 To array.Length - 1
+			For i = index To (index + ObjectCollection.Count) - 1
 				array.SetValue(New BaseBoard(CType(array.GetValue(i), System.Management.ManagementObject)), i)
 			Next i
 		End Sub
