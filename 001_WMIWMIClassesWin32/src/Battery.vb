@@ -135,7 +135,7 @@ Public Class Battery
                     ' An empty or missing __CLASS falls back to the fixed name, so the class
                     ' checks always have a name to compare against.
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -672,6 +672,9 @@ Public Class Battery
     Public ReadOnly Property PowerManagementCapabilities() As PowerManagementCapabilitiesValues()
         Get
             Dim arrEnumVals As System.Array = CType((curObj("PowerManagementCapabilities")),System.Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrWMIEnums((arrEnumVals.Length)  - 1) As PowerManagementCapabilitiesValues
             Dim i As Integer
             For i = 0 To (arrEnumVals.Length - 1)
@@ -1098,9 +1101,9 @@ Public Class Battery
         dmtfDateTime = String.Concat(dmtfDateTime,".")
         Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks below whole seconds are turned into microseconds by dividing by 10. For example,
-        ' 1234567 ticks gives 123456.7, which is rounded when stored in the Long.
+        ' 1234567 ticks gives 123456: the division drops the remainder.
         Dim microsec As Long = ((([date].Ticks - initializer.Ticks) _
-                    * 1000) / System.TimeSpan.TicksPerMillisecond)
+                    * 1000) \ System.TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' Only the first six digits are kept, so the microsecond field always occupies exactly six
         ' characters and the string stays 25 long.
@@ -1180,13 +1183,13 @@ Public Class Battery
     End Sub
 
     ''' <summary>
-    ''' Builds the key path for one battery. keyDeviceID is placed between the double quotes exactly
-    ''' as given, with no escaping. For example, "BAT0" gives
+    ''' Builds the key path for one battery. keyDeviceID is placed between the double quotes,
+    ''' with backslashes and quotes escaped. For example, "BAT0" gives
     ''' root\CimV2:Win32_Battery.DeviceID="BAT0".
     ''' </summary>
     Private Overloads Shared Function ConstructPath(ByVal keyDeviceID As String) As String
         Dim strPath As String = "root\CimV2:Win32_Battery"
-        strPath = String.Concat(strPath,String.Concat(".DeviceID=","""",keyDeviceID,""""))
+        strPath = String.Concat(strPath,String.Concat(".DeviceID=","""",keyDeviceID.Replace("\", "\\").Replace("""", "\"""),""""))
         Return strPath
     End Function
 
@@ -1445,13 +1448,13 @@ Public Class Battery
         End Property
 
         ''' <summary>
-        ''' The raw objects are copied first and then replaced in place by wrappers. Every slot of
-        ''' the target array must therefore hold a ManagementObject after the copy.
+        ''' The raw objects are copied first and then replaced in place by wrappers. Only the slots
+        ''' filled by the copy, starting at index, are wrapped.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New WMI.WMIClasses.Win32.Battery(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
@@ -1727,9 +1730,9 @@ Public Class Battery
         
         Reinstall_the_drivers_for_this_device_ = 18
         
-        Failure_using_the_VxD_loader_ = 19
+        Failure_using_the_VxD_loader_ = 20
         
-        Your_registry_might_be_corrupted_ = 20
+        Your_registry_might_be_corrupted_ = 19
         
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         
