@@ -102,7 +102,7 @@ Public Class BootConfiguration
 				strRet = CStr(curObj("__CLASS"))
 				' Falls back to the fixed class name when __CLASS is missing, so the check
 				' keeps a name to compare with.
-				If (strRet Is Nothing) OrElse strRet Is String.Empty Then
+				If (strRet Is Nothing) OrElse strRet = String.Empty Then
 					strRet = CreatedClassName
 				End If
 			End If
@@ -288,14 +288,14 @@ Public Class BootConfiguration
 
 	''' <summary>
 	''' Builds a path keyed on Name; for example, keyName abc gives
-	''' root\CimV2:Win32_BootConfiguration.Name="abc". The key is inserted between the quotes as
-	''' given.
+	''' root\CimV2:Win32_BootConfiguration.Name="abc". The key is inserted between the quotes,
+	''' with backslashes and quotes escaped.
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyName As [String]) As [String]
 		Dim strPath As String = "root\CimV2:Win32_BootConfiguration"
 		strPath = [String].Concat(strPath, ".Name=")
 		strPath = [String].Concat(strPath, """")
-		strPath = [String].Concat(strPath, keyName)
+		strPath = [String].Concat(strPath, keyName.Replace("\", "\\").Replace("""", "\"""))
 		strPath = [String].Concat(strPath, """")
 		Return strPath
 	End Function
@@ -423,7 +423,7 @@ Public Class BootConfiguration
 		Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			For i = 0 To array.Length - 1
+			For i = index To index + ObjectCollection.Count - 1
 				array.SetValue(New BootConfiguration(DirectCast(array.GetValue(i), ManagementObject)), i)
 			Next i
 		End Sub
