@@ -308,7 +308,7 @@ Public Class CDROMDrive
                 If Not (curObj.ClassPath Is Nothing) Then
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -442,6 +442,9 @@ Public Class CDROMDrive
             ' Each raw array element is converted to Int32 and then cast, so a value outside
             ' the enum is kept as an unnamed number rather than rejected.
             Dim arrEnumVals As Array = CType(Me.curObj("Capabilities"), Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrayTemp(arrEnumVals.Length - 1) As CapabilitiesValues
             Dim enumCount As Integer = 0
             enumCount = 0
@@ -1027,6 +1030,9 @@ Public Class CDROMDrive
             ' Each element is converted the same way as in Capabilities, so a value outside
             ' the enum is kept as a bare number.
             Dim arrEnumVals As Array = CType(Me.curObj("PowerManagementCapabilities"), Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrayTemp(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
             Dim enumCount As Integer = 0
             enumCount = 0
@@ -1573,7 +1579,7 @@ Public Class CDROMDrive
         ' Ticks times 1000 over 10000 is ticks divided by ten, which gives microseconds:
         ' 150,000 ticks (15 ms) becomes 15000, written as "015000".
         Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) _
-                    / 10000)
+                    \ 10000)
         Dim strMicrosec As String = microsec.ToString
         ' The DMTF field holds at most six digits, so longer text is cut to its first six
         ' characters.
@@ -1714,8 +1720,8 @@ Public Class CDROMDrive
     End Sub
 
     ''' <summary>
-    ''' The key is inserted between double quotes exactly as given. For a key of ABC the result
-    ''' is root\CimV2:Win32_CDROMDrive.DeviceID="ABC".
+    ''' The key is inserted between double quotes, with backslashes and quotes escaped. For a
+    ''' key of ABC the result is root\CimV2:Win32_CDROMDrive.DeviceID="ABC".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
         ' The namespace and class are written out literally here, in both GetInstances
@@ -1724,7 +1730,7 @@ Public Class CDROMDrive
         Dim strPath As String = "root\CimV2:Win32_CDROMDrive"
         strPath = (strPath _
                     + (".DeviceID=" + ("""" _
-                    + (keyDeviceID + """"))))
+                    + (keyDeviceID.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
 
@@ -1946,7 +1952,7 @@ Public Class CDROMDrive
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New CDROMDrive(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
@@ -2141,8 +2147,8 @@ Public Class CDROMDrive
         Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
         This_device_is_asking_for_an_unknown_resource_type_ = 17
         Reinstall_the_drivers_for_this_device_ = 18
-        Failure_using_the_VxD_loader_ = 19
-        Your_registry_might_be_corrupted_ = 20
+        Failure_using_the_VxD_loader_ = 20
+        Your_registry_might_be_corrupted_ = 19
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         This_device_is_disabled_ = 22
         System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
