@@ -145,7 +145,7 @@ Public Class CIMLogicalDeviceCIMDataFile
             If (Nothing Is curObj) = False Then
                 If (Nothing Is curObj.ClassPath) = False Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                    If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -342,13 +342,13 @@ Public Class CIMLogicalDeviceCIMDataFile
 
     ''' <summary>
     ''' Builds the object path from the two reference keys. Example: keys A and D give
-    ''' "root\CimV2:Win32_CIMLogicalDeviceCIMDataFile.Antecedent=A,Dependent=D". Both keys must be
-    ''' non-null.
+    ''' root\CimV2:Win32_CIMLogicalDeviceCIMDataFile.Antecedent="A",Dependent="D", with backslashes
+    ''' and quotes inside A and D escaped. Both keys must be non-null.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_CIMLogicalDeviceCIMDataFile"
-        strPath = String.Concat(strPath, String.Concat(".Antecedent=", keyAntecedent.ToString()))
-        strPath = String.Concat(strPath, String.Concat(",Dependent=", keyDependent.ToString()))
+        strPath = String.Concat(strPath, String.Concat(".Antecedent=""", keyAntecedent.ToString().Replace("\", "\\").Replace("""", "\"""), """"))
+        strPath = String.Concat(strPath, String.Concat(",Dependent=""", keyDependent.ToString().Replace("\", "\\").Replace("""", "\"""), """"))
         Return strPath
     End Function
 
@@ -477,13 +477,13 @@ Public Class CIMLogicalDeviceCIMDataFile
         End Property
 
         ''' <summary>
-        ''' Copies the raw ManagementObjects, then replaces each slot from index onward with a
+        ''' Copies the raw ManagementObjects, then replaces each copied slot, from index on, with a
         ''' wrapper, so the array ends up holding CIMLogicalDeviceCIMDataFile objects.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer = index
-            Do While (i < array.Length)
+            Do While (i < (index + ObjectCollection.Count))
                 array.SetValue(New CIMLogicalDeviceCIMDataFile(CType(array.GetValue(i), ManagementObject)), i)
                 i = (i + 1)
             Loop
