@@ -104,7 +104,7 @@ Public Class COMApplication
 			If Not (curObj Is Nothing) Then
 				If Not (curObj.ClassPath Is Nothing) Then
 					strRet = CStr(curObj("__CLASS"))
-					If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+					If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -429,7 +429,7 @@ Public Class COMApplication
 	
 		' The ticks beyond whole seconds, divided by 10, give microseconds, e.g. 2500 ticks
 		' become 250 and are padded to "000250".
-		Dim microsec As Int64 = CType((([date].Ticks - dummyDate.Ticks) * 1000L / 10000.0), Int64)
+		Dim microsec As Int64 = CType((([date].Ticks - dummyDate.Ticks) * 1000L \ 10000), Int64)
 	
 		Dim strMicrosec As String = microsec.ToString()
 	
@@ -593,7 +593,7 @@ Public Class COMApplication
 			' wrappers.
 			ObjectCollection.CopyTo(array, index)
 			Dim nCtr As Integer
-			For nCtr = 0 To array.Length - 1
+			For nCtr = index To index + ObjectCollection.Count - 1
 				array.SetValue(New COMApplication(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
 			Next nCtr
 		End Sub
