@@ -51,9 +51,9 @@ Public Class COMApplicationClasses
 
     '''Constructor taking key properties.
     Public Sub New(ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath)
-        ' ConstructPath appends both keys as their ToString text. Given references A and B,
-        ' the path is
-        ' "root\CimV2:Win32_COMApplicationClasses.GroupComponent=A,PartComponent=B".
+        ' ConstructPath appends both keys as their ToString text, quoted, with backslashes and
+        ' quotes escaped. Given references A and B, the path is
+        ' "root\CimV2:Win32_COMApplicationClasses.GroupComponent="A",PartComponent="B"".
         Me.New(CType(Nothing, ManagementScope), New ManagementPath(ConstructPath(keyGroupComponent, keyPartComponent)), CType(Nothing, ObjectGetOptions))
     End Sub
 
@@ -147,7 +147,7 @@ Public Class COMApplicationClasses
                         AndAlso (Not (curObj.ClassPath) Is Nothing)) Then
                 strRet = CType(curObj("__CLASS"),String)
                 If ((strRet Is Nothing)  _
-                            OrElse (strRet Is String.Empty)) Then
+                            OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -343,8 +343,8 @@ Public Class COMApplicationClasses
         ' The namespace and class are fixed here and do not follow StaticScope or the
         ' mgmtScope argument. The mgmtScope argument in the caller still decides the server.
         Dim strPath As String = "root\CimV2:Win32_COMApplicationClasses"
-        strPath = (strPath + (".GroupComponent=" + keyGroupComponent.ToString))
-        strPath = (strPath + (",PartComponent=" + keyPartComponent.ToString))
+        strPath = (strPath + (".GroupComponent=""" + keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = (strPath + (",PartComponent=""" + keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
 
@@ -490,7 +490,7 @@ Public Class COMApplicationClasses
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To (array.Length - 1)
+            For i = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New COMApplicationClasses(CType(array.GetValue(i),ManagementObject)), i)
             Next i
         End Sub
