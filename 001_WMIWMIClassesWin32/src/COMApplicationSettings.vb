@@ -120,7 +120,7 @@ Public Class COMApplicationSettings
 			If Not (curObj Is Nothing) Then
 				If Not (curObj.ClassPath Is Nothing) Then
 					strRet = CType(curObj("__CLASS"), String)
-					If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+					If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -285,10 +285,11 @@ Public Class COMApplicationSettings
 	Private Shared Function ConstructPath(ByVal keyElement As ManagementPath, ByVal keySetting As ManagementPath) As String
 		Dim strPath As String
 		' Both keys must be non-Nothing. An Element path A and a Setting path B give
-		' root\CimV2:Win32_COMApplicationSettings.Element=A,Setting=B.
+		' root\CimV2:Win32_COMApplicationSettings.Element="A",Setting="B", with backslashes
+		' and double quotes inside A and B escaped by a backslash.
 		strPath = "root\CimV2" + ":" + "Win32_COMApplicationSettings"
-		strPath = strPath + ".Element=" + keyElement.ToString()
-		strPath = strPath + ",Setting=" + keySetting.ToString()
+		strPath = strPath + ".Element=""" + keyElement.ToString().Replace("\", "\\").Replace("""", "\""") + """"
+		strPath = strPath + ",Setting=""" + keySetting.ToString().Replace("\", "\\").Replace("""", "\""") + """"
 		Return strPath
 	End Function
 
@@ -423,7 +424,7 @@ Public Class COMApplicationSettings
 			' The raw ManagementObjects are copied first and then replaced one by one with
 			' wrappers. The array's element type must therefore accept both, as Object does.
 			ObjectCollection.CopyTo(array, index)
-			For i As Integer = 0 To array.Length - 1
+			For i As Integer = index To index + ObjectCollection.Count - 1
 				array.SetValue(New COMApplicationSettings(CType(array.GetValue(i), ManagementObject)), i)
 			Next
 		End Sub
