@@ -183,7 +183,7 @@ Public Class ClassicCOMClass
                 If (curObj.ClassPath Is Nothing) = False Then
                     Dim strRet As String = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing) OrElse _
-                    (strRet Is String.Empty)) Then
+                    (strRet = String.Empty)) Then
                         Return ClassicCOMClass.CreatedClassName
                     Else
                         Return strRet
@@ -597,9 +597,9 @@ Public Class ClassicCOMClass
         ' the sub-second part.
         Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks * 1000 / TicksPerMillisecond is ticks / 10, which is microseconds. For
-        ' example, 5000000 ticks gives 500000, written as ".500000". The result is rounded to
-        ' the nearest integer when converted.
-        Dim microsec As Int64 = CType((([date].Ticks - initializer.Ticks) * 1000 / TimeSpan.TicksPerMillisecond), Int64)
+        ' example, 5000000 ticks gives 500000, written as ".500000". The integer division drops
+        ' any remainder below a microsecond.
+        Dim microsec As Int64 = CType((([date].Ticks - initializer.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond), Int64)
         tempString = microsec.ToString
         ' At most six digits are kept so that the string stays at 25 characters and can be
         ' read back by ToDateTime.
@@ -635,10 +635,9 @@ Public Class ClassicCOMClass
     '''<summary>Constructs a ManagementPath path given the key value</summary>
     Private Overloads Shared Function ConstructPath(ByVal keyComponentId As String) As String
         Dim strPath As String = "root\CimV2:Win32_ClassicCOMClass"
-        ' The key is placed between double quotes as given, for example
-        ' root\CimV2:Win32_ClassicCOMClass.ComponentId="{...}". The value must not contain a
-        ' double quote itself.
-        strPath = String.Concat(strPath, ".ComponentId=", """", keyComponentId, """")
+        ' The key is placed between double quotes, with backslashes and quotes escaped, for
+        ' example root\CimV2:Win32_ClassicCOMClass.ComponentId="{...}".
+        strPath = String.Concat(strPath, ".ComponentId=", """", keyComponentId.Replace("\", "\\").Replace("""", "\"""), """")
         Return strPath
     End Function
 
@@ -781,7 +780,7 @@ Public Class ClassicCOMClass
             ' with a ClassicCOMClass wrapper.
             ObjectCollection.CopyTo(array, index)
             Dim i As Int32
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 ' Each element goes through the ManagementObject constructor, so an element of
                 ' another class throws ArgumentException.
                 array.SetValue(New ClassicCOMClass(CType(array.GetValue(i), ManagementObject)), i)
