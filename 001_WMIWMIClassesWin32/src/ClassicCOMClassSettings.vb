@@ -293,12 +293,16 @@ Public Class ClassicCOMClassSettings
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyElement As ManagementPath, ByVal keySetting As ManagementPath) As String
         ' Example: keys whose text is A and B give
-        ' root\CimV2:Win32_ClassicCOMClassSettings.Element=A,Setting=B. ToString is called on
-        ' both keys, so neither may be Nothing.
+        ' root\CimV2:Win32_ClassicCOMClassSettings.Element="A",Setting="B", with backslashes and
+        ' quotes in the key text escaped. ToString is called on both keys, so neither may be Nothing.
         Dim strPath As System.String = "root\CimV2:Win32_ClassicCOMClassSettings"
-        strPath = String.Concat(strPath, String.Concat(".Element=", keyElement.ToString))
-        strPath = String.Concat(strPath, String.Concat(",Setting=", keySetting.ToString))
+        strPath = String.Concat(strPath, String.Concat(".Element=", QuoteKey(keyElement.ToString)))
+        strPath = String.Concat(strPath, String.Concat(",Setting=", QuoteKey(keySetting.ToString)))
         Return strPath
+    End Function
+    
+    Private Shared Function QuoteKey(ByVal keyValue As String) As String
+        Return String.Concat("""", keyValue.Replace("\", "\\").Replace("""", "\"""), """")
     End Function
     
     Public Shared Function GetInstances() As ClassicCOMClassSettingsCollection
@@ -432,8 +436,9 @@ Public Class ClassicCOMClassSettings
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Dim last As Integer = (index + Me.ObjectCollection.Count)
+            Do While (i < last)
                 ' Each raw ManagementObject already copied into the array is replaced by a
                 ' wrapper. The array must therefore accept both types, such as an Object
                 ' array.
