@@ -121,7 +121,7 @@ Public Class ClientApplicationSetting
 				If Not (curObj.ClassPath Is Nothing) Then
 					strRet = CStr(curObj("__CLASS"))
 					' This falls back to the constant name when the object reports no __CLASS.
-					If (((strRet Is Nothing) OrElse (strRet Is String.Empty))) Then
+					If (((strRet Is Nothing) OrElse (strRet = String.Empty))) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -290,12 +290,12 @@ Public Class ClientApplicationSetting
 	'--------------------------------------------------------------
 	Private shared Function ConstructPath(ByVal keyApplication As ManagementPath,ByVal keyClient As ManagementPath) As String
 		Dim strPath As String = "root\CimV2:Win32_ClientApplicationSetting"
-		' Keys are inserted as their ToString text, with nothing added. For example,
-		' Application "A" and Client "B" give
-		' "root\CimV2:Win32_ClientApplicationSetting.Application=A,Client=B". Both keys must
+		' Keys are inserted as their ToString text, with backslashes and double quotes escaped,
+		' enclosed in double quotes. For example, Application A and Client B give
+		' root\CimV2:Win32_ClientApplicationSetting.Application="A",Client="B". Both keys must
 		' be non-Nothing, or ToString throws.
-		strPath = String.Concat(strPath, String.Concat(".Application=",  keyApplication.ToString()))
-		strPath = String.Concat(strPath, String.Concat(",Client=",  keyClient.ToString()))
+		strPath = String.Concat(strPath, String.Concat(".Application=", String.Concat("""", keyApplication.ToString().Replace("\", "\\").Replace("""", "\"""), """")))
+		strPath = String.Concat(strPath, String.Concat(",Client=", String.Concat("""", keyClient.ToString().Replace("\", "\\").Replace("""", "\"""), """")))
 		Return strPath
 	End Function
 
@@ -340,7 +340,7 @@ Public Class ClientApplicationSetting
 			' The raw ManagementObjects that were just copied in are replaced with wrappers.
 			' Each element must be an instance of this class, or the wrapper constructor
 			' throws ArgumentException.
-			For I = 0 To array.Length - 1
+			For I = index To index + ObjectCollection.Count - 1
 				array.SetValue(New ClientApplicationSetting(CType(array.GetValue(I), ManagementObject)), I)
 			Next I
 		End Sub 
