@@ -67,7 +67,7 @@ Public Class ComClassAutoEmulator
             ' with a wrapper, so callers see ComClassAutoEmulator values.
             ObjectCollection.CopyTo([array], index)
             Dim i As Integer
-            For i = 0 To [array].Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 [array].SetValue(New ComClassAutoEmulator(CType([array].GetValue(i), ManagementObject)), i)
             Next i
         End Sub
@@ -203,7 +203,7 @@ Public Class ComClassAutoEmulator
             If Not curObj Is Nothing Then
                 If Not curObj.ClassPath Is Nothing Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -380,10 +380,11 @@ Public Class ComClassAutoEmulator
 
     Private Shared Function ConstructPath(ByVal keyNewVersion As System.Management.ManagementPath, ByVal keyOldVersion As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_ComClassAutoEmulator"
-        ' Both keys must be non-Nothing because ToString is called on each. For keys A and B the
-        ' result is "root\CimV2:Win32_ComClassAutoEmulator.NewVersion=A,OldVersion=B".
-        strPath = (strPath + ".NewVersion=" + keyNewVersion.ToString())
-        strPath = (strPath + ",OldVersion=" + keyOldVersion.ToString())
+        ' Both keys must be non-Nothing because ToString is called on each. Each is quoted, with
+        ' backslashes and quotes escaped. For keys A and B the result is
+        ' "root\CimV2:Win32_ComClassAutoEmulator.NewVersion="A",OldVersion="B"".
+        strPath = (strPath + ".NewVersion=""" + keyNewVersion.ToString().Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = (strPath + ",OldVersion=""" + keyOldVersion.ToString().Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
 
