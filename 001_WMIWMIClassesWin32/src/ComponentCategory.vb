@@ -166,7 +166,7 @@ Public Class ComponentCategory
                         AndAlso (Not (curObj.ClassPath) Is Nothing)) Then
                 strRet = CType(curObj("__CLASS"),String)
                 If ((strRet Is Nothing) _
-                            OrElse (strRet Is String.Empty)) Then
+                            OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -557,7 +557,7 @@ Public Class ComponentCategory
         tempTimeStamp = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' This takes the sub-second remainder in ticks and divides by 10 to get microseconds.
         ' For example, 5,000,000 ticks becomes 500000.
-        microsec = CLng((([date].Ticks - tempTimeStamp.Ticks) * 1000) / 10000)
+        microsec = CLng((([date].Ticks - tempTimeStamp.Ticks) * 1000) \ 10000)
         tempString = microsec.ToString()
         If tempString.Length > 6 Then
             tempString = tempString.Substring(0, 6)
@@ -592,7 +592,7 @@ Public Class ComponentCategory
         Dim strPath As String = "root\CimV2:Win32_ComponentCategory"
         ' The key is wrapped in double quotes as a string key. For example, "abc" gives
         ' root\CimV2:Win32_ComponentCategory.CategoryId="abc".
-        strPath = strPath & ".CategoryId=" & """" & keyCategoryId & """"
+        strPath = strPath & ".CategoryId=" & """" & keyCategoryId.Replace("\", "\\").Replace("""", "\""") & """"
         Return strPath
     End Function
 
@@ -759,8 +759,9 @@ Public Class ComponentCategory
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ' The raw objects are copied first and then replaced in the array with wrappers.
             ObjectCollection.CopyTo(array, index)
-            Dim i As integer = 0
-            Do While (i < array.Length)
+            Dim i As integer = index
+            Dim last As Integer = index + ObjectCollection.Count
+            Do While (i < last)
                 array.SetValue(New ComponentCategory(CType(array.GetValue(i), System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
