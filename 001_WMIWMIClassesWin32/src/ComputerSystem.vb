@@ -139,7 +139,7 @@ Public Class ComputerSystem
                     strRet = CStr(curObj("__CLASS"))
                     If ( _
                                                     (strRet Is Nothing) _
-                                                    OrElse (strRet Is String.Empty)) Then
+                                                    OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -835,7 +835,7 @@ Public Class ComputerSystem
         Dim dtTemp As DateTime = initializer
         ' Multiplying by 1000 and dividing by TicksPerMillisecond (10000) divides the ticks by
         ' 10, which gives microseconds. For example, 5,000,000 leftover ticks give 500000.
-        Dim microsec As Long = CType(((([date].Ticks - dtTemp.Ticks) * 1000) / System.TimeSpan.TicksPerMillisecond), Long)
+        Dim microsec As Long = CType(((([date].Ticks - dtTemp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond), Long)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the microsecond field to at most six characters so the result stays 25 long.
         If (strMicrosec.Length > 6) Then
@@ -1751,12 +1751,12 @@ Public Class ComputerSystem
     End Sub
 
     Private Shared Function ConstructPath(ByVal keyName As String) As String
-        ' keyName is placed between double quotes as is, so it must not itself contain a
-        ' double quote. For example, "PC01" gives root\CimV2:Win32_ComputerSystem.Name="PC01".
+        ' keyName is placed between double quotes, with backslashes and quotes escaped. For
+        ' example, "PC01" gives root\CimV2:Win32_ComputerSystem.Name="PC01".
         Dim strPath As String = "root\CimV2:Win32_ComputerSystem"
         strPath = (strPath + (".Name=" _
                     + ("""" _
-                    + (keyName + """"))))
+                    + (keyName.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
 
@@ -1958,10 +1958,10 @@ Public Class ComputerSystem
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             Dim j As Integer = 0
             ' array must accept both ManagementObject and ComputerSystem values, as an Object
-            ' array does. After the copy, every element of array from position 0 upward is
+            ' array does. After the copy, each copied element, from position index onward, is
             ' replaced by a wrapper.
             ObjectCollection.CopyTo(array, index)
-            For j = 0 To (array.Length) - 1
+            For j = index To (index + ObjectCollection.Count) - 1
                 array.SetValue(New ComputerSystem(CType(array.GetValue(j), System.Management.ManagementObject)), j)
             Next j
         End Sub
