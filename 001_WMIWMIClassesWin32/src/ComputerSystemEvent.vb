@@ -497,7 +497,7 @@ Public Class ComputerSystemEvent
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New ComputerSystemEvent(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next
         End Sub
