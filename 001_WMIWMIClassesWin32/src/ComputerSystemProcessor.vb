@@ -123,7 +123,7 @@ Public Class ComputerSystemProcessor
             If (Not (curObj) Is Nothing) Then
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CStr(curObj("__CLASS"))
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -284,12 +284,12 @@ Public Class ComputerSystemProcessor
     ''' <summary>
     ''' Both keys must be non-Nothing because ToString is called on each. The result has the
     ''' form "root\CimV2:Win32_ComputerSystemProcessor.GroupComponent=&lt;group
-    ''' path&gt;,PartComponent=&lt;part path&gt;", with each key's text inserted as it stands.
+    ''' path&gt;,PartComponent=&lt;part path&gt;", with each key's text escaped and quoted.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyGroupComponent As System.Management.ManagementPath, ByVal keyPartComponent As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_ComputerSystemProcessor"
-        strPath = String.Concat(strPath, String.Concat(".GroupComponent=", keyGroupComponent.ToString))
-        strPath = String.Concat(strPath, String.Concat(",PartComponent=", keyPartComponent.ToString))
+        strPath = String.Concat(strPath, String.Concat(".GroupComponent=", String.Concat("""", keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
+        strPath = String.Concat(strPath, String.Concat(",PartComponent=", String.Concat("""", keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
         Return strPath
     End Function
     
@@ -424,7 +424,7 @@ Public Class ComputerSystemProcessor
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To (array.Length - 1)
+            For i = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New ComputerSystemProcessor(CType(array.GetValue(i),System.Management.ManagementObject)), i)
             Next i
         End Sub
