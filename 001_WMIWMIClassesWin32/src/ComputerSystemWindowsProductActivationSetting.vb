@@ -128,7 +128,7 @@ Public Class ComputerSystemWindowsProductActivationSetting
 				' missing value falls back to `CreatedClassName`.
 				strRet = CStr(curObj("__CLASS"))
 				If ((strRet Is Nothing)  _
-							OrElse (strRet Is String.Empty)) Then
+							OrElse (strRet = String.Empty)) Then
 					strRet = CreatedClassName
 				End If
 			End If
@@ -298,11 +298,11 @@ Public Class ComputerSystemWindowsProductActivationSetting
 	Private Shared Function ConstructPath(ByVal keyElement As System.Management.ManagementPath, ByVal keySetting As System.Management.ManagementPath) As String
 		Dim strPath As String
 		strPath = "root\CimV2:Win32_ComputerSystemWindowsProductActivationSetting"
-		' The key values are appended as given, with no quoting. For example, keys "A" and "B"
-		' give
-		' `root\CimV2:Win32_ComputerSystemWindowsProductActivationSetting.Element=A,Setting=B`.
-		strPath = (strPath + (".Element=" + keyElement.ToString))
-		strPath = (strPath + (",Setting=" + keySetting.ToString))
+		' Each key value is quoted, with backslashes and quotes escaped. For example, keys "A"
+		' and "B" give
+		' `root\CimV2:Win32_ComputerSystemWindowsProductActivationSetting.Element="A",Setting="B"`.
+		strPath = (strPath + (".Element=""" + keyElement.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+		strPath = (strPath + (",Setting=""" + keySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
 		Return strPath
 	End Function
 	
@@ -430,8 +430,8 @@ Public Class ComputerSystemWindowsProductActivationSetting
 		
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
 			Me.ObjectCollection.CopyTo(array, index)
-			Dim i As Integer = 0
-			Do While (i < array.Length)
+			Dim i As Integer = index
+			Do While (i < (index + Me.ObjectCollection.Count))
 				' The raw `ManagementObject` entries copied in above are replaced in place by
 				' wrappers, so the array ends up holding
 				' `ComputerSystemWindowsProductActivationSetting` items.
