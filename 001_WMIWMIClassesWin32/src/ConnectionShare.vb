@@ -190,7 +190,7 @@ Public Class ConnectionShare
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -404,12 +404,12 @@ Public Class ConnectionShare
         ' Both keys are references to other WMI objects and must not be Nothing, since
         ' ToString is called on each. The result has the form
         ' "root\CimV2:Win32_ConnectionShare.Antecedent=<antecedent path>,Dependent=<dependent
-        ' path>", with the key values inserted exactly as each path prints.
+        ' path>", with each key value quoted and its backslashes and quotes escaped.
         strPath = "root\CimV2:Win32_ConnectionShare"
         strPath = (strPath + ".Antecedent="  _
-                    + keyAntecedent.ToString)
+                    + Chr(34) + keyAntecedent.ToString.Replace("\", "\\").Replace(Chr(34), "\" + Chr(34)) + Chr(34))
         strPath = (strPath + ",Dependent="  _
-                    + keyDependent.ToString)
+                    + Chr(34) + keyDependent.ToString.Replace("\", "\\").Replace(Chr(34), "\" + Chr(34)) + Chr(34))
         Return strPath
     End Function
     
@@ -572,7 +572,7 @@ Public Class ConnectionShare
         Public Sub CopyTo(array As Array, index As Integer) Implements ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To (index + Me.ObjectCollection.Count) - 1
                 array.SetValue(New ConnectionShare(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
