@@ -128,7 +128,7 @@ Public Class ControllerHasHub
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -491,13 +491,13 @@ Public Class ControllerHasHub
     End Sub
     
     ''' <summary>
-    ''' The keys are inserted as their ToString text, with nothing quoted or escaped. Keys "A" and
-    ''' "B" give "root\CimV2:Win32_ControllerHasHub.Antecedent=A,Dependent=B".
+    ''' The keys are inserted as their ToString text, quoted, with backslashes and quotes escaped.
+    ''' Keys "A" and "B" give "root\CimV2:Win32_ControllerHasHub.Antecedent="A",Dependent="B"".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_ControllerHasHub"
-        strPath = String.Concat(strPath, String.Concat(".Antecedent=", keyAntecedent.ToString))
-        strPath = String.Concat(strPath, String.Concat(",Dependent=", keyDependent.ToString))
+        strPath = String.Concat(strPath, String.Concat(".Antecedent=""", keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
+        strPath = String.Concat(strPath, String.Concat(",Dependent=""", keyDependent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
         Return strPath
     End Function
     
@@ -642,7 +642,7 @@ Public Class ControllerHasHub
             ' so the array's element type must accept both, for example Object().
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New ControllerHasHub(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
