@@ -42,7 +42,7 @@ Public Class CurrentProbe
 	
 	''' <summary>
 	''' The path is built from the key by ConstructPath, which places the key between double
-	''' quotes exactly as given.
+	''' quotes, with backslashes and quotes escaped.
 	''' </summary>
 	Public Sub New(ByVal keyDeviceID As String)
 		Me.New(CType(Nothing, System.Management.ManagementScope), New System.Management.ManagementPath(CurrentProbe.ConstructPath(keyDeviceID)), CType(Nothing, System.Management.ObjectGetOptions))
@@ -829,6 +829,9 @@ Public Class CurrentProbe
 	Public ReadOnly Property PowerManagementCapabilities() As PowerManagementCapabilitiesValues()
 		Get
 			Dim arrEnumVals As System.Array = CType(curObj("PowerManagementCapabilities"),System.Array)
+			If (arrEnumVals Is Nothing) Then
+				Return Nothing
+			End If
 			Dim arrRetEnumVals(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
 			Dim i As Integer = 0
 			i = 0
@@ -1329,12 +1332,11 @@ Public Class CurrentProbe
 		' between the two is the sub-second part.
 		Dim initialValue As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' Sub-second ticks times 1000, divided by 10,000 ticks per millisecond, equals ticks
-		' divided by ten, which is microseconds. The division yields a Double, and the
-		' conversion to Long rounds to nearest. A remainder of 1,234,567 ticks gives 123456.7,
-		' written as 123457.
+		' divided by ten, which is microseconds. The integer division drops the remainder, so
+		' a remainder of 1,234,567 ticks is written as 123456.
 		Dim microsec As Long = CType(((([date].Ticks - initialValue.Ticks) _
 						* 1000)  _
-						/ TimeSpan.TicksPerMillisecond),Long)
+						\ TimeSpan.TicksPerMillisecond),Long)
 		Dim strMicrosec As String = microsec.ToString
 		' The microsecond field must be six characters for the result to stay at 25. A longer
 		' value is cut to its first six digits, and a shorter one is left-padded with zeros,
@@ -1376,7 +1378,7 @@ Public Class CurrentProbe
 			initialValue = New DateTime(DateTmp.Year, DateTmp.Month, DateTmp.Day, DateTmp.Hour, DateTmp.Minute, DateTmp.Second, 0)
 			microsec = CType((((DateTmp.Ticks - initialValue.Ticks) _
 							* 1000)  _
-							/ TimeSpan.TicksPerMillisecond),Long)
+							\ TimeSpan.TicksPerMillisecond),Long)
 			strMicrosec = microsec.ToString
 			If (strMicrosec.Length > 6) Then
 				strMicrosec = strMicrosec.Substring(0, 6)
@@ -1539,13 +1541,13 @@ Public Class CurrentProbe
 	
 	''' <summary>
 	''' Builds an object path keyed on DeviceID: a key of ABC gives
-	''' root\CimV2:Win32_CurrentProbe.DeviceID="ABC". The key is inserted as given between the
-	''' quotes.
+	''' root\CimV2:Win32_CurrentProbe.DeviceID="ABC". The key is inserted between the quotes,
+	''' with backslashes and quotes escaped.
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
 		Dim strPath As String = "root\CimV2:Win32_CurrentProbe"
 		strPath = (strPath + ".DeviceID=""" _
-					 + (keyDeviceID + """"))
+					 + (keyDeviceID.Replace("\", "\\").Replace("""", "\""") + """"))
 		Return strPath
 	End Function
 	
@@ -1798,10 +1800,10 @@ Public Class CurrentProbe
 		Reinstall_the_drivers_for_this_device_ = 18
 		
 		'Enumeration value
-		Failure_using_the_VxD_loader_ = 19
+		Failure_using_the_VxD_loader_ = 20
 		
 		'Enumeration value
-		Your_registry_might_be_corrupted_ = 20
+		Your_registry_might_be_corrupted_ = 19
 		
 		'Enumeration value
 		System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
@@ -2114,7 +2116,7 @@ Public Class CurrentProbe
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			For i = 0 To array.Length - 1
+			For i = index To (index + ObjectCollection.Count) - 1
 				array.SetValue(New CurrentProbe(CType(array.GetValue(i), System.Management.ManagementObject)), i)
 			Next i
 		End Sub
