@@ -128,7 +128,7 @@ Public Class DCOMApplication
             Dim strRet As String = CreatedClassName
             If (Not (Me.curObj) Is Nothing)  AndAlso  (Not (Me.curObj.ClassPath) Is Nothing) Then
                 strRet = CType(Me.curObj("__CLASS"),String)
-                If (((strRet) Is Nothing)  OrElse  (strRet Is String.Empty)) Then
+                If (((strRet) Is Nothing)  OrElse  (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -301,12 +301,12 @@ Public Class DCOMApplication
 
     ''' <summary>
     ''' Builds a key path from keyAppID: "abc" gives
-    ''' root\CimV2:Win32_DCOMApplication.AppID="abc". The value is placed between quotes exactly
-    ''' as given.
+    ''' root\CimV2:Win32_DCOMApplication.AppID="abc". The value is placed between quotes, with
+    ''' backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAppID As String) As String
         Dim strPath As String = "root\CimV2:Win32_DCOMApplication"
-        strPath = String.Concat(strPath, String.Concat(".AppID=", String.Concat("""", String.Concat(keyAppID, """"))))
+        strPath = String.Concat(strPath, String.Concat(".AppID=", String.Concat("""", String.Concat(keyAppID.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
 
@@ -513,8 +513,8 @@ Public Class DCOMApplication
         tempString = String.Concat(tempString, ".")
         Dim dtTemp As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks beyond the whole second, times 1000 / 10000, are microseconds (ticks / 10).
-        ' 1,234,567 ticks gives 123456.7, which rounds to 123457 on assignment to Long.
-        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) / 10000)
+        ' 1,234,567 ticks gives 123456: the integer division drops the remainder.
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) \ 10000)
         Dim strMicrosec As String = microsec.ToString
         ' Caps the field at six characters so the result keeps the 25-character length
         ' ToDateTime requires.
@@ -775,14 +775,14 @@ Public Class DCOMApplication
         End Sub
 
         ''' <summary>
-        ''' After the raw copy, each slot is replaced in place by a DCOMApplication wrapping the
+        ''' After the raw copy, each copied slot is replaced in place by a DCOMApplication wrapping the
         ''' object it held.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim cnt As Integer = 0
-            cnt = 0
-            Do While (cnt < array.Length)
+            cnt = index
+            Do While (cnt < (index + Me.ObjectCollection.Count))
                 array.SetValue(New DCOMApplication(CType(array.GetValue(cnt),System.Management.ManagementObject)), cnt)
                 cnt = (cnt + 1)
             Loop
