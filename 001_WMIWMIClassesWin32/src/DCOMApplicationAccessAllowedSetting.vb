@@ -135,7 +135,7 @@ Public Class DCOMApplicationAccessAllowedSetting
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -299,16 +299,16 @@ Public Class DCOMApplicationAccessAllowedSetting
 
     ''' <summary>
     ''' Both keys are required because ToString is called on each. For key paths whose text is E
-    ''' and S, this returns
-    ''' "root\CimV2:Win32_DCOMApplicationAccessAllowedSetting.Element=E,Setting=S".
+    ''' and S, this returns the class path with Element and Setting set to E and S, each in
+    ''' double quotes with any backslashes and double quotes inside escaped by a backslash.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyElement As ManagementPath, ByVal keySetting As ManagementPath) As String
         Dim strPath As String
         strPath = "root\CimV2:Win32_DCOMApplicationAccessAllowedSetting"
         strPath = (strPath & (".Element=" & _
-                    keyElement.ToString))
+                    """" & keyElement.ToString.Replace("\", "\\").Replace("""", "\""") & """"))
         strPath = (strPath & (",Setting=" & _
-                    keySetting.ToString))
+                    """" & keySetting.ToString.Replace("\", "\\").Replace("""", "\""") & """"))
         Return strPath
     End Function
 
@@ -439,14 +439,14 @@ Public Class DCOMApplicationAccessAllowedSetting
         End Property
 
         ''' <summary>
-        ''' After the library copies the raw objects, each array slot is replaced with a wrapper
+        ''' After the library copies the raw objects, each copied slot is replaced with a wrapper
         ''' of this class.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             Dim nCtr As Integer
             Me.ObjectCollection.CopyTo(array, index)
-            nCtr = 0
-            Do While (nCtr < array.Length)
+            nCtr = index
+            Do While (nCtr < (index + Me.ObjectCollection.Count))
                 array.SetValue(New DCOMApplicationAccessAllowedSetting(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
                 nCtr = (nCtr + 1)
             Loop
