@@ -476,11 +476,11 @@ Public Class DCOMApplicationSetting
     
     ''' <summary>
     ''' With keyAppID x the result is root\CimV2:Win32_DCOMApplicationSetting.AppID="x".
-    ''' keyAppID is placed between the quotes as given.
+    ''' keyAppID is placed between the quotes, with backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAppID As String) As String
         Dim strPath As String = "root\CimV2:Win32_DCOMApplicationSetting"
-        strPath = String.Concat(strPath, String.Concat(".AppID=", String.Concat("""", String.Concat(keyAppID, """"))))
+        strPath = String.Concat(strPath, String.Concat(".AppID=", String.Concat("""", String.Concat(keyAppID.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
     
@@ -621,7 +621,7 @@ Public Class DCOMApplicationSetting
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New DCOMApplicationSetting(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next
         End Sub
