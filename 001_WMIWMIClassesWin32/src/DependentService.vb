@@ -98,7 +98,7 @@ Public Class DependentService
             Dim arrIndex As Integer
             objCol.CopyTo(array, index)
 
-            For arrIndex = 0 To array.Length - 1
+            For arrIndex = index To index + objCol.Count - 1
                 array.SetValue(New DependentService(CType(array.GetValue(arrIndex), ManagementObject)), arrIndex)
             Next arrIndex
         End Sub
@@ -351,7 +351,7 @@ Public Class DependentService
                 If Not (curObj.ClassPath Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
 
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -590,12 +590,12 @@ Public Class DependentService
     Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
 
         ' Example: key paths A and B produce
-        ' "root\CimV2:Win32_DependentService.Antecedent=A,Dependent=B". Each reference is
-        ' appended as its ToString text, with no quoting added, and both references must be
-        ' non-null.
+        ' "root\CimV2:Win32_DependentService.Antecedent="A",Dependent="B"". Each reference is
+        ' appended as its ToString text in double quotes, with backslashes and quotes escaped,
+        ' and both references must be non-null.
         Dim strPath As String = "root\CimV2:Win32_DependentService"
-        strPath = (strPath + (".Antecedent=" + keyAntecedent.ToString()))
-        strPath = (strPath + (",Dependent=" + keyDependent.ToString()))
+        strPath = (strPath + (".Antecedent=""" + keyAntecedent.ToString().Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = (strPath + (",Dependent=""" + keyDependent.ToString().Replace("\", "\\").Replace("""", "\""") + """"))
 
         Return strPath
     End Function
