@@ -52,10 +52,10 @@ Public Class Desktop
     ' Shared helper method Path
     Private Shared Function ConstructPath(ByVal keyName As String) As String
         ' Builds a full object path keyed on Name. For keyName MainProf the result is
-        ' root\CimV2:Win32_Desktop.Name="MainProf". keyName is placed between the quotes
-        ' exactly as given.
+        ' root\CimV2:Win32_Desktop.Name="MainProf". keyName is placed between the quotes, with
+        ' backslashes and quotes escaped.
         Dim strPath As String = "root\CimV2:Win32_Desktop"
-        strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName, """"))))
+        strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
     
@@ -162,7 +162,7 @@ Public Class Desktop
                 If Not (curObj.ClassPath Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -992,7 +992,7 @@ Public Class Desktop
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + Me.ObjectCollection.Count - 1
                 array.SetValue(New Desktop(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next nCtr
         End Sub
