@@ -126,7 +126,7 @@ Public Class DeviceBus
                     ' property never returns Nothing.
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -292,12 +292,13 @@ Public Class DeviceBus
     End Sub
     
     Private Shared Function ConstructPath(keyAntecedent As ManagementPath, keyDependent As ManagementPath) As String
-        ' The key paths are appended as their ToString text, unchanged. For Antecedent A and
-        ' Dependent D the result is root\CimV2:Win32_DeviceBus.Antecedent=A,Dependent=D. Both
+        ' The key paths are appended as their ToString text, quoted, with backslashes and quotes
+        ' escaped. For Antecedent A and Dependent D the result is
+        ' root\CimV2:Win32_DeviceBus.Antecedent="A",Dependent="D". Both
         ' keys must be non-null because ToString is called on each.
         Dim strPath As String = "root\CimV2:Win32_DeviceBus"
-        strPath = (strPath + (".Antecedent=" + keyAntecedent.ToString))
-        strPath = (strPath + (",Dependent=" + keyDependent.ToString))
+        strPath = (strPath + (".Antecedent=""" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = (strPath + (",Dependent=""" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -434,7 +435,7 @@ Public Class DeviceBus
             ' therefore accept both types, for example Object().
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New DeviceBus(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
