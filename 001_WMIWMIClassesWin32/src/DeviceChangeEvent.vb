@@ -185,7 +185,7 @@ Public Class DeviceChangeEvent
                         AndAlso (Not (curObj.ClassPath) Is Nothing) Then
                 strRet = CType(curObj("__CLASS"),String)
                 If ((strRet Is Nothing)  _
-                            OrElse (strRet Is String.Empty)) Then
+                            OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -705,8 +705,8 @@ Public Class DeviceChangeEvent
             ' wrappers. The array's element type must therefore accept both ManagementObject
             ' and DeviceChangeEvent, for example Object().
             ObjectCollection.CopyTo(array, index)
-            nCtr = 0
-            Do While (nCtr < array.Length)
+            nCtr = index
+            Do While (nCtr < (index + ObjectCollection.Count))
                 array.SetValue(New DeviceChangeEvent(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
                 nCtr = (nCtr + 1)
             Loop
