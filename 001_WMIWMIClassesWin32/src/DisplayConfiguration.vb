@@ -115,7 +115,7 @@ Public Class DisplayConfiguration
             If (Not (curObj) Is Nothing) Then
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If ((strRet Is Nothing) Or (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) Or (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -637,11 +637,11 @@ Public Class DisplayConfiguration
     ''' <summary>
     ''' Builds a keyed object path. For example, keyDeviceName "ABC" gives
     ''' root\CimV2:Win32_DisplayConfiguration.DeviceName="ABC". The key is inserted between the
-    ''' quotes exactly as given.
+    ''' quotes, with backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyDeviceName As String) As String
         Dim strPath As String = "root\CimV2:Win32_DisplayConfiguration"
-        strPath = strPath & ".DeviceName=" & """" & keyDeviceName & """"
+        strPath = strPath & ".DeviceName=" & """" & keyDeviceName.Replace("\", "\\").Replace("""", "\""") & """"
         Return strPath
     End Function
 
@@ -786,7 +786,7 @@ Public Class DisplayConfiguration
             ' array typed DisplayConfiguration() cannot receive the raw objects.
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New DisplayConfiguration(CType(array.GetValue(nCtr), System.Management.ManagementObject)), nCtr)
             Next
         End Sub
