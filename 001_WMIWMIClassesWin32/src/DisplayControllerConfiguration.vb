@@ -443,7 +443,7 @@ Public Class DisplayControllerConfiguration
             ObjectCollection.CopyTo(array, index)
             
             Dim nCtr As Integer
-            For nCtr = 0 To  array.Length - 1
+            For nCtr = index To  index + ObjectCollection.Count - 1
                 array.SetValue(New DisplayControllerConfiguration(CType(array.GetValue(nCtr),System.Management.ManagementObject)),nCtr)
             Next nCtr
         End Sub
@@ -654,7 +654,7 @@ Public Class DisplayControllerConfiguration
             ' constructor is running.
             If ((Not (curObj) Is Nothing) AndAlso (Not (curObj.ClassPath) Is Nothing)) Then
                 strRet = CStr(curObj("__CLASS"))
-                If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -1161,7 +1161,7 @@ Public Class DisplayControllerConfiguration
             ' Example: keyName Adapter1 gives
             ' root\CimV2:Win32_DisplayControllerConfiguration.Name="Adapter1". Name is the key
             ' that the instance is looked up by.
-            strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName, String.Concat("""", "")))))
+            strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), String.Concat("""", "")))))
             Return strPath
     End Function
 
