@@ -160,7 +160,7 @@ Public Class DriverForDevice
                 if ((Not (curObj.ClassPath) Is Nothing)) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -345,13 +345,14 @@ Public Class DriverForDevice
 
     #Region "ConstructPath from keys"
     ''' <summary>
-    ''' Both keys are appended as their full ToString text. For example, keys A and B give
-    ''' root\CimV2:Win32_DriverForDevice.Antecedent=A,Dependent=B.
+    ''' Both keys are appended as their full ToString text, quoted, with backslashes and double
+    ''' quotes escaped. For example, keys A and B give
+    ''' root\CimV2:Win32_DriverForDevice.Antecedent="A",Dependent="B".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As Management.ManagementPath, ByVal keyDependent As Management.ManagementPath) As String
         Dim strPath As string = "root\CimV2:Win32_DriverForDevice"
-        strPath = String.Concat(strPath, String.Concat(".Antecedent=", CType(keyAntecedent.ToString,String)))
-        strPath = String.Concat(strPath, String.Concat(",Dependent=", CType(keyDependent.ToString,String)))
+        strPath = String.Concat(strPath, String.Concat(".Antecedent=", String.Concat("""", CType(keyAntecedent.ToString,String).Replace("\", "\\").Replace("""", "\"""), """")))
+        strPath = String.Concat(strPath, String.Concat(",Dependent=", String.Concat("""", CType(keyDependent.ToString,String).Replace("\", "\\").Replace("""", "\"""), """")))
         Return strPath
     End Function
     #End Region
@@ -508,8 +509,8 @@ Public Class DriverForDevice
         Public Sub CopyTo(ByVal [array] As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.objCollection.CopyTo(array, index)
             Dim i As Integer = 0
-            i = 0
-            Do While (i < array.Length)
+            i = index
+            Do While (i < (index + Me.objCollection.Count))
                 array.SetValue(New DriverForDevice(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
