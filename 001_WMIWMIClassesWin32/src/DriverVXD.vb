@@ -52,14 +52,15 @@ Public Class DriverVXD
     Private Shared Function ConstructPath(keyName As String, keySoftwareElementID As String, keySoftwareElementState As UShort, keyTargetOperatingSystem As UShort, keyVersion As String) As String
         Dim strPath As String
         strPath = "root\CimV2:Win32_DriverVXD"
-        ' Builds the key path from all five keys; string keys are quoted and numeric keys are not.
+        ' Builds the key path from all five keys; string keys are quoted, with backslashes and
+        ' quotes escaped, and numeric keys are not.
         ' Example:
         ' root\CimV2:Win32_DriverVXD.Name="a",SoftwareElementID="b",SoftwareElementState=3,TargetOperatingSystem=18,Version="c".
-        strPath = (strPath + (".Name=" + ("""" + (keyName + """"))))
-        strPath = (strPath + (",SoftwareElementID=" + ("""" + (keySoftwareElementID + """"))))
+        strPath = (strPath + (".Name=" + ("""" + (keyName.Replace("\", "\\").Replace("""", "\""") + """"))))
+        strPath = (strPath + (",SoftwareElementID=" + ("""" + (keySoftwareElementID.Replace("\", "\\").Replace("""", "\""") + """"))))
         strPath = (strPath + (",SoftwareElementState=" + keySoftwareElementState.ToString))
         strPath = (strPath + (",TargetOperatingSystem=" + keyTargetOperatingSystem.ToString))
-        strPath = (strPath + (",Version=" + ("""" + (keyVersion + """"))))
+        strPath = (strPath + (",Version=" + ("""" + (keyVersion.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
     
@@ -183,7 +184,7 @@ Public Class DriverVXD
                         AndAlso (Not (Me.curObj.ClassPath) Is Nothing)) Then
                 strRet = CStr(Me.curObj("__CLASS"))
                 If ((strRet Is Nothing)  _
-                            OrElse (strRet Is String.Empty)) Then
+                            OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -836,7 +837,7 @@ Public Class DriverVXD
         ' ticks into microseconds. For example, 5,000,000 ticks (half a second) gives 500000.
         Dim Ticks As Long = CType(((([date].Ticks - dateWithNoTicks.Ticks)  _
                     * 1000)  _
-                    / 10000),Long)
+                    \ 10000),Long)
         Dim strTicks As String = Ticks.ToString
         ' This keeps the microsecond field to six characters so the result stays 25 characters
         ' long.
@@ -1036,10 +1037,10 @@ Public Class DriverVXD
         Public Sub CopyTo(array As Array, index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim element As ManagementObject
-            Dim tmp As Integer = 0
+            Dim tmp As Integer = index
             ' The base copy places raw ManagementObject items in the array. The loop replaces them
             ' in place with typed wrappers.
-            Do While (tmp < array.Length)
+            Do While (tmp < (index + Me.Count))
                 element = CType(array.GetValue(tmp),ManagementObject)
                 array.SetValue(New DriverVXD(element), tmp)
                 tmp = (tmp + 1)
