@@ -67,7 +67,7 @@ Public Class Fan
                     ' An empty or missing __CLASS falls back to the fixed class name, so this
                     ' property never returns Nothing.
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -377,9 +377,9 @@ Public Class Fan
         
         Reinstall_the_drivers_for_this_device_ = 18
         
-        Failure_using_the_VxD_loader_ = 19
+        Failure_using_the_VxD_loader_ = 20
         
-        Your_registry_might_be_corrupted_ = 20
+        Your_registry_might_be_corrupted_ = 19
         
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         
@@ -626,6 +626,9 @@ Public Class Fan
             ' range check. The returned array is a new copy, so changing it does not alter the
             ' WMI object.
             Dim arrEnumVals As System.Array = CType(Me.curObj("PowerManagementCapabilities"),System.Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             Dim i As Integer
             Dim retEnumVals(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
             For i = 0 To (arrEnumVals.Length - 1)
@@ -836,7 +839,7 @@ Public Class Fan
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New Fan(CType(array.GetValue(i),System.Management.ManagementObject)), i)
             Next i
         End Sub
@@ -1364,7 +1367,7 @@ Public Class Fan
         ' For example, 1,234,560 ticks gives 123456.
         microsec = CType((((([date].Ticks - tempDate.Ticks)  _
                     * 1000)  _
-                    / 10000)),Long)
+                    \ 10000)),Long)
         strMicrosec = microsec.ToString
         ' Only the first six characters are kept, so the field never makes the result longer
         ' than 25 characters.
@@ -1426,10 +1429,10 @@ Public Class Fan
         ' The namespace and class here repeat CreatedWmiNamespace and CreatedClassName and
         ' must be kept in step with them.
         Dim strPath As String = "root\CimV2:Win32_Fan"
-        ' The key is wrapped in double quotes as given, with no escaping. For example, ABC
-        ' gives root\CimV2:Win32_Fan.DeviceID="ABC".
+        ' The key is wrapped in double quotes, with backslashes and quotes escaped. For example,
+        ' ABC gives root\CimV2:Win32_Fan.DeviceID="ABC".
         strPath = (strPath + (".DeviceID="  _
-                        + ("""" + (keyDeviceID + """"))))
+                        + ("""" + (keyDeviceID.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
     
