@@ -48,7 +48,7 @@ Public Class FloppyDrive
                     ' back to the static name.
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -206,6 +206,9 @@ Public Class FloppyDrive
             ' Elements are converted one by one because WMI returns a numeric array, not an
             ' array of the enum type.
             Dim arrCapabilities As Array = CType(curObj("Capabilities"),Array)
+            If (arrCapabilities Is Nothing) Then
+                Return Nothing
+            End If
             ' With an empty source the upper bound is -1, which declares a zero-length array.
             ' The loop is then skipped and an empty result returned.
             Dim arrEnumCapabilities(arrCapabilities.Length - 1) As CapabilitiesValues
@@ -722,6 +725,9 @@ Public Class FloppyDrive
     Public ReadOnly Property PowerManagementCapabilities() As PowerManagementCapabilitiesValues()
         Get
             Dim arrPowerManagementCapabilities As Array = CType(curObj("PowerManagementCapabilities"),Array)
+            If (arrPowerManagementCapabilities Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrEnumPowerManagementCapabilities(arrPowerManagementCapabilities.Length - 1) As PowerManagementCapabilitiesValues
             Dim arrCounter As Integer
             For arrCounter = 0 To arrPowerManagementCapabilities.Length - 1
@@ -1164,10 +1170,10 @@ Public Class FloppyDrive
         dmtfDateTime = (dmtfDateTime + ".")
         ' Ticks past the whole second are scaled to microseconds, since ticks * 1000 / 10,000
         ' is ticks / 10. For example, 2,500,000 ticks gives 250000. With hour 10, minute 30
-        ' and second 15 the time part reads "103015.250000". The CType to Long rounds rather
-        ' than truncates.
+        ' and second 15 the time part reads "103015.250000". The integer division truncates
+        ' any remainder below a microsecond.
         Dim microsec As Long = CType((([date].Ticks - New Date([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0).Ticks) _
-                        * 1000 / System.TimeSpan.TicksPerMillisecond),Long)
+                        * 1000 \ System.TimeSpan.TicksPerMillisecond),Long)
         Dim tempString As String = microsec.ToString
         ' Keeps the fraction at most six digits so the whole string stays 25 characters long.
         If (tempString.Length > 6) Then
@@ -1263,9 +1269,9 @@ Public Class FloppyDrive
     ' Private method to perform the object path construction given the supplied key values
     Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
         Dim strPath As String = "root\CimV2:Win32_FloppyDrive"
-        ' The key is placed between double quotes exactly as given. For example, "K1" yields
-        ' root\CimV2:Win32_FloppyDrive.DeviceID="K1".
-        strPath = (strPath + ".DeviceID="+("""" + (keyDeviceID + """")))
+        ' The key is placed between double quotes, with backslashes and quotes escaped. For
+        ' example, "K1" yields root\CimV2:Win32_FloppyDrive.DeviceID="K1".
+        strPath = (strPath + ".DeviceID="+("""" + (keyDeviceID.Replace("\", "\\").Replace("""", "\""") + """")))
         Return strPath
     End Function
     
@@ -1531,9 +1537,9 @@ Public Class FloppyDrive
         
         Reinstall_the_drivers_for_this_device_ = 18
         
-        Failure_using_the_VxD_loader_ = 19
+        Failure_using_the_VxD_loader_ = 20
         
-        Your_registry_might_be_corrupted_ = 20
+        Your_registry_might_be_corrupted_ = 19
         
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         
@@ -1636,7 +1642,7 @@ Public Class FloppyDrive
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + Me.ObjectCollection.Count - 1
                 array.SetValue(New FloppyDrive(CType(array.GetValue(i),System.Management.ManagementObject)), i)
             Next 
         End Sub
