@@ -576,10 +576,10 @@ Public Class Group
         Dim datetimeTicks As DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The part below one second is in ticks. Multiplying by 1000 and dividing by 10000 is
         ' the same as dividing by 10, which gives microseconds: 1,234,560 ticks become 123456.
-        ' The conversion to Long rounds rather than truncates.
+        ' The integer division truncates any remainder below a microsecond.
         Dim microsec As Long = CType((((([date].Ticks - datetimeTicks.Ticks)  _
                     * CType(1000,Long))  _
-                    / 10000)),Long)
+                    \ 10000)),Long)
         Dim strMicrosec As String = microsec.ToString
         ' Caps the microsecond field at six characters so the result keeps its fixed
         ' 25-character layout.
@@ -633,12 +633,12 @@ Public Class Group
     
     ''' <summary>
     ''' Builds a path such as root\CimV2:Win32_Group.Domain="D",Name="N". Both keys are inserted
-    ''' verbatim between double quotes, with no escaping.
+    ''' between double quotes, with backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyDomain As String, ByVal keyName As String) As String
         Dim strPath As String = "root\CimV2:Win32_Group"
-        strPath = System.String.Concat(strPath, (".Domain="""+(keyDomain+"""")))
-        strPath = System.String.Concat(strPath, (",Name="""+(keyName+"""")))
+        strPath = System.String.Concat(strPath, (".Domain="""+(keyDomain.Replace("\", "\\").Replace("""", "\""")+"""")))
+        strPath = System.String.Concat(strPath, (",Name="""+(keyName.Replace("\", "\\").Replace("""", "\""")+"""")))
         Return strPath
     End Function
     
@@ -792,8 +792,8 @@ Public Class Group
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim counter As Integer = 0
-            counter = 0
-            Do While(counter < array.Length)
+            counter = index
+            Do While(counter < (index + ObjectCollection.Count))
                 array.SetValue(New Group(CType(array.GetValue(counter),ManagementObject)), counter)
                 counter = (counter + 1)
             Loop
