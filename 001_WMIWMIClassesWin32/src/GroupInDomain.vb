@@ -291,11 +291,12 @@ Public Class GroupInDomain
 	
 	Private Shared Function ConstructPath(ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath) As String
 		' For example, keys G and P give
-		' "root\CimV2:Win32_GroupInDomain.GroupComponent=G,PartComponent=P". ToString is
+		' "root\CimV2:Win32_GroupInDomain.GroupComponent="G",PartComponent="P"", with
+		' backslashes and quotes inside each key escaped. ToString is
 		' called on both keys, so neither may be Nothing.
 		Dim strPath As String = "root\CimV2:Win32_GroupInDomain"
-		strPath = strPath & ".GroupComponent=" & keyGroupComponent.ToString()
-		strPath = strPath & ",PartComponent=" & keyPartComponent.ToString()
+		strPath = strPath & ".GroupComponent=" & Chr(34) & keyGroupComponent.ToString().Replace("\", "\\").Replace(Chr(34), "\" & Chr(34)) & Chr(34)
+		strPath = strPath & ",PartComponent=" & Chr(34) & keyPartComponent.ToString().Replace("\", "\\").Replace(Chr(34), "\" & Chr(34)) & Chr(34)
 		ConstructPath = strPath
 	End Function
 	
@@ -418,7 +419,7 @@ Public Class GroupInDomain
            Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
                ObjectCollection.CopyTo(array, index)
                Dim i As Integer
-               For i = 0 To array.Length - 1 Step 1
+               For i = index To index + ObjectCollection.Count - 1 Step 1
                    ' Each raw ManagementObject copied into the array is replaced in place by a
                    ' GroupInDomain wrapping it.
                    array.SetValue(New GroupInDomain(CType(array.GetValue(i), ManagementObject)), i)
