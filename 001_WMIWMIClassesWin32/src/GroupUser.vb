@@ -133,7 +133,7 @@ Public Class GroupUser
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     Dim strRet As String = CType(curObj("__CLASS"),String)
                     If ((Not (strRet) Is Nothing)  _
-                                AndAlso (Not (strRet) Is String.Empty)) Then
+                                AndAlso (Not (strRet) = String.Empty)) Then
                         Return strRet
                     End If
                 End If
@@ -307,11 +307,12 @@ Public Class GroupUser
     
     Private Shared Function ConstructPath(ByVal keyGroupComponent As System.Management.ManagementPath, ByVal keyPartComponent As System.Management.ManagementPath) As String
         ' Builds the key path from both references. For example, a group path G and an account
-        ' path P give "root\CimV2:Win32_GroupUser.GroupComponent=G,PartComponent=P". ToString
+        ' path P give "root\CimV2:Win32_GroupUser.GroupComponent="G",PartComponent="P"", with
+        ' backslashes and quotes inside G and P escaped. ToString
         ' is called on both keys, so neither may be Nothing.
         Dim strPath As String = "root\CimV2:Win32_GroupUser"
-        strPath = String.Concat(strPath, String.Concat(".GroupComponent=", keyGroupComponent.ToString()))
-        strPath = String.Concat(strPath, String.Concat(",PartComponent=", keyPartComponent.ToString()))
+        strPath = String.Concat(strPath, String.Concat(".GroupComponent=", String.Concat("""", keyGroupComponent.ToString().Replace("\", "\\").Replace("""", "\"""), """")))
+        strPath = String.Concat(strPath, String.Concat(",PartComponent=", String.Concat("""", keyPartComponent.ToString().Replace("\", "\\").Replace("""", "\"""), """")))
         Return strPath
     End Function
     
@@ -534,7 +535,7 @@ Public Class GroupUser
             ' GroupUser wrappers.
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New GroupUser(CType(array.GetValue(i),System.Management.ManagementObject)), i)
             Next
         End Sub
