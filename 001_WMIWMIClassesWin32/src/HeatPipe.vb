@@ -718,6 +718,9 @@ Public Class HeatPipe
     Public ReadOnly Property PowerManagementCapabilities() As PowerManagementCapabilitiesValues()
         Get
             Dim arrData As System.Array = CType(curObj("PowerManagementCapabilities"), System.Array)
+            If (arrData Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrEnumValues((arrData.Length) - 1) As PowerManagementCapabilitiesValues
 
             Dim i As Integer
@@ -1071,7 +1074,7 @@ Public Class HeatPipe
         Dim tempDate As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Multiplying by 1000 and then dividing by 10000 is the same as dividing ticks by ten,
         ' which gives microseconds. Half a second is 5000000 ticks and gives 500000.
-        Dim microsec As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) / 10000), Long)
+        Dim microsec As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) \ 10000), Long)
         Dim strMicrosec As String = microsec.ToString
         ' The fraction field is six characters wide. This cap and the padding keep the whole
         ' string at the 25 characters that ToDateTime requires.
@@ -1121,12 +1124,12 @@ Public Class HeatPipe
 
     ''' <summary>
     ''' Builds a key path such as root\CimV2:Win32_HeatPipe.DeviceID="X". The id is inserted between
-    ''' the double quotes as given, and a Nothing id concatenates as an empty string.
+    ''' the double quotes, with backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
 
         Dim strPath As String = "root\CimV2:Win32_HeatPipe"
-        strPath = String.Concat(strPath, (".DeviceID=" + ("""" + (keyDeviceID + """"))))
+        strPath = String.Concat(strPath, (".DeviceID=" + ("""" + (keyDeviceID.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
 
@@ -1293,13 +1296,12 @@ Public Class HeatPipe
         End Property
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' The raw ManagementObjects are copied first. Then every slot of the array, not just
-            ' the copied range, is replaced by a wrapper. The array therefore must hold both
-            ' types, as an Object array does, and every slot must hold a Win32_HeatPipe object
-            ' after the copy. In practice this means index 0 and a length equal to Count.
+            ' The raw ManagementObjects are copied first. Then each copied slot, from index on,
+            ' is replaced by a wrapper. The array therefore must hold both types, as an Object
+            ' array does.
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New HeatPipe(CType(array.GetValue(i), System.Management.ManagementObject)), i)
             Next
         End Sub
@@ -1393,8 +1395,8 @@ Public Class HeatPipe
         Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
         This_device_is_asking_for_an_unknown_resource_type_ = 17
         Reinstall_the_drivers_for_this_device_ = 18
-        Failure_using_the_VxD_loader_ = 19
-        Your_registry_might_be_corrupted_ = 20
+        Failure_using_the_VxD_loader_ = 20
+        Your_registry_might_be_corrupted_ = 19
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         This_device_is_disabled_ = 22
         System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
