@@ -53,10 +53,10 @@ Partial Public Class IP4RouteTable
         End Property
 
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' Copies the raw ManagementObjects first, then replaces each slot from index to the
-            ' end of the array with a wrapper.
+            ' Copies the raw ManagementObjects first, then replaces each copied slot starting at
+            ' index with a wrapper.
             ObjectCollection.CopyTo(array, index)
-            For i As Integer = index To array.Length - 1 Step 1
+            For i As Integer = index To index + ObjectCollection.Count - 1 Step 1
                 array.SetValue(New IP4RouteTable(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
