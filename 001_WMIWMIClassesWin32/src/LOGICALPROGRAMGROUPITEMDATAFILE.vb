@@ -115,7 +115,7 @@ Public Class LogicalProgramGroupItemDataFile
 				If (Not (Me.curObj.ClassPath) Is Nothing) Then
 					strRet = CType(Me.curObj("__CLASS"),String)
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -284,11 +284,11 @@ Public Class LogicalProgramGroupItemDataFile
 				ByVal keyDependent As System.Management.ManagementPath) As String
 		Dim strPath As String = "root\CimV2:Win32_LogicalProgramGroupItemDataFile"
 		' With keys A and B the result is
-		' root\CimV2:Win32_LogicalProgramGroupItemDataFile.Antecedent=A,Dependent=B. The key
-		' texts are inserted exactly as ToString returns them. Both keys must be non-Nothing,
+		' root\CimV2:Win32_LogicalProgramGroupItemDataFile.Antecedent="A",Dependent="B". The key
+		' texts are quoted, with backslashes and quotes escaped. Both keys must be non-Nothing,
 		' since ToString is called on each.
-		strPath = String.Concat(strPath, String.Concat(".Antecedent=", keyAntecedent.ToString))
-		strPath = String.Concat(strPath, String.Concat(",Dependent=", keyDependent.ToString))
+		strPath = String.Concat(strPath, String.Concat(".Antecedent=""", keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
+		strPath = String.Concat(strPath, String.Concat(",Dependent=""", keyDependent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
 		Return strPath
 	End Function
 	
@@ -424,9 +424,9 @@ Public Class LogicalProgramGroupItemDataFile
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
 			Me.ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			i = 0
-			Do While (i < array.Length)
-				' After the raw copy, every element is replaced by a wrapper around it, so the
+			i = index
+			Do While (i < (index + Me.ObjectCollection.Count))
+				' After the raw copy, every copied element is replaced by a wrapper around it, so the
 				' target array must be able to hold LogicalProgramGroupItemDataFile values,
 				' for example an Object array.
 				array.SetValue(New LogicalProgramGroupItemDataFile(CType(array.GetValue(i),ManagementObject)), i)
