@@ -141,7 +141,7 @@ Public Class LUID
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -504,11 +504,11 @@ Public Class LUID
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim I As Integer
-            I = 0
+            I = index
             ' The raw ManagementObjects are copied first and then replaced one by one with
             ' LUID wrappers. The target array must therefore accept both types, for example an
             ' Object array.
-            Do While (I < array.Length)
+            Do While (I < (index + Me.ObjectCollection.Count))
                 array.SetValue(New LUID(CType(array.GetValue(I),ManagementObject)), I)
                 I = (I + 1)
             Loop
