@@ -122,7 +122,7 @@ Public Class LogicalDisk
             If Not curObj Is Nothing Then
                 If Not curObj.ClassPath Is Nothing Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                    If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -678,6 +678,9 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
             ' The result has the same length and order as the WMI array, with each element cast to
             ' the enum.
             Dim arrEnumVals As System.Array = CType(curObj("PowerManagementCapabilities"), System.Array)
+            If arrEnumVals Is Nothing Then
+                Return Nothing
+            End If
             Dim cnt As Integer = 0
             Dim arrRet(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
             While cnt < arrEnumVals.Length
@@ -1262,9 +1265,9 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
         Dim i As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         Dim microsec As Long = 0
         ' Multiplying ticks by 1000 and dividing by TicksPerMillisecond (10000) is ticks / 10,
-        ' that is, microseconds. A remainder of 1,234,567 ticks gives 123456.7, which CLng rounds
-        ' to 123457.
-        microsec = CLng((([date].Ticks - i.Ticks) * 1000) / TimeSpan.TicksPerMillisecond)
+        ' that is, microseconds. The integer division drops the rest, so a remainder of
+        ' 1,234,567 ticks gives 123456.
+        microsec = CLng((([date].Ticks - i.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
         Dim insertString As String = microsec.ToString
         If insertString.Length > 6 Then
             insertString = insertString.Substring(0, 6)
@@ -1407,9 +1410,9 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
     End Sub
 
     Private Shared Overloads Function ConstructPath(ByVal keyDeviceID As String) As String
-        ' The device ID goes between double quotes as given.
+        ' The device ID goes between double quotes, with backslashes and quotes escaped.
         Dim strPath As String = "root\CimV2:Win32_LogicalDisk"
-        strPath = String.Concat(strPath, ".DeviceID=""", keyDeviceID, """")
+        strPath = String.Concat(strPath, ".DeviceID=""", keyDeviceID.Replace("\", "\\").Replace("""", "\"""), """")
         Return strPath
     End Function
 
@@ -1659,7 +1662,7 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
             ' LogicalDisk wrapping it.
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + ObjectCollection.Count - 1
                 array.SetValue(New LogicalDisk(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
             Next nCtr
         End Sub
@@ -1920,8 +1923,8 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
         Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
         This_device_is_asking_for_an_unknown_resource_type_ = 17
         Reinstall_the_drivers_for_this_device_ = 18
-        Failure_using_the_VxD_loader_ = 19
-        Your_registry_might_be_corrupted_ = 20
+        Failure_using_the_VxD_loader_ = 20
+        Your_registry_might_be_corrupted_ = 19
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         This_device_is_disabled_ = 22
         System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
