@@ -139,7 +139,7 @@ If Not (curObj Is Nothing) Then
 	If Not (curObj.ClassPath Is Nothing) Then
 		strRet = CType(curObj("__CLASS"),String)
 		If ((strRet Is Nothing)  _
-					OrElse (strRet Is String.Empty)) Then
+					OrElse (strRet = String.Empty)) Then
 			strRet = CreatedClassName
 		End If
 	End If
@@ -298,12 +298,12 @@ End Sub
 
 Private Shared Function ConstructPath(ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath) As String
 Dim strPath As String = "root\CimV2:Win32_LogicalDiskRootDirectory"
-' The key is built from the two references' ToString text, giving
-' "root\CimV2:Win32_LogicalDiskRootDirectory.GroupComponent=<disk
-' path>,PartComponent=<directory path>". Both arguments must be non-Nothing, or
+' The key is built from the two references' ToString text, escaped and quoted, giving
+' "root\CimV2:Win32_LogicalDiskRootDirectory.GroupComponent="<disk
+' path>",PartComponent="<directory path>"". Both arguments must be non-Nothing, or
 ' ToString throws.
-strPath = (strPath & (".GroupComponent=" & keyGroupComponent.ToString))
-strPath = (strPath & (",PartComponent=" & keyPartComponent.ToString))
+strPath = (strPath & (".GroupComponent=""" & keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\""") & """"))
+strPath = (strPath & (",PartComponent=""" & keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\""") & """"))
 Return strPath
 End Function
 
@@ -441,7 +441,7 @@ Public ReadOnly Property Count() As Integer Implements ICollection.Count
      Public Sub CopyTo(array As Array, index As Integer) Implements ICollection.CopyTo
          ObjectCollection.CopyTo(array, index)
          Dim nCtr As Integer
-         For nCtr = 0 To array.Length - 1
+         For nCtr = index To index + ObjectCollection.Count - 1
              array.SetValue(New LogicalDiskRootDirectory(CType(array.GetValue(nCtr),ManagementObject)),nCtr)
          Next
      End Sub
