@@ -142,7 +142,7 @@ Public Class LogicalFileAccess
             ' compares against CreatedClassName rather than a value read from the object.
             If (curObj Is Nothing) = False AndAlso (curObj.ClassPath Is Nothing) = False Then
                 ManagementClassName = CType(curObj("__CLASS"), String)
-                If (ManagementClassName Is Nothing) = True OrElse (ManagementClassName Is String.Empty) = True Then
+                If (ManagementClassName Is Nothing) = True OrElse (ManagementClassName = String.Empty) = True Then
                     ManagementClassName = CreatedClassName
                 End If
             Else
@@ -488,11 +488,11 @@ Public Class LogicalFileAccess
 
     Private Shared Function ConstructPath(ByVal keySecuritySetting As System.Management.ManagementPath, ByVal keyTrustee As System.Management.ManagementPath) As String
         ' For example, the keys a and b give
-        ' root\CimV2:Win32_LogicalFileAccess.SecuritySetting=a,Trustee=b, with each key's
-        ' ToString text inserted as is.
+        ' root\CimV2:Win32_LogicalFileAccess.SecuritySetting="a",Trustee="b", with each key's
+        ' ToString text quoted and its backslashes and quotes escaped.
         Dim strPath As String = "root\CimV2:Win32_LogicalFileAccess"
-        strPath = String.Concat(strPath, (".SecuritySetting=" & keySecuritySetting.ToString()))
-        strPath = String.Concat(strPath, (",Trustee=" & keyTrustee.ToString()))
+        strPath = String.Concat(strPath, (".SecuritySetting=""" & keySecuritySetting.ToString().Replace("\", "\\").Replace("""", "\""") & """"))
+        strPath = String.Concat(strPath, (",Trustee=""" & keyTrustee.ToString().Replace("\", "\\").Replace("""", "\""") & """"))
         Return strPath
     End Function
 
@@ -664,14 +664,13 @@ Public Class LogicalFileAccess
         End Property
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' Copies the raw objects, then replaces every slot with a wrapper. The array
+            ' Copies the raw objects, then replaces every copied slot with a wrapper. The array
             ' therefore has to hold both ManagementObject and LogicalFileAccess values, for
             ' example an Object array.
             ObjectCollection.CopyTo(array, index)
             Dim cntr As Integer
-            ' Every slot from zero up is rewrapped, so each element must already be a
-            ' ManagementObject.
-            For cntr = 0 To array.Length - 1
+            ' Only the slots just filled, from index on, are rewrapped.
+            For cntr = index To index + ObjectCollection.Count - 1
                 array.SetValue(New LogicalFileAccess(CType(array.GetValue(cntr), System.Management.ManagementObject)), cntr)
             Next
         End Sub
