@@ -159,7 +159,7 @@ Public Class LogicalFileOwner
                     ' own name. A missing or empty value falls back to the generated class name.
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -314,10 +314,11 @@ Public Class LogicalFileOwner
 
     Private Shared Function ConstructPath(ByVal keyOwner As System.Management.ManagementPath, ByVal keySecuritySetting As System.Management.ManagementPath) As String
         ' The result is the namespace, the class and both key properties. For example, owner path
-        ' A and setting path B give root\CimV2:Win32_LogicalFileOwner.Owner=A,SecuritySetting=B.
+        ' A and setting path B give root\CimV2:Win32_LogicalFileOwner.Owner="A",SecuritySetting="B",
+        ' with backslashes and quotes inside A and B escaped.
         Dim strPath As String = "root\CimV2:Win32_LogicalFileOwner"
-        strPath = String.Concat(strPath, String.Concat(".Owner=", keyOwner.ToString))
-        strPath = String.Concat(strPath, String.Concat(",SecuritySetting=", keySecuritySetting.ToString))
+        strPath = String.Concat(strPath, String.Concat(".Owner=""", keyOwner.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
+        strPath = String.Concat(strPath, String.Concat(",SecuritySetting=""", keySecuritySetting.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
         Return strPath
     End Function
 
@@ -480,8 +481,8 @@ Public Class LogicalFileOwner
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             objectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + objectCollection.Count))
                 ' The raw ManagementObject entries copied in are replaced in place by wrappers.
                 ' Each wrapper's constructor rechecks the class.
                 array.SetValue(New LogicalFileOwner(CType(array.GetValue(i),ManagementObject)), i)
