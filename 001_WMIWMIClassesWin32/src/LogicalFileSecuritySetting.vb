@@ -344,13 +344,12 @@ Public Class LogicalFileSecuritySetting
     End Sub
 
     ''' <summary>
-    ''' The key is placed between double quotes exactly as given, with no escaping. Any quote or
-    ''' backslash in keyPath must already be in WMI object-path form. For example, C:\\Windows
-    ''' gives root\CimV2:Win32_LogicalFileSecuritySetting.Path="C:\\Windows".
+    ''' The key is placed between double quotes, with backslashes and quotes escaped. For
+    ''' example, C:\Windows gives root\CimV2:Win32_LogicalFileSecuritySetting.Path="C:\\Windows".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyPath As String) As String
         Dim strPath As String = "root\CimV2:Win32_LogicalFileSecuritySetting"
-        strPath = String.Concat(strPath, String.Concat(".Path=", String.Concat("""", String.Concat(keyPath, """"))))
+        strPath = String.Concat(strPath, String.Concat(".Path=", String.Concat("""", String.Concat(keyPath.Replace("\", "\\").Replace("""", "\"""), """"))))
         ConstructPath = strPath
     End Function
 
@@ -531,8 +530,9 @@ Public Class LogicalFileSecuritySetting
             ' Raw ManagementObjects are copied first and then replaced by wrappers. The target
             ' array must accept LogicalFileSecuritySetting elements, such as Object().
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While i < array.Length
+            Dim i As Integer = index
+            Dim last As Integer = index + ObjectCollection.Count
+            Do While i < last
                 array.SetValue(New LogicalFileSecuritySetting(CType(array.GetValue(i), System.Management.ManagementObject)), i)
                 i += 1
             Loop
