@@ -133,7 +133,7 @@ Public Class LogicalMemoryConfiguration
                         AndAlso (Not (Me.curObj.ClassPath) Is Nothing) Then
                 strRet = CType(Me.curObj("__CLASS"),String)
                 If ((Not (strRet) Is Nothing) _
-                            AndAlso (Not (strRet) Is String.Empty)) = False Then
+                            AndAlso (Not (strRet) = String.Empty)) = False Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -452,8 +452,9 @@ Public Class LogicalMemoryConfiguration
     
     Private Shared Function ConstructPath(ByVal keyName As String) As String
         Dim strPath As String = "root\CimV2:Win32_LogicalMemoryConfiguration"
-        ' Example: key X gives root\CimV2:Win32_LogicalMemoryConfiguration.Name="X".
-        strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName, """"))))
+        ' Example: key X gives root\CimV2:Win32_LogicalMemoryConfiguration.Name="X". Backslashes
+        ' and quotes in the key are escaped.
+        strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
     
@@ -579,14 +580,14 @@ Public Class LogicalMemoryConfiguration
         End Property
         
         ''' <summary>
-        ''' The raw ManagementObjects are copied first, then every slot is replaced with a wrapper.
+        ''' The raw ManagementObjects are copied first, then every copied slot is replaced with a wrapper.
         ''' The array's element type must therefore accept both ManagementObject and
         ''' LogicalMemoryConfiguration.
         ''' </summary>
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 array.SetValue(New LogicalMemoryConfiguration(CType(array.GetValue(i),ManagementObject)), i)
                 i = (i + 1)
             Loop
