@@ -128,7 +128,7 @@ Public Class LogicalProgramGroup
             If (Not (curObj) Is Nothing) Then
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -518,7 +518,7 @@ Public Class LogicalProgramGroup
         ' ticks gives 500000.
         Dim microsec As Long = ((([date].Ticks - dtMicro.Ticks) _
                     * 1000) _
-                    / 10000)
+                    \ 10000)
         Dim strMicrosec As String = microsec.ToString
         ' The field must stay exactly six characters to keep the 25-character layout that
         ' ToDateTime requires.
@@ -550,9 +550,10 @@ Public Class LogicalProgramGroup
 
     Private Shared Function ConstructPath(ByVal keyName As String) As String
         Dim strPath As String = "root\CimV2:Win32_LogicalProgramGroup"
-        ' The key is placed between double quotes. For example, the key All Users:Accessories
-        ' gives root\CimV2:Win32_LogicalProgramGroup.Name="All Users:Accessories".
-        strPath = String.Concat(strPath, String.Concat(".Name=", """" + (keyName + """")))
+        ' The key is placed between double quotes, with backslashes and quotes escaped. For
+        ' example, the key All Users:Accessories gives
+        ' root\CimV2:Win32_LogicalProgramGroup.Name="All Users:Accessories".
+        strPath = String.Concat(strPath, String.Concat(".Name=", """" + (keyName.Replace("\", "\\").Replace("""", "\""") + """")))
         Return strPath
     End Function
 
@@ -696,8 +697,9 @@ Public Class LogicalProgramGroup
             ' array must accept both ManagementObject and LogicalProgramGroup elements, for
             ' example Object().
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Dim endIndex As Integer = (index + Me.ObjectCollection.Count)
+            Do While (i < endIndex)
                 array.SetValue(New LogicalProgramGroup(CType(array.GetValue(i), ManagementObject)), i)
                 i = (i + 1)
             Loop
