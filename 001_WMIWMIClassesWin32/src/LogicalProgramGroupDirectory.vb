@@ -126,7 +126,7 @@ Public Class LogicalProgramGroupDirectory
 				If (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -290,16 +290,16 @@ Public Class LogicalProgramGroupDirectory
 	End Sub
 	
 	''' <summary>
-	''' Builds the two-key object path. For example, keys "A" and "D" give
-	''' "root\CimV2:Win32_LogicalProgramGroupDirectory.Antecedent=A,Dependent=D". Both keys are
+	''' Builds the two-key object path. Each key is quoted, with backslashes and quotes escaped, so keys "A" and "D" give
+	''' "root\CimV2:Win32_LogicalProgramGroupDirectory.Antecedent="A",Dependent="D"". Both keys are
 	''' used through ToString, so neither may be Nothing.
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyAntecedent As ManagementPath, ByVal keyDependent As ManagementPath) As String
 		Dim strPath As String = "root\CimV2:Win32_LogicalProgramGroupDirectory"
-		strPath = (strPath + (".Antecedent="  _
-						+ keyAntecedent.ToString))
-		strPath = (strPath + (",Dependent="  _
-						+ keyDependent.ToString))
+		strPath = (strPath + (".Antecedent="""  _
+						+ keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+		strPath = (strPath + (",Dependent="""  _
+						+ keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
 		Return strPath
 	End Function
 	
@@ -428,13 +428,13 @@ Public Class LogicalProgramGroupDirectory
 		End Property
 		
 		''' <summary>
-		''' The array first receives the raw ManagementObjects, and then every slot is
+		''' The array first receives the raw ManagementObjects, and then every slot so filled is
 		''' overwritten with a wrapper around the object it holds.
 		''' </summary>
 		Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
 			Dim I As Integer
-			For I = 0 To array.Length - 1
+			For I = index To index + ObjectCollection.Count - 1
 				array.SetValue(New LogicalProgramGroupDirectory(CType(array.GetValue(I),ManagementObject)), I)
 			Next I
 		End Sub
