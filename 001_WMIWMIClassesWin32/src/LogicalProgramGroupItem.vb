@@ -336,13 +336,14 @@ Public Class LogicalProgramGroupItem
 	
 	''' <summary>
 	''' Builds a relative-to-namespace object path keyed on Name. For keyName abc it yields
-	''' root\CimV2:Win32_LogicalProgramGroupItem.Name="abc".
+	''' root\CimV2:Win32_LogicalProgramGroupItem.Name="abc". Backslashes and quotes in the key
+	''' are escaped.
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyName As String) As String
 		Dim strPath As String = "root\CimV2:Win32_LogicalProgramGroupItem"
 		strPath = (strPath + (".Name="  _
 					+ ("""" _
-					+ (keyName + """"))))
+					+ (keyName.Replace("\", "\\").Replace("""", "\""") + """"))))
 		Return strPath
 	End Function
 	
@@ -491,7 +492,7 @@ Public Class LogicalProgramGroupItem
         tempDateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks are scaled to microseconds, i.e. divided by 10: 5,000,000 leftover ticks become
         ' 500000.
-        tempUs = CType((([date].Ticks - tempDateTime.Ticks) * 1000 / TimeSpan.TicksPerMillisecond), Long)
+        tempUs = CType((([date].Ticks - tempDateTime.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond), Long)
         usString = tempUs.ToString()
         ' Trimming keeps the microsecond field at six characters, so the total length stays 25.
         If usString.Length > 6 Then
@@ -542,12 +543,12 @@ Public Class LogicalProgramGroupItem
 		End Property
 		
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-			' The raw management objects are copied first, then each array element is replaced in
+			' The raw management objects are copied first, then each copied element is replaced in
 			' place by a wrapper around it.
 			Me.objCollection.CopyTo(array, index)
 			Dim nCtr As Integer
-			nCtr = 0
-			Do While (nCtr < array.Length)
+			nCtr = index
+			Do While (nCtr < (index + Me.objCollection.Count))
 				array.SetValue(New LogicalProgramGroupItem(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
 				nCtr = (nCtr + 1)
 			Loop
