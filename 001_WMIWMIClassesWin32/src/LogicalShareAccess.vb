@@ -143,7 +143,7 @@ Public Class LogicalShareAccess
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -411,11 +411,12 @@ Public Class LogicalShareAccess
 
     Private Shared Function ConstructPath(ByVal keySecuritySetting As ManagementPath, ByVal keyTrustee As ManagementPath) As String
         ' Example: keys X and Y give
-        ' "root\CimV2:Win32_LogicalShareAccess.SecuritySetting=X,Trustee=Y". Both keys are
+        ' root\CimV2:Win32_LogicalShareAccess.SecuritySetting="X",Trustee="Y", with
+        ' backslashes and quotes inside X and Y escaped. Both keys are
         ' required, because ToString is called on each.
         Dim strPath As String = "root\CimV2:Win32_LogicalShareAccess"
-        strPath = (strPath + (".SecuritySetting=" + keySecuritySetting.ToString))
-        strPath = (strPath + (",Trustee=" + keyTrustee.ToString))
+        strPath = (strPath + (".SecuritySetting=""" + keySecuritySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = (strPath + (",Trustee=""" + keyTrustee.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
 
@@ -545,7 +546,7 @@ Public Class LogicalShareAccess
             ' with a wrapper. The target array must accept both types, for example Object().
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New LogicalShareAccess(CType(array.GetValue(i),ManagementObject)), i)
             Next i
         End Sub
