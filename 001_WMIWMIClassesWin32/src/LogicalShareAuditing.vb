@@ -147,7 +147,7 @@ Public Class LogicalShareAuditing
             If Not curObj Is Nothing Then
                 If Not curObj.ClassPath Is Nothing Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If (( strRet Is Nothing) OrElse ( strRet Is String.Empty)) Then
+                    If (( strRet Is Nothing) OrElse ( strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -441,11 +441,15 @@ Public Class LogicalShareAuditing
     Private Shared Function ConstructPath(ByVal keySecuritySetting As ManagementPath, ByVal keyTrustee As ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_LogicalShareAuditing"
         ' Keys are appended in the order SecuritySetting, then Trustee, using each path's ToString
-        ' as is. For example, paths A and B give
-        ' "root\CimV2:Win32_LogicalShareAuditing.SecuritySetting=A,Trustee=B".
-        strPath = String.Concat(strPath, String.Concat(".SecuritySetting=", keySecuritySetting.ToString()))
-        strPath = String.Concat(strPath, String.Concat(",Trustee=", keyTrustee.ToString()))
+        ' quoted, with backslashes and quotes escaped. For example, paths A and B give
+        ' root\CimV2:Win32_LogicalShareAuditing.SecuritySetting="A",Trustee="B".
+        strPath = String.Concat(strPath, String.Concat(".SecuritySetting=", QuoteKeyValue(keySecuritySetting)))
+        strPath = String.Concat(strPath, String.Concat(",Trustee=", QuoteKeyValue(keyTrustee)))
         Return strPath
+    End Function
+
+    Private Shared Function QuoteKeyValue(ByVal keyPath As ManagementPath) As String
+        Return String.Concat("""", keyPath.ToString().Replace("\", "\\").Replace("""", "\"""), """")
     End Function
 
     Public Shared Function GetInstances() As LogicalShareAuditingCollection
@@ -561,13 +565,13 @@ Public Class LogicalShareAuditing
         Implements System.Collections.ICollection
 
         ''' <summary>
-        ''' Copies the raw objects first, then replaces each array slot with a LogicalShareAuditing
+        ''' Copies the raw objects first, then replaces each copied slot with a LogicalShareAuditing
         ''' wrapper around the object in it.
         ''' </summary>
         Public Sub CopyTo(ByVal [array] As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo([array], index)
             Dim i As Integer
-            For i = 0 To [array].Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 [array].SetValue(New LogicalShareAuditing(CType([array].GetValue(i),System.Management.ManagementObject)), i)
             Next i
         End Sub
