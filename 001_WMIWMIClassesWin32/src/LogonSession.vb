@@ -106,7 +106,7 @@ Public Class LogonSession
 					' Win32_LogonSession.
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing) _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -508,7 +508,7 @@ Public Class LogonSession
 		Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' The remainder below one second is turned from ticks into microseconds, ten ticks
 		' each, so 1,234,567 ticks give "123456".
-		Dim microsec As Long = (CType(((([date].Ticks - dtTemp.Ticks) * 1000) / TimeSpan.TicksPerMillisecond), Int64))
+		Dim microsec As Long = (CType(((([date].Ticks - dtTemp.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond), Int64))
 		Dim strMicrosec As String = microsec.ToString()
 		If (strMicrosec.Length > 6) Then
 			strMicrosec = strMicrosec.Substring(0, 6)
@@ -553,11 +553,12 @@ Public Class LogonSession
 	End Sub
 	
 	''' <summary>
-	''' For a key of 999 this builds root\CimV2:Win32_LogonSession.LogonId="999".
+	''' For a key of 999 this builds root\CimV2:Win32_LogonSession.LogonId="999". Backslashes
+	''' and quotes in the key are escaped.
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyLogonId As String) As String
 		Dim strPath As String = "root\CimV2:Win32_LogonSession"
-		strPath = String.Concat(strPath, String.Concat(".LogonId=", String.Concat("""", String.Concat(keyLogonId, """"))))
+		strPath = String.Concat(strPath, String.Concat(".LogonId=", String.Concat("""", String.Concat(keyLogonId.Replace("\", "\\").Replace("""", "\"""), """"))))
 		Return strPath
 	End Function
 	
@@ -681,13 +682,13 @@ Public Class LogonSession
 		End Property
 		
 		''' <summary>
-		''' Every array slot is replaced with a LogonSession wrapper, so the array's element
+		''' Every copied array slot is replaced with a LogonSession wrapper, so the array's element
 		''' type must hold LogonSession, for example Object().
 		''' </summary>
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
 			Dim cnt As Integer
-			For cnt = 0 To (array.Length - 1) Step 1
+			For cnt = index To (index + ObjectCollection.Count - 1) Step 1
 				array.SetValue(New LogonSession(CType(array.GetValue(cnt),ManagementObject)), cnt)
 			Next
 		End Sub
