@@ -136,7 +136,7 @@ Public Class LogonSessionMappedDisk
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -298,14 +298,14 @@ Public Class LogonSessionMappedDisk
     
     ''' <summary>
     ''' The result has the form
-    ''' root\CimV2:Win32_LogonSessionMappedDisk.Antecedent=&lt;a&gt;,Dependent=&lt;d&gt;, where
-    ''' each key is inserted as its ToString text exactly as given. A Nothing key throws
-    ''' NullReferenceException here.
+    ''' root\CimV2:Win32_LogonSessionMappedDisk.Antecedent="&lt;a&gt;",Dependent="&lt;d&gt;", where
+    ''' each key is inserted as its ToString text in double quotes, with backslashes and quotes
+    ''' escaped. A Nothing key throws NullReferenceException here.
     ''' </summary>
     Private Shared Function ConstructPath(keyAntecedent As ManagementPath, keyDependent As ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_LogonSessionMappedDisk"
-        strPath = (strPath + (".Antecedent=" + keyAntecedent.ToString))
-        strPath = (strPath + (",Dependent=" + keyDependent.ToString))
+        strPath = (strPath + (".Antecedent=""" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = (strPath + (",Dependent=""" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -441,8 +441,9 @@ Public Class LogonSessionMappedDisk
             ' LogonSessionMappedDisk values, for example an Object array.
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            nCtr = 0
-            Do While (nCtr < array.Length)
+            Dim nEnd As Integer = (index + ObjectCollection.Count)
+            nCtr = index
+            Do While (nCtr < nEnd)
                 array.SetValue(New LogonSessionMappedDisk(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
                 nCtr = (nCtr + 1)
             Loop
