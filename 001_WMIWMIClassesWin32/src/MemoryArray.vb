@@ -157,7 +157,7 @@ Imports System.CodeDom
             If Not (curObj Is Nothing) Then
                 If Not (curObj.ClassPath Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -849,8 +849,11 @@ Imports System.CodeDom
         Get
             ' The service returns this array with its own element type. Each element is
             ' therefore converted to Int32 and then to the enum one at a time, and every read
-            ' builds a fresh array.
+            ' of a present value builds a fresh array. An absent value reads as Nothing.
             Dim arrEnumArray As System.Array = CType(curObj("PowerManagementCapabilities"), System.Array)
+            If arrEnumArray Is Nothing Then
+                Return Nothing
+            End If
             Dim arrRetEnums(arrEnumArray.Length - 1) As MemoryArray.PowerManagementCapabilitiesValues
             Dim i As Integer
             i = 0
@@ -1331,9 +1334,9 @@ Imports System.CodeDom
         Dim initializer2 As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, _
          [date].Second, 0)
         ' Ticks times 1000 divided by ticks per millisecond equals ticks divided by ten, which
-        ' is microseconds. For example, 1234567 ticks gives 123457 after rounding.
-        Dim microsec As Long = System.Math.Round((([date].Ticks - initializer2.Ticks) * _
-         1000 / TimeSpan.TicksPerMillisecond))
+        ' is microseconds. For example, 1234567 ticks gives 123456, the rest being dropped.
+        Dim microsec As Long = ((([date].Ticks - initializer2.Ticks) * _
+         1000 \ TimeSpan.TicksPerMillisecond))
         Dim strMicrosec As String = microsec.ToString()
         ' Limits the fraction to six characters so the whole string stays at the 25 characters
         ' ToDateTime requires.
@@ -1426,11 +1429,11 @@ Imports System.CodeDom
     'concatenation of a unique identifier based on the relative path into a WMI path.
     '--------------------------------------------------------------------------------
     Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
-        ' Builds Namespace:Class.DeviceID="key" with the key inserted between the quotes as
-        ' given. For example, Memory Array 1 yields
+        ' Builds Namespace:Class.DeviceID="key" with the key inserted between the quotes, its
+        ' backslashes and quotes escaped. For example, Memory Array 1 yields
         ' root\CimV2:Win32_MemoryArray.DeviceID="Memory Array 1".
         Dim strPath As [String] = "root\CimV2:Win32_MemoryArray"
-        strPath = [String].Concat(strPath, [String].Concat(".DeviceID=", ([String].Concat("""", ([String].Concat(keyDeviceID, """"))))))
+        strPath = [String].Concat(strPath, [String].Concat(".DeviceID=", ([String].Concat("""", ([String].Concat(keyDeviceID.Replace("\", "\\").Replace("""", "\"""), """"))))))
         Return strPath
     End Function
 
@@ -1627,12 +1630,12 @@ Imports System.CodeDom
 
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' The array first receives raw ManagementObject items, and then every slot is
-            ' replaced with a MemoryArray wrapper. The array's element type must therefore
+            ' The array first receives raw ManagementObject items, and then every copied slot
+            ' is replaced with a MemoryArray wrapper. The array's element type must therefore
             ' accept both, for example Object().
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New MemoryArray(CType(array.GetValue(i), System.Management.ManagementObject)), i)
             Next i
         End Sub
@@ -1920,8 +1923,8 @@ Imports System.CodeDom
         Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
         This_device_is_asking_for_an_unknown_resource_type_ = 17
         Reinstall_the_drivers_for_this_device_ = 18
-        Failure_using_the_VxD_loader_ = 19
-        Your_registry_might_be_corrupted_ = 20
+        Failure_using_the_VxD_loader_ = 20
+        Your_registry_might_be_corrupted_ = 19
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         This_device_is_disabled_ = 22
         System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
