@@ -127,7 +127,7 @@ Public Class MemoryArrayLocation
                     ' Win32_MemoryArrayLocation.
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -291,14 +291,15 @@ Public Class MemoryArrayLocation
     
     ''' <summary>
     ''' Both keys must be non-Nothing, because ToString is called on each. Paths A and D give
-    ''' "root\CimV2:Win32_MemoryArrayLocation.Antecedent=A,Dependent=D".
+    ''' "root\CimV2:Win32_MemoryArrayLocation.Antecedent="A",Dependent="D"", with backslashes
+    ''' and quotes inside A and D escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
         ' The namespace and class are fixed here, so the scope passed to the constructor
         ' supplies the connection but not the namespace in the key path.
         Dim strPath As String = "root\CimV2:Win32_MemoryArrayLocation"
-        strPath = (strPath + (".Antecedent="+ keyAntecedent.ToString))
-        strPath = (strPath + (",Dependent="+ keyDependent.ToString))
+        strPath = (strPath + (".Antecedent="""+ keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = (strPath + (",Dependent="""+ keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -436,8 +437,8 @@ Public Class MemoryArrayLocation
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim tmp As Integer = 0
-            tmp = 0
-            Do While (tmp < array.Length)
+            tmp = index
+            Do While (tmp < (index + Me.ObjectCollection.Count))
                 ' Each raw object in the array is replaced by its wrapper. After the call the
                 ' array holds MemoryArrayLocation objects, not ManagementObject objects.
                 array.SetValue(New MemoryArrayLocation(CType(array.GetValue(tmp),System.Management.ManagementObject)), tmp)
