@@ -242,7 +242,7 @@ End Property
 
            ObjectCollection.CopyTo(array, index)
 
-           For nCtr = 0 To array.Length - 1
+           For nCtr = index To index + ObjectCollection.Count - 1
                array.SetValue(New MemoryDevice(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
            Next
        End Sub
@@ -549,8 +549,8 @@ End Property
        Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
        This_device_is_asking_for_an_unknown_resource_type_ = 17
        Reinstall_the_drivers_for_this_device_ = 18
-       Failure_using_the_VxD_loader_ = 19
-       Your_registry_might_be_corrupted_ = 20
+       Failure_using_the_VxD_loader_ = 20
+       Your_registry_might_be_corrupted_ = 19
        System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
        This_device_is_disabled_ = 22
        System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
@@ -1342,6 +1342,9 @@ End Property
            ' Each element is converted through Int32 into the enum, one entry per element of the
            ' WMI array, keeping the order.
            Dim arrEnumValues As System.Array = CType(curObj("PowerManagementCapabilities"), System.Array)
+           If arrEnumValues Is Nothing Then
+               Return Nothing
+           End If
            Dim arrPowerManagementCapabilities(arrEnumValues.Length - 1) As PowerManagementCapabilitiesValues
            Dim count As Integer
            count = 0
@@ -1842,7 +1845,7 @@ Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 	Dim dtTemp As DateTime = initializer
 	' Ticks past the whole second, times 1000 and divided by 10000, give microseconds. For
 	' example, 1234560 leftover ticks give 123456.
-	Dim microsec As Long = (((CType([date].Ticks, Long) - dtTemp.Ticks) * 1000) / 10000)
+	Dim microsec As Long = (((CType([date].Ticks, Long) - dtTemp.Ticks) * 1000) \ 10000)
 	Dim strMicrosec As String = microsec.ToString
 	' Keeps the fraction within the six characters the format allows, so the whole string
 	' stays 25 characters long.
@@ -1945,11 +1948,12 @@ End Sub
 
 ''' <summary>
 ''' Builds a full object path keyed by DeviceID. The key Memory Device 1 gives
-''' root\CimV2:Win32_MemoryDevice.DeviceID="Memory Device 1".
+''' root\CimV2:Win32_MemoryDevice.DeviceID="Memory Device 1". Backslashes and quotes in the
+''' key are escaped.
 ''' </summary>
 Private Shared Function ConstructPath( keyDeviceID As String ) As String
 	Dim strPath As String = "root\CimV2:Win32_MemoryDevice"
-       strPath = String.Concat(strPath, ".DeviceID=", """", keyDeviceID, """")
+       strPath = String.Concat(strPath, ".DeviceID=", """", keyDeviceID.Replace("\", "\\").Replace("""", "\"""), """")
        Return strPath
    End Function
 #End Region
