@@ -136,7 +136,7 @@ Public Class MemoryDeviceArray
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -296,11 +296,11 @@ Public Class MemoryDeviceArray
     
     Private Shared Function ConstructPath(ByVal keyGroupComponent As [ManagementPath], ByVal keyPartComponent As [ManagementPath]) As String
         ' Example: keys G and P give
-        ' "root\CimV2:Win32_MemoryDeviceArray.GroupComponent=G,PartComponent=P". Key text is
-        ' inserted exactly as ToString returns it, with no quoting added here.
+        ' "root\CimV2:Win32_MemoryDeviceArray.GroupComponent="G",PartComponent="P"". Key text is
+        ' quoted, with backslashes and double quotes in it escaped.
         Dim strPath As String = "root\CimV2:Win32_MemoryDeviceArray"
-        strPath = String.Concat(strPath, String.Concat(".GroupComponent=", keyGroupComponent.ToString))
-        strPath = String.Concat(strPath, String.Concat(",PartComponent=", keyPartComponent.ToString))
+        strPath = String.Concat(strPath, String.Concat(".GroupComponent=", String.Concat("""", keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
+        strPath = String.Concat(strPath, String.Concat(",PartComponent=", String.Concat("""", keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
         Return strPath
     End Function
     
@@ -431,13 +431,13 @@ Public Class MemoryDeviceArray
         End Property
         
         ''' <summary>
-        ''' Two passes: copy the raw ManagementObject items, then replace each array slot with a
+        ''' Two passes: copy the raw ManagementObject items, then replace each copied slot with a
         ''' wrapper around the value in it.
         ''' </summary>
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New MemoryDeviceArray(CType(array.GetValue(i),ManagementObject)), i)
             Next
         End Sub
