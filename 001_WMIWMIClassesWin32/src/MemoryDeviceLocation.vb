@@ -143,7 +143,7 @@ Dim strRet = CreatedClassName
 If Not curObj Is Nothing Then
 	If Not curObj.ClassPath Is Nothing Then
 		strRet = CStr(curObj("__CLASS"))
-		If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+		If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                      strRet = CreatedClassName
 		End If
 	End If
@@ -303,14 +303,14 @@ End Sub
 ''' <summary>
 ''' Both keys must be non-Nothing, since ToString is called on each. With keys A and B the
 ''' result is "root\CimV2:Win32_MemoryDeviceLocation.Antecedent=" &amp; A &amp;
-''' ",Dependent=" &amp; B, with each key's text inserted as it stands.
+''' ",Dependent=" &amp; B, with each key's text quoted and its backslashes and quotes escaped.
 ''' </summary>
 Private Shared Function ConstructPath(keyAntecedent As ManagementPath, keyDependent As ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_MemoryDeviceLocation"
 strPath = string.Concat( strPath, ".")
-strPath = string.Concat(strPath, "Antecedent=" + keyAntecedent.ToString())
+strPath = string.Concat(strPath, "Antecedent=""" + keyAntecedent.ToString().Replace("\", "\\").Replace("""", "\""") + """")
 strPath = string.Concat(strPath, ",")
-strPath = string.Concat(strPath, "Dependent=" + keyDependent.ToString())
+strPath = string.Concat(strPath, "Dependent=""" + keyDependent.ToString().Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
 
@@ -453,8 +453,8 @@ Public Sub CopyTo(array As System.Array, index As Integer) Implements System.Col
 ' After the raw copy, each slot is replaced in place by a wrapper. The target
 ' array must therefore accept MemoryDeviceLocation elements, for example Object().
 ObjectCollection.CopyTo(array, index)
-Dim intCounter As Integer = 0
-Do While (intCounter < array.Length)
+Dim intCounter As Integer = index
+Do While (intCounter < (index + ObjectCollection.Count))
 			array.SetValue(New MemoryDeviceLocation(CType(array.GetValue(intCounter), ManagementObject)), intCounter)
 	intCounter = (intCounter + 1)
 Loop
