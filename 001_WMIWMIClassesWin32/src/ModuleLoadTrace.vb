@@ -418,7 +418,7 @@ Public Class ModuleLoadTrace
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj ("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -889,7 +889,7 @@ Public Class ModuleLoadTrace
             ' such as Object.
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1 Step 1
+            For i = index To index + ObjectCollection.Count - 1 Step 1
                 array.SetValue(New ModuleLoadTrace(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
