@@ -133,7 +133,7 @@ Public Class MotherboardDevice
 				If (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -569,6 +569,9 @@ Public Class MotherboardDevice
 			' Elements keep their order. Values outside 0-7 are passed through as undefined
 			' enum values rather than rejected.
 			Dim arrEnumVals As System.Array = CType(curObj("PowerManagementCapabilities"),System.Array)
+			If (arrEnumVals Is Nothing) Then
+				Return Nothing
+			End If
 			Dim count As Integer = 0
 			Dim enumVals((arrEnumVals.Length) - 1) As PowerManagementCapabilitiesValues
 			While (count < arrEnumVals.Length)
@@ -947,9 +950,9 @@ Public Class MotherboardDevice
 		dmtfDateTime = (dmtfDateTime + ".")
 		Dim initialDateTime As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' Ticks past the whole second are divided by 10 to give microseconds, so 0.25 seconds
-		' (2,500,000 ticks) is written as "250000". Assigning the quotient to Int64 rounds any
-		' remainder finer than a microsecond to the nearest value.
-		Dim microsec As Int64 = ((([date].Ticks - initialDateTime.Ticks) * 1000) / TimeSpan.TicksPerMillisecond)
+		' (2,500,000 ticks) is written as "250000". The integer division drops any remainder
+		' finer than a microsecond.
+		Dim microsec As Int64 = ((([date].Ticks - initialDateTime.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
 		Dim strMicrosec As String = microsec.ToString
 		' Keeps the field six characters wide, so the timestamp stays at the 25 characters
 		' ToDateTime requires.
@@ -1014,9 +1017,9 @@ Public Class MotherboardDevice
 	
 	Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
 		Dim strPath As String = "root\CimV2:Win32_MotherboardDevice"
-		' The key is placed verbatim between double quotes. "Motherboard" gives
-		' root\CimV2:Win32_MotherboardDevice.DeviceID="Motherboard".
-		strPath = String.Concat(strPath, String.Concat(".DeviceID=", String.Concat("""", String.Concat(keyDeviceID, """"))))
+		' The key is placed between double quotes, with backslashes and quotes escaped.
+		' "Motherboard" gives root\CimV2:Win32_MotherboardDevice.DeviceID="Motherboard".
+		strPath = String.Concat(strPath, String.Concat(".DeviceID=", String.Concat("""", String.Concat(keyDeviceID.Replace("\", "\\").Replace("""", "\"""), """"))))
 		Return strPath
 	End Function
 	
@@ -1158,8 +1161,8 @@ Public Class MotherboardDevice
 		''' </summary>
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
-			Dim i As Integer = 0
-			While (i < array.Length)
+			Dim i As Integer = index
+			While (i < (index + ObjectCollection.Count))
 				array.SetValue(New MotherboardDevice(CType(array.GetValue(i),System.Management.ManagementObject)), i)
 				i = (i + 1)
 			End While
@@ -1450,9 +1453,9 @@ Public Class MotherboardDevice
 		
 		Reinstall_the_drivers_for_this_device_ = 18
 		
-		Failure_using_the_VxD_loader_ = 19
+		Failure_using_the_VxD_loader_ = 20
 		
-		Your_registry_might_be_corrupted_ = 20
+		Your_registry_might_be_corrupted_ = 19
 		
 		System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
 		
