@@ -867,7 +867,7 @@ Public Class NTDomain
     Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
     ' Ticks times 1000 divided by 10000 is ticks divided by 10, which gives microseconds. For
     ' example, 1,234,560 ticks becomes 123456.
-    Dim microsec As Long = CType((([date].Ticks - dtTemp.Ticks) * 1000 / 10000), Long)
+    Dim microsec As Long = CType((([date].Ticks - dtTemp.Ticks) * 1000 \ 10000), Long)
     Dim strMicrosec As String = microsec.ToString
     If (strMicrosec.Length > 6) Then
       strMicrosec = strMicrosec.Substring(0, 6)
@@ -907,9 +907,10 @@ Public Class NTDomain
 
   ' Private function to construct the ManagementPath for this class given the key property value.
   Private Shared Function ConstructPath(ByVal keyName As String) As String
-    ' For keyName abc the path is root\CimV2:Win32_NTDomain.Name="abc".
+    ' For keyName abc the path is root\CimV2:Win32_NTDomain.Name="abc". Backslashes and quotes
+    ' in keyName are escaped.
     Dim strPath As String = "root\CimV2:Win32_NTDomain"
-    strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName, """"))))
+    strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
     Return strPath
   End Function
 
@@ -1066,7 +1067,7 @@ Public Class NTDomain
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
       ObjectCollection.CopyTo(array, index)
       Dim nCtr As Integer
-      For nCtr = 0 To array.Length - 1
+      For nCtr = index To index + ObjectCollection.Count - 1
         array.SetValue(New NTDomain(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
       Next
     End Sub
