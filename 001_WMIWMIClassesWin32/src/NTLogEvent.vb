@@ -150,7 +150,7 @@ Public Class NTLogEvent
             If (Not (curObj) Is Nothing) Then
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -754,7 +754,7 @@ Public Class NTLogEvent
         Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks times 1000 / 10000 is ticks / 10, which is microseconds. 5,000,000 ticks (half a
         ' second) give 500000, and 1230 ticks give 123, written as "000123".
-        Dim microsec As Long = CType((([date].Ticks - dtTemp.Ticks) * 1000 / 10000), Long)
+        Dim microsec As Long = CType((([date].Ticks - dtTemp.Ticks) * 1000 \ 10000), Long)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
@@ -790,11 +790,11 @@ Public Class NTLogEvent
 
     ''' <summary>
     ''' Produces a path such as root\CimV2:Win32_NTLogEvent.Logfile="Application",RecordNumber=42.
-    ''' The logfile name is placed between double quotes exactly as given.
+    ''' The logfile name is placed between double quotes, with backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyLogfile As String, ByVal keyRecordNumber As UInt32) As String
         Dim strPath As String = "root\CimV2:Win32_NTLogEvent"
-        strPath = String.Concat(strPath, String.Concat(".Logfile=", String.Concat("""", String.Concat(keyLogfile, """"))))
+        strPath = String.Concat(strPath, String.Concat(".Logfile=", String.Concat("""", String.Concat(keyLogfile.Replace("\", "\\").Replace("""", "\"""), """"))))
         strPath = String.Concat(strPath, String.Concat(",RecordNumber=", CType(keyRecordNumber, String)))
         Return strPath
     End Function
@@ -1105,7 +1105,7 @@ Public Class NTLogEvent
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + ObjectCollection.Count - 1
                 array.SetValue(New NTLogEvent(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
             Next nCtr
         End Sub
