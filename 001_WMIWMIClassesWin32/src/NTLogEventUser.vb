@@ -174,7 +174,7 @@ Public Class NTLogEventUser
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                     
                         strRet = CreatedClassName
                     End If
@@ -361,11 +361,11 @@ Public Class NTLogEventUser
     
         ' Both keys must be non-Nothing, since ToString is called on each. For example, keys
         ' whose ToString gives A and B produce
-        ' root\CimV2:Win32_NTLogEventUser.Record=A,User=B, with the values inserted as they
-        ' are.
-        strPath = (strPath + ( ".Record=" _
-                    + (keyRecord.ToString + (",User=" _
-                    + keyUser.ToString))))
+        ' root\CimV2:Win32_NTLogEventUser.Record="A",User="B", with backslashes and double
+        ' quotes in the values escaped.
+        strPath = (strPath + ( ".Record=""" _
+                    + (keyRecord.ToString.Replace("\", "\\").Replace("""", "\""") + (""",User=""" _
+                    + keyUser.ToString.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
     
@@ -537,10 +537,10 @@ Public Class NTLogEventUser
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             Dim I As Integer
-            ' Every element of the target array is replaced by a wrapper, so the array must be
+            ' Each copied element of the target array is replaced by a wrapper, so the array must be
             ' able to hold NTLogEventUser values.
             ObjectCollection.CopyTo(array, index)
-            For  I = 0 To array.Length - 1
+            For  I = index To index + ObjectCollection.Count - 1
                 array.SetValue(New NTLogEventUser(CType(array.GetValue(I),ManagementObject)), I)
             Next
         End Sub
