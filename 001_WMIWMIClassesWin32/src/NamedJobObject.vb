@@ -129,7 +129,7 @@ Public Class NamedJobObject
 					' only when the object has no class path or __CLASS is null or empty.
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -346,10 +346,9 @@ Public Class NamedJobObject
 	
 	Private Shared Function ConstructPath(ByVal keyCollectionID As String) As String
 		Dim strPath As String = "root\CimV2:Win32_NamedJobObject"
-		' keyCollectionID is placed between double quotes exactly as given. For "abc" the
-		' result is root\CimV2:Win32_NamedJobObject.CollectionID="abc", so the caller must
-		' pass the ID already in the form WMI expects.
-		strPath = (strPath & (".CollectionID=" & ("""" & (keyCollectionID & """"))))
+		' keyCollectionID is placed between double quotes, with backslashes and quotes escaped.
+		' For "abc" the result is root\CimV2:Win32_NamedJobObject.CollectionID="abc".
+		strPath = (strPath & (".CollectionID=" & ("""" & (keyCollectionID.Replace("\", "\\").Replace("""", "\""") & """"))))
 		Return strPath
 	End Function
 	
@@ -565,12 +564,13 @@ Public Class NamedJobObject
 		
 		' This method is used to copy the elements of the collection into an array
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-			Dim i As Integer = 0
+			Dim i As Integer = index
 			' The raw ManagementObjects are copied first and then overwritten in place by
 			' wrappers. The target array therefore needs an element type that can hold both,
 			' such as Object.
 			ObjectCollection.CopyTo(array, index)
-			Do While (i < array.Length)
+			Dim lastIndex As Integer = (index + ObjectCollection.Count)
+			Do While (i < lastIndex)
 				array.SetValue(New NamedJobObject(CType(array.GetValue(i),ManagementObject)), i)
 				i = (i + 1)
 			Loop
