@@ -146,7 +146,7 @@ Public Class NamedJobObjectLimit
             ' object, no class path or no __CLASS value.
             If (Not (curObj) Is Nothing) AndAlso (Not (curObj.ClassPath) Is Nothing) Then
                 strRet = CType(curObj("__CLASS"),String)
-                If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then strRet = CreatedClassName
+                If (strRet Is Nothing) OrElse (strRet = String.Empty) Then strRet = CreatedClassName
             End If
             Return strRet
         End Get
@@ -331,12 +331,13 @@ Public Class NamedJobObjectLimit
     
     Private Shared Function ConstructPath(keyCollection As System.Management.ManagementPath, keySetting As System.Management.ManagementPath) As String
         Dim strPath As String
-        ' Builds a full object path from the two keys. For example, keys A and B give
-        ' root\CimV2:Win32_NamedJobObjectLimit.Collection=A,Setting=B. Both keys must be
+        ' Builds a full object path from the two keys, each quoted with its backslashes and
+        ' quotes escaped. For example, keys A and B give
+        ' root\CimV2:Win32_NamedJobObjectLimit.Collection="A",Setting="B". Both keys must be
         ' non-Nothing because ToString is called on each.
         strPath = "root\CimV2:Win32_NamedJobObjectLimit"
-        strPath = (strPath + ".Collection=" + keyCollection.ToString)
-        strPath = (strPath + (",Setting=" + keySetting.ToString))
+        strPath = (strPath + ".Collection=""" + keyCollection.ToString.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = (strPath + (",Setting=""" + keySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -481,7 +482,7 @@ Public Class NamedJobObjectLimit
         Public Sub CopyTo(array As System.Array, index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New NamedJobObjectLimit(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next
         End Sub
