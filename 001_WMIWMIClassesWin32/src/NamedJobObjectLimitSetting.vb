@@ -151,7 +151,7 @@ Public Class NamedJobObjectLimitSetting
 				If (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CStr(curObj("__CLASS"))
 					If (((strRet Is Nothing) _
-								OrElse (strRet Is String.Empty)) _
+								OrElse (strRet = String.Empty)) _
 								= True) Then
 						strRet = CreatedClassName
 					End If
@@ -876,8 +876,8 @@ Public Class NamedJobObjectLimitSetting
 		Dim strPath As String = "root\CimV2:Win32_NamedJobObjectLimitSetting"
 		' For keySettingID "Batch" this gives
 		' root\CimV2:Win32_NamedJobObjectLimitSetting.SettingID="Batch". The value is inserted
-		' between double quotes as given.
-		strPath = String.Concat(strPath, String.Concat(".SettingID=", String.Concat("""", String.Concat(keySettingID, """"))))
+		' between double quotes, with backslashes and quotes escaped.
+		strPath = String.Concat(strPath, String.Concat(".SettingID=", String.Concat("""", String.Concat(keySettingID.Replace("\", "\\").Replace("""", "\"""), """"))))
 		Return strPath
 	End Function
 
@@ -917,7 +917,7 @@ Public Class NamedJobObjectLimitSetting
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
 			Dim nCtr As Integer
-			For nCtr = 0 To array.Length - 1
+			For nCtr = index To (index + ObjectCollection.Count) - 1
 				array.SetValue(New NamedJobObjectLimitSetting(CType(array.GetValue(nCtr), System.Management.ManagementObject)), nCtr)
 			Next nCtr
 		End Sub
