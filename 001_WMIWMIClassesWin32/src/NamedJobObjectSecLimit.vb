@@ -133,7 +133,7 @@ Public Class NamedJobObjectSecLimit
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -293,12 +293,13 @@ Public Class NamedJobObjectSecLimit
     End Sub
     
     Private Shared Function ConstructPath(ByVal keyCollection As ManagementPath, ByVal keySetting As ManagementPath) As String
-        ' Builds a key path from both references as given. For example, keys A and B give
-        ' "root\CimV2:Win32_NamedJobObjectSecLimit.Collection=A,Setting=B". Neither key may be
+        ' Builds a key path from both references, each quoted with backslashes and quotes
+        ' escaped. For example, keys A and B give
+        ' "root\CimV2:Win32_NamedJobObjectSecLimit.Collection="A",Setting="B"". Neither key may be
         ' Nothing.
         Dim strPath As String = "root\CimV2:Win32_NamedJobObjectSecLimit"
-        strPath = (strPath & ("." & ("Collection=" & keyCollection.ToString())))
-        strPath = (strPath & ("," & ("Setting=" & keySetting.ToString())))
+        strPath = (strPath & ("." & ("Collection=" & ("""" & keyCollection.ToString().Replace("\", "\\").Replace("""", "\""") & """"))))
+        strPath = (strPath & ("," & ("Setting=" & ("""" & keySetting.ToString().Replace("\", "\\").Replace("""", "\""") & """"))))
         Return strPath
     End Function
     
@@ -428,7 +429,7 @@ Public Class NamedJobObjectSecLimit
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + Me.ObjectCollection.Count - 1
                 ' Each raw ManagementObject in the array is replaced in place by its typed
                 ' wrapper.
                 array.SetValue(New NamedJobObjectSecLimit(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
