@@ -156,7 +156,7 @@ Public Class NamedJobObjectSecLimitSetting
                     ' own class; when that yields no name the fixed name is kept.
                     strRet = CStr(Me.curObj("__CLASS"))
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -474,10 +474,10 @@ Public Class NamedJobObjectSecLimitSetting
     Private Shared Function ConstructPath(ByVal keySettingID As String) As String
         Dim strPath As String
         strPath = "root\CimV2:Win32_NamedJobObjectSecLimitSetting"
-        ' The key is placed between double quotes as given, with no escaping or decoration
-        ' added here. Example: "job1" gives
+        ' The key is placed between double quotes, with backslashes and quotes escaped.
+        ' Example: "job1" gives
         ' root\CimV2:Win32_NamedJobObjectSecLimitSetting.SettingID="job1".
-        strPath = String.Concat(strPath, ".SettingID=", """", keySettingID, """")
+        strPath = String.Concat(strPath, ".SettingID=", """", keySettingID.Replace("\", "\\").Replace("""", "\"""), """")
         Return strPath
     End Function
 
@@ -617,7 +617,7 @@ Public Class NamedJobObjectSecLimitSetting
             ' wrapper, so the array's element type must hold both, such as Object.
             Me.ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To CInt(array.Length) - 1 Step 1
+            For i = index To index + Me.ObjectCollection.Count - 1 Step 1
                 array.SetValue(New NamedJobObjectSecLimitSetting(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
