@@ -153,7 +153,7 @@ Public Class NamedJobObjectStatistics
                        ' falls back to CreatedClassName when there is no class path or no __CLASS
                        ' value, as for an unbound object.
                        strRet = CType(curObj("__CLASS"), String)
-                       If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                       If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                            strRet = CreatedClassName
                        End If
                    End If
@@ -315,14 +315,14 @@ Public Class NamedJobObjectStatistics
 
        ''' <summary>
        ''' Builds a WMI object path from the two key references, inserted as their ToString text
-       ''' without quoting. For example, keys "A" and "B" give
-       ''' "root\CimV2:Win32_NamedJobObjectStatistics.Collection=A,Stats=B". A Nothing key throws
+       ''' in double quotes, with backslashes and quotes escaped. For example, keys A and B give
+       ''' root\CimV2:Win32_NamedJobObjectStatistics.Collection="A",Stats="B". A Nothing key throws
        ''' NullReferenceException.
        ''' </summary>
        Private Shared Function ConstructPath(ByVal keyCollection As System.Management.ManagementPath, ByVal keyStats As System.Management.ManagementPath) As String
            Dim strPath As System.String = "root\CimV2:Win32_NamedJobObjectStatistics"
-           strPath = String.Concat(strPath, String.Concat(".Collection=", keyCollection.ToString))
-           strPath = String.Concat(strPath, String.Concat(",Stats=", keyStats.ToString))
+           strPath = String.Concat(strPath, String.Concat(".Collection=", String.Concat("""", keyCollection.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
+           strPath = String.Concat(strPath, String.Concat(",Stats=", String.Concat("""", keyStats.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
            Return strPath
        End Function
 
@@ -460,10 +460,10 @@ Public Class NamedJobObjectStatistics
            Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
                ObjectCollection.CopyTo(array, index)
                Dim nCtr As Integer
-               ' The raw objects are copied into the array first, then each slot is replaced by a
-               ' wrapper around the object it holds, so callers receive NamedJobObjectStatistics
+               ' The raw objects are copied into the array first, then each copied slot is replaced
+               ' by a wrapper around the object it holds, so callers receive NamedJobObjectStatistics
                ' items rather than ManagementObject items.
-               For nCtr = 0 To array.Length - 1
+               For nCtr = index To index + ObjectCollection.Count - 1
                    array.SetValue(New NamedJobObjectStatistics(CType(array.GetValue(nCtr), System.Management.ManagementObject)), nCtr)
                Next
            End Sub
