@@ -152,7 +152,7 @@ Public Class NetworkAdapterConfiguration
                 If (curObj.ClassPath Is Nothing) = False Then
                     strRet = CType(curObj("__CLASS"), String)
                     If (strRet Is Nothing) _
-                        OrElse (strRet Is String.Empty) Then
+                        OrElse (strRet = String.Empty) Then
                         ' An object without a readable class name still reports the fixed class
                         ' name, so callers never receive Nothing.
                         strRet = CreatedClassName
@@ -1048,6 +1048,9 @@ Public Class NetworkAdapterConfiguration
     ". The values in this array correspond to the elements in the IPXNetworkNumber.")> Public ReadOnly Property IPXFrameType() As IPXFrameTypeValues()
         Get
             Dim array As System.Array = CType(curObj("IPXFrameType"), System.Array)
+            If (array Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrCounter As Int32
             Dim arrEnumVals() As IPXFrameTypeValues
             ' An empty WMI array gives an empty result, because ReDim with an upper bound of -1
@@ -1870,9 +1873,9 @@ Public Class NetworkAdapterConfiguration
         ' sub-second part.
         tempDateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks times 1000 over 10,000 is ticks over 10, which is microseconds. For example,
-        ' 1,234,567 ticks gives 123456.7, which CLng rounds to 123457.
+        ' 1,234,567 ticks gives 123456, as the integer division drops the rest.
         Dim microsec As Int64 = CLng((([date].Ticks - tempDateTime.Ticks) * 1000) _
-                        / CDbl(10000))
+                        \ 10000)
         Dim tempString As String
         tempString = microsec.ToString
         ' Keeps the fraction field at most six characters wide, the width ToDateTime reads.
@@ -3138,8 +3141,8 @@ Public Class NetworkAdapterConfiguration
         ''' </summary>
         Public Sub CopyTo(ByVal [array] As System.Array, ByVal index As Int32) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo([array], index)
-            Dim i As Int32 = 0
-            Do While (i < [array].Length)
+            Dim i As Int32 = index
+            Do While (i < index + ObjectCollection.Count)
                 ' Each wrapper runs the class check, which reads the item's __CLASS.
                 [array].SetValue(New NetworkAdapterConfiguration(CType([array].GetValue(i), ManagementObject)), i)
                 i = (i + 1)
