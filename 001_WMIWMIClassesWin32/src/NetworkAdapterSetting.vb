@@ -202,7 +202,7 @@ Public Class NetworkAdapterSetting
 				' is also used when __CLASS is Nothing or String.Empty.
 				strRet = CType(curObj("__CLASS"),String)
 				If ((strRet Is Nothing)  _
-							OrElse (strRet Is String.Empty)) Then
+							OrElse (strRet = String.Empty)) Then
 					strRet = CreatedClassName
 				End If
 			End If
@@ -396,11 +396,12 @@ Public Class NetworkAdapterSetting
 	'''</summary>
 	Private Shared Function ConstructPath(ByVal keyElement As ManagementPath, ByVal keySetting As ManagementPath) As String
 		' Worked example: for keys P1 and P2 the result is
-		' root\CimV2:Win32_NetworkAdapterSetting.Element=P1,Setting=P2. Both keys are
+		' root\CimV2:Win32_NetworkAdapterSetting.Element="P1",Setting="P2", with backslashes
+		' and quotes inside each key escaped. Both keys are
 		' required, because ToString is called on each of them.
 		Dim strPath As String = "root\CimV2:Win32_NetworkAdapterSetting"
-		strPath = (strPath + (".Element=" + keyElement.ToString))
-		strPath = (strPath + (",Setting=" + keySetting.ToString))
+		strPath = (strPath + (".Element=""" + keyElement.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+		strPath = (strPath + (",Setting=""" + keySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
 		Return strPath
 	End Function
 	
@@ -581,7 +582,7 @@ Public Class NetworkAdapterSetting
 			' wrappers. The array must therefore accept NetworkAdapterSetting values.
 			Me.ObjectCollection.CopyTo(array, index)
 			Dim i As Integer = 0
-			For i = 0 To (array.Length - 1)
+			For i = index To (index + Me.ObjectCollection.Count - 1)
 				array.SetValue(New NetworkAdapterSetting(CType(array.GetValue(i),ManagementObject)), i)
 			Next i
 		End Sub
