@@ -121,7 +121,7 @@ Public Class NetworkClient
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CStr(Me.curObj("__CLASS"))
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -484,7 +484,7 @@ Public Class NetworkClient
         Dim dtMicrosec As Date = initializer
         ' Subtracts the whole-second value to get the sub-second ticks, then divides by 10 to
         ' get microseconds. For example, 1234560 ticks give 123456.
-        Dim microsec As Long = CType(((([date].Ticks - dtMicrosec.Ticks)*1000)/10000),Long)
+        Dim microsec As Long = CType(((([date].Ticks - dtMicrosec.Ticks)*1000)\10000),Long)
         sign = microsec.ToString
         ' The microsecond field is limited to six characters so the total length stays at 25.
         If (sign.Length > 6) Then
@@ -523,7 +523,7 @@ Public Class NetworkClient
     Private Overloads Shared Function ConstructPath(ByVal keyName As String) As String
         Dim strPath As String = "root\CimV2:Win32_NetworkClient"
         strPath = (strPath + ".Name="+"""")
-        strPath = (strPath + (keyName + """"))
+        strPath = (strPath + (keyName.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -663,7 +663,7 @@ Public Class NetworkClient
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New NetworkClient(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
