@@ -46,8 +46,8 @@ Public Class NetworkConnection
  End Sub
 
  Public Sub New(ByVal keyName As String)
-  ' keyName becomes the Name key of the path, for example "\\srv (x:)" gives
-  ' root\CimV2:Win32_NetworkConnection.Name="\\srv (x:)".
+  ' keyName becomes the Name key of the path with backslashes and quotes escaped, for example "\\srv (x:)" gives
+  ' root\CimV2:Win32_NetworkConnection.Name="\\\\srv (x:)".
   Me.New(CType(Nothing, ManagementScope), New ManagementPath(ConstructPath(keyName)), CType(Nothing, ObjectGetOptions))
  End Sub
 
@@ -146,7 +146,7 @@ Dim strRet As String = CreatedClassName
 If Not (curObj Is Nothing) Then
 	If Not (curObj.ClassPath Is Nothing) Then
 		strRet = CType(curObj("__CLASS"), String)
-		If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+		If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
 			strRet = CreatedClassName
 		End If
 	End If
@@ -758,7 +758,7 @@ End Function
         retDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Converts the sub-second ticks to microseconds. 1,234,560 ticks times 1000, divided
         ' by 10,000 ticks per millisecond, gives 123,456.
-        tempMs = CType(((([date].Ticks - retDate.Ticks) * 1000) / TimeSpan.TicksPerMillisecond),Long)
+        tempMs = CType(((([date].Ticks - retDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond),Long)
         tempString = tempMs.ToString()
 
         ' Keeps the microsecond field at six characters so the total length stays 25.
@@ -808,8 +808,8 @@ End Sub
 '**************************************
 Private Shared Function ConstructPath(ByVal keyName As String) As String
 Dim strPath As String = "root\CimV2:Win32_NetworkConnection"
-' keyName is inserted unchanged between the double quotes of the Name key.
-strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName, """"))))
+' keyName is inserted between the double quotes of the Name key with each backslash and quote escaped.
+strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
 Return strPath
 End Function
 
@@ -973,7 +973,7 @@ End Sub
      Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
          ObjectCollection.CopyTo(array, index)
          Dim count As Integer
-         For count = 0 To array.Length - 1
+         For count = index To index + ObjectCollection.Count - 1
              array.SetValue(New NetworkConnection(CType(array.GetValue(count),ManagementObject)), count)
          Next count
      End Sub
@@ -1168,11 +1168,11 @@ FILE_EXECUTE_file_or_FILE_TRAVERSE_directory_ = 32
 FILE_DELETE_CHILD_directory_ = 64
 FILE_READ_ATTRIBUTES = 128
 FILE_WRITE_ATTRIBUTES = 256
-DELETE = 512
-READ_CONTROL = 1024
-WRITE_DAC = 2048
-WRITE_OWNER = 4096
-SYNCHRONIZE = 8192
+DELETE = 65536
+READ_CONTROL = 131072
+WRITE_DAC = 262144
+WRITE_OWNER = 524288
+SYNCHRONIZE = 1048576
 End Enum
 
 #End Region
