@@ -145,7 +145,7 @@ Public Class NetworkLoginProfile
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -1000,7 +1000,7 @@ Public Class NetworkLoginProfile
         ' 10), give microseconds. 2300 leftover ticks become 230, written as "000230".
         Dim microsec As Long = (CType(((([date].Ticks - (New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks)  _
                         * 1000)  _
-                        / 10000),Long))
+                        \ 10000),Long))
         tempString = microsec.ToString
         ' Keeps the microsecond field at six characters so the whole string stays 25
         ' characters long.
@@ -1139,8 +1139,8 @@ Public Class NetworkLoginProfile
     Private Shared Function ConstructPath(ByVal keyName As String) As String
         Dim strPath As String = "root\CimV2:Win32_NetworkLoginProfile"
         ' Example: keyName "abc" gives root\CimV2:Win32_NetworkLoginProfile.Name="abc". The
-        ' key text is placed between the double quotes unchanged.
-        strPath = String.Concat(strPath, ".Name="& Global.Microsoft.VisualBasic.ChrW(34), keyName, """")
+        ' key text is placed between the double quotes with backslashes and quotes escaped.
+        strPath = String.Concat(strPath, ".Name="& Global.Microsoft.VisualBasic.ChrW(34), keyName.Replace("\", "\\").Replace("""", "\"""), """")
         Return strPath
     End Function
     
@@ -1282,7 +1282,7 @@ Public Class NetworkLoginProfile
             ' wrapper. The array's element type must hold both, for example Object().
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New NetworkLoginProfile(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
@@ -1502,41 +1502,41 @@ Public Class NetworkLoginProfile
         
         Account_Disabled = 2
         
-        Home_Dir_Required = 4
+        Home_Dir_Required = 8
         
-        Lockout = 8
+        Lockout = 16
         
-        Password_Not_Required = 16
+        Password_Not_Required = 32
         
-        Paswword_Can_t_Change = 32
+        Paswword_Can_t_Change = 64
         
-        Encrypted_Test_Password_Allowed = 64
+        Encrypted_Test_Password_Allowed = 128
         
-        Temp_Duplicate_Account = 128
+        Temp_Duplicate_Account = 256
         
-        Normal_Account = 256
+        Normal_Account = 512
         
-        InterDomain_Trust_Account = 512
+        InterDomain_Trust_Account = 2048
         
-        WorkStation_Trust_Account = 1024
+        WorkStation_Trust_Account = 4096
         
-        Server_Trust_Account = 2048
+        Server_Trust_Account = 8192
         
-        Don_t_Expire_Password = 4096
+        Don_t_Expire_Password = 65536
         
-        MNS_Logon_Account = 8192
+        MNS_Logon_Account = 131072
         
-        Smartcard_Required = 16384
+        Smartcard_Required = 262144
         
-        Trusted_For_Delegation = 32768
+        Trusted_For_Delegation = 524288
         
-        Not_Delegated = 65536
+        Not_Delegated = 1048576
         
-        Use_DES_Key_Only = 131072
+        Use_DES_Key_Only = 2097152
         
-        Don_t_Require_Preauthorization = 262144
+        Don_t_Require_Preauthorization = 4194304
         
-        Password_Expired = 524288
+        Password_Expired = 8388608
     End Enum
     
     ''' <summary>
