@@ -164,7 +164,7 @@ Public Class OSRecoveryConfiguration
             ' __CLASS, falls back to CreatedClassName.
             If (Not (curObj) Is Nothing) AndAlso (Not (curObj.ClassPath) Is Nothing) Then
                 strRet = CType(curObj("__CLASS"),String)
-                If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -929,7 +929,7 @@ Public Class OSRecoveryConfiguration
         ' root\CimV2:Win32_OSRecoveryConfiguration.Name="Sample".
         Dim strPath As String
         strPath = "root\CimV2:Win32_OSRecoveryConfiguration"
-        strPath = (strPath & ".Name=" & """" & keyName & """")
+        strPath = (strPath & ".Name=" & """" & keyName.Replace("\", "\\").Replace("""", "\""") & """")
         Return strPath
     End Function
     
@@ -1077,8 +1077,9 @@ Public Class OSRecoveryConfiguration
         
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Dim lastIndex As Integer = (index + Me.ObjectCollection.Count)
+            Do While (i < lastIndex)
                 ' The base CopyTo fills the array with raw ManagementObject entries, and this loop
                 ' then replaces each slot with a wrapper. Each element is cast to
                 ' ManagementObject, so every slot the loop visits must hold one.
