@@ -163,7 +163,7 @@ Public Class OperatingSystemAutochkSetting
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -350,13 +350,17 @@ Public Class OperatingSystemAutochkSetting
 ''	Construct path for the given key properties
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Private Shared Function ConstructPath(keyElement As System.Management.ManagementPath, keySetting As System.Management.ManagementPath) As String
-        ' Key values go in exactly as given, with no quoting or escaping. For example, Element
-        ' "A" and Setting "B" give
-        ' "root\CimV2:Win32_OperatingSystemAutochkSetting.Element=A,Setting=B". Neither key
+        ' Key values are wrapped in double quotes, with backslashes and double quotes inside
+        ' them escaped by a backslash. For example, Element A and Setting B give
+        ' root\CimV2:Win32_OperatingSystemAutochkSetting.Element="A",Setting="B". Neither key
         ' may be Nothing, because ToString is called on both.
         Dim strPath As String = "root\CimV2:Win32_OperatingSystemAutochkSetting"
-        strPath = String.Concat(strPath, String.Concat(".Element=", String.Concat(keyElement.ToString, String.Concat(",Setting=", keySetting.ToString))))
+        strPath = String.Concat(strPath, String.Concat(".Element=", String.Concat(QuoteKey(keyElement.ToString), String.Concat(",Setting=", QuoteKey(keySetting.ToString)))))
         Return strPath
+    End Function
+    
+    Private Shared Function QuoteKey(value As String) As String
+        Return String.Concat("""", value.Replace("\", "\\").Replace("""", "\"""), """")
     End Function
     
     '''''''''''''''''''''''''''''''''''''''''''''''
@@ -522,8 +526,9 @@ Public Class OperatingSystemAutochkSetting
         Public Sub CopyTo(array As System.Array, index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            i = 0
-            Do While (i < array.Length)
+            Dim lastIndex As Integer = (index + ObjectCollection.Count)
+            i = index
+            Do While (i < lastIndex)
                 array.SetValue(New OperatingSystemAutochkSetting(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
