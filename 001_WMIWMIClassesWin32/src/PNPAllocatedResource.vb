@@ -126,7 +126,7 @@ Public Class PNPAllocatedResource
 					' derived class. If it reports none, this falls back to the class this
 					' wrapper targets.
 					strRet = CType(curObj("__CLASS"),String)
-					If ((strRet Is Nothing) OrElse (strRet Is String.Empty))  then
+					If ((strRet Is Nothing) OrElse (strRet = String.Empty))  then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -296,13 +296,14 @@ Public Class PNPAllocatedResource
 	End Sub
 	
 	''' <summary>
-	''' Builds the key path from both references as their ToString text. For example, keys A and
-	''' B give root\CimV2:Win32_PNPAllocatedResource.Antecedent=A,Dependent=B.
+	''' Builds the key path from both references as their ToString text, quoted with backslashes
+	''' and quotes escaped. For example, keys A and B give
+	''' root\CimV2:Win32_PNPAllocatedResource.Antecedent="A",Dependent="B".
 	''' </summary>
 	Private Shared Function ConstructPath(keyAntecedent as System.Management.ManagementPath, keyDependent as System.Management.ManagementPath) as string
 		Dim strPath as string = "root\CimV2:Win32_PNPAllocatedResource"
-		strPath = string.Concat(strPath, ".Antecedent=" + keyAntecedent.ToString())
-		strPath = string.Concat(strPath, ",Dependent=" + keyDependent.ToString())
+		strPath = string.Concat(strPath, ".Antecedent=""" + keyAntecedent.ToString().Replace("\", "\\").Replace("""", "\""") + """")
+		strPath = string.Concat(strPath, ",Dependent=""" + keyDependent.ToString().Replace("\", "\\").Replace("""", "\""") + """")
 		Return strPath
 	End Function
 	
@@ -426,9 +427,10 @@ Public Class PNPAllocatedResource
 		End Property
 		
 		Public Sub CopyTo(array as system.Array, index as integer) Implements ICollection.CopyTo
-			Dim j as Integer = 0
+			Dim j as Integer = index
+			Dim last as Integer = index + ObjectCollection.Count
 			ObjectCollection.CopyTo(array, index)
-			Do While(j < array.Length)
+			Do While(j < last)
 				array.SetValue(New PNPAllocatedResource(CType(array.GetValue(j),ManagementObject)), j)
 				j = CType((j + 1),int32)
 			Loop
