@@ -137,7 +137,7 @@ Public Class PNPEntity
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -539,6 +539,9 @@ Public Class PNPEntity
             ' Each element is converted through Int32, and the result array has the same
             ' length and order as the source. An empty source gives an empty result.
             Dim arrEnumVals As System.Array = CType(Me.curObj("PowerManagementCapabilities"),System.Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrRetEnumVals(arrEnumVals.Length-1) As PowerManagementCapabilitiesValues
             Dim i As Integer = 0
             Do While (i < arrEnumVals.Length)
@@ -881,7 +884,7 @@ Public Class PNPEntity
         ' gives 250000.
         Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) _
                         * 1000)  _
-                        / 10000),Long)
+                        \ 10000),Long)
         tempString = microsec.ToString
         ' This keeps the fraction field at exactly 6 characters, so the total stays at 14 + 1
         ' + 6 + 4 = 25, the length ToDateTime requires.
@@ -930,12 +933,12 @@ Public Class PNPEntity
     
     ''' <summary>
     ''' This builds a path of the form
-    ''' root\CimV2:Win32_PNPEntity.DeviceID="&lt;keyDeviceID&gt;". The key is inserted as given
-    ''' between double quotes.
+    ''' root\CimV2:Win32_PNPEntity.DeviceID="&lt;keyDeviceID&gt;". The key is inserted between
+    ''' double quotes, with backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
         Dim strPath As String = "root\CimV2:Win32_PNPEntity"
-        strPath = String.Concat(strPath, ".DeviceID=", Chr(34), keyDeviceID, Chr(34))
+        strPath = String.Concat(strPath, ".DeviceID=", Chr(34), keyDeviceID.Replace("\", "\\").Replace("""", "\"""), Chr(34))
         Return strPath
     End Function
     
@@ -1109,8 +1112,9 @@ Public Class PNPEntity
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Dim lastIndex As Integer = (index + Me.ObjectCollection.Count)
+            Do While (i < lastIndex)
                 array.SetValue(New PNPEntity(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
@@ -1442,9 +1446,9 @@ Public Class PNPEntity
         
         Reinstall_the_drivers_for_this_device_ = 18
         
-        Failure_using_the_VxD_loader_ = 19
+        Failure_using_the_VxD_loader_ = 20
         
-        Your_registry_might_be_corrupted_ = 20
+        Your_registry_might_be_corrupted_ = 19
         
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         
