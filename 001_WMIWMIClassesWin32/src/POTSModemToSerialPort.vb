@@ -138,7 +138,7 @@ Public Class POTSModemToSerialPort
                    If Not (curObj.ClassPath Is Nothing) Then
                        strRet = CStr(curObj("__CLASS"))
                        If ((strRet Is Nothing) _
-                                   OrElse (strRet Is String.Empty)) Then
+                                   OrElse (strRet = String.Empty)) Then
                            strRet = CreatedClassName
                        End If
                    End If
@@ -455,15 +455,15 @@ Public Class POTSModemToSerialPort
 
 	''' <summary>
 	''' For example, key paths A and D give
-	''' "root\CimV2:Win32_POTSModemToSerialPort.Antecedent=A,Dependent=D". Both keys must be
-	''' non-Nothing, since ToString is called on each, and their text is inserted without added
-	''' quoting.
+	''' "root\CimV2:Win32_POTSModemToSerialPort.Antecedent="A",Dependent="D"". Both keys must be
+	''' non-Nothing, since ToString is called on each, and their text is inserted in double quotes
+	''' with backslashes and quotes escaped.
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyAntecedent As ManagementPath, ByVal keyDependent As ManagementPath) As String
 		Dim strPath As String
 		strPath = "root\CimV2:Win32_POTSModemToSerialPort"
-		strPath = String.Concat(strPath, (".Antecedent=" + keyAntecedent.ToString))
-		strPath = String.Concat(strPath, (",Dependent=" + keyDependent.ToString))
+		strPath = String.Concat(strPath, (".Antecedent=""" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+		strPath = String.Concat(strPath, (",Dependent=""" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
 		Return strPath
 	End Function 'ConstructPath
 
@@ -610,7 +610,7 @@ Public Class POTSModemToSerialPort
            Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
                ObjectCollection.CopyTo(array, index)
                Dim i As Integer
-               For i = 0 To array.Length - 1 Step i + 1
+               For i = index To index + ObjectCollection.Count - 1 Step 1
                    array.SetValue(New POTSModemToSerialPort(CType(array.GetValue(i), ManagementObject)), i)
                Next i
            End Sub
