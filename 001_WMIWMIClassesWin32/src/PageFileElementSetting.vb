@@ -143,7 +143,7 @@ Public Class PageFileElementSetting
             If Not (curObj Is Nothing) Then
                 If Not (curObj.ClassPath Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                    If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -331,13 +331,13 @@ Public Class PageFileElementSetting
 
     Private Shared Function ConstructPath(keyElement As ManagementPath, _
                                           keySetting As ManagementPath) As String
-        ' The namespace is fixed here whatever scope the caller passes. The key values go in
-        ' exactly as each ManagementPath prints itself, for example
-        ' "root\CimV2:Win32_PageFileElementSetting.Element=<element path>,Setting=<setting
-        ' path>".
+        ' The namespace is fixed here whatever scope the caller passes. Each key value is the
+        ' path the ManagementPath prints, quoted with its backslashes and quotes escaped, for example
+        ' "root\CimV2:Win32_PageFileElementSetting.Element="<element path>",Setting="<setting
+        ' path>"".
         Dim strPath As String = "root\CimV2:Win32_PageFileElementSetting"
-        strPath = strPath + ".Element=" + keyElement.ToString()
-        strPath = strPath + ",Setting=" + keySetting.ToString()
+        strPath = strPath + ".Element=""" + keyElement.ToString().Replace("\", "\\").Replace("""", "\""") + """"
+        strPath = strPath + ",Setting=""" + keySetting.ToString().Replace("\", "\\").Replace("""", "\""") + """"
         Return strPath
     End Function
 
@@ -481,8 +481,8 @@ Public Class PageFileElementSetting
             ' must be able to hold PageFileElementSetting values, for example an Object array.
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            ' Runs over the whole array from slot 0, not only the slots filled from index on.
-            For i = 0 To array.Length - 1 Step 1
+            ' Runs only over the slots filled from index on.
+            For i = index To index + ObjectCollection.Count - 1 Step 1
                 array.SetValue(New PageFileElementSetting(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
