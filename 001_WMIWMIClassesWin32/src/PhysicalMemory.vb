@@ -146,7 +146,7 @@ Public Class PhysicalMemory
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -1331,8 +1331,8 @@ Public Class PhysicalMemory
         ' past the whole second.
         Dim dummyDate As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks past the whole second divided by 10 give microseconds. 1,234,567 extra ticks
-        ' give 123,456.7, which rounds to 123,457; Math.Round rounds halves to even.
-        Dim microsec As Long = CType(Math.Round((([date].Ticks - dummyDate.Ticks) * 1000 / 10000)),Long)
+        ' give 123,456, as the integer division drops the rest.
+        Dim microsec As Long = CType((([date].Ticks - dummyDate.Ticks) * 1000 \ 10000),Long)
         Dim tempString As String = microsec.ToString
         ' At most six characters are kept, so the microsecond field cannot push the result
         ' past 25 characters.
@@ -1487,9 +1487,9 @@ Public Class PhysicalMemory
     
     Private Shared Function ConstructPath(ByVal keyTag As String) As String
         Dim strPath As String = "root\CimV2:Win32_PhysicalMemory"
-        ' keyTag goes in verbatim between double quotes, with no characters escaped. "Physical
+        ' keyTag goes in between double quotes, with backslashes and quotes escaped. "Physical
         ' Memory 0" gives root\CimV2:Win32_PhysicalMemory.Tag="Physical Memory 0".
-        strPath = String.Concat(strPath, ".Tag=", """", keyTag, """")
+        strPath = String.Concat(strPath, ".Tag=", """", keyTag.Replace("\", "\\").Replace("""", "\"""), """")
         Return strPath
     End Function
     
@@ -1762,7 +1762,7 @@ Public Class PhysicalMemory
             ' wrapper. The array's element type must accept both, for example Object().
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To (array.Length - 1)
+            For i = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New PhysicalMemory(CType(array.GetValue(i),ManagementObject)), i)
             Next i
         End Sub
