@@ -133,7 +133,7 @@ Public Class PingStatus
 				If (Not curObj.ClassPath Is Nothing) Then
 					strRet = CType(curObj("__CLASS"), String)
 					If ((strRet Is Nothing) _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -973,13 +973,14 @@ Public Class PingStatus
 		Dim strPath As String
 		strPath = "root\CimV2:Win32_PingStatus"
 		' Builds a key-based object path that lists all eleven keys in a fixed order. String
-		' keys go inside double quotes exactly as given, and Booleans print through ToString.
+		' keys go inside double quotes with backslashes and quotes escaped, and Booleans print
+		' through ToString.
 		' For example, Address "host1", BufferSize 32, Timeout 4000, TimeToLive 80,
 		' SourceRoute "" and every other key 0 or False gives:
 		strPath = (strPath + ("." _
 					+ ("Address=" _
 					+ ("""" _
-					+ (keyAddress + """")))))
+					+ (keyAddress.Replace("\", "\\").Replace("""", "\""") + """")))))
 		strPath = (strPath + ("," _
 					+ ("BufferSize=" _
 					+ (keyBufferSize.ToString + ("," _
@@ -991,7 +992,7 @@ Public Class PingStatus
 					+ (keyResolveAddressNames.ToString + ("," _
 					+ ("SourceRoute=" _
 					+ ("""" _
-					+ (keySourceRoute + ("""" _
+					+ (If(keySourceRoute, "").Replace("\", "\\").Replace("""", "\""") + ("""" _
 					+ (",SourceRouteType=" _
 					+ (keySourceRouteType.ToString + (",Timeout=" _
 					+ (keyTimeout.ToString + (",TimestampRoute=" _
@@ -1112,7 +1113,7 @@ Public Class PingStatus
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
 			Dim I As Integer
-			For I = 0 To array.Length - 1
+			For I = index To index + ObjectCollection.Count - 1
 				array.SetValue(New PingStatus(CType(array.GetValue(I), ManagementObject)), I)
 			Next
 		End Sub
