@@ -142,7 +142,7 @@ Public Class PNPDevice
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -323,10 +323,11 @@ Public Class PNPDevice
     Private Shared Function ConstructPath(ByVal keySameElement As ManagementPath, ByVal keySystemElement As ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_PNPDevice"
         ' Example: key paths A and B give
-        ' "root\CimV2:Win32_PNPDevice.SameElement=A,SystemElement=B". Both keys must be
-        ' non-Nothing, since ToString is called on each.
-        strPath = (strPath + ("." + ("SameElement=" + keySameElement.ToString)))
-        strPath = (strPath + ("," + ("SystemElement=" + keySystemElement.ToString)))
+        ' root\CimV2:Win32_PNPDevice.SameElement="A",SystemElement="B", each quoted with its
+        ' backslashes and quotes escaped. Both keys must be non-Nothing, since ToString is
+        ' called on each.
+        strPath = (strPath + ("." + ("SameElement=""" + keySameElement.ToString.Replace("\", "\\").Replace("""", "\""") + """")))
+        strPath = (strPath + ("," + ("SystemElement=""" + keySystemElement.ToString.Replace("\", "\\").Replace("""", "\""") + """")))
         Return strPath
     End Function
     
@@ -467,11 +468,11 @@ Public Class PNPDevice
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ' ManagementObjects are copied first, and then each slot the loop visits is cast to
             ' ManagementObject and replaced by a PNPDevice wrapper. The target array must
-            ' therefore accept PNPDevice values, such as an Object array, and hold only the copied
-            ' items.
+            ' therefore accept PNPDevice values, such as an Object array. Only the copied slots
+            ' are visited.
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New PNPDevice(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
