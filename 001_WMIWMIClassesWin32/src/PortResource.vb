@@ -142,7 +142,7 @@ Public Class PortResource
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -594,8 +594,8 @@ Public Class PortResource
         End If
         initializer = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks after the whole second, divided by 10, give microseconds. 1,234,567 ticks
-        ' become 123456.7, and the conversion to Long rounds that to 123457.
-        Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) * 1000) / 10000),Long)
+        ' become 123456, as the integer division drops the rest.
+        Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) * 1000) \ 10000),Long)
         tempString = microsec.ToString
         ' Keeps at most six digits, so the field width stays fixed at six.
         If (tempString.Length > 6) Then
@@ -762,11 +762,11 @@ Public Class PortResource
         End Property
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            ' The raw ManagementObjects are copied first. Each slot is then replaced in place by a
+            ' The raw ManagementObjects are copied first. Each copied slot is then replaced in place by a
             ' PortResource wrapper around it.
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
                 array.SetValue(New PortResource(CType(array.GetValue(i),ManagementObject)), i)
                 i = (i + 1)
             Loop
