@@ -117,7 +117,7 @@ Public Class PortableBattery
 			If Not curObj Is Nothing Then
 				If Not curObj.ClassPath Is Nothing Then
 					strRet = CType(curObj("__CLASS"), String)
-					If strRet Is Nothing OrElse strRet Is String.Empty Then
+					If strRet Is Nothing OrElse strRet = String.Empty Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -410,8 +410,8 @@ Public Class PortableBattery
 		Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
 		This_device_is_asking_for_an_unknown_resource_type_ = 17
 		Reinstall_the_drivers_for_this_device_ = 18
-		Failure_using_the_VxD_loader_ = 19
-		Your_registry_might_be_corrupted_ = 20
+		Failure_using_the_VxD_loader_ = 20
+		Your_registry_might_be_corrupted_ = 19
 		System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
 		This_device_is_disabled_ = 22
 		System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
@@ -840,9 +840,12 @@ Public Class PortableBattery
 	DescriptionAttribute("Indicates the specific power-related capabilities of the logical device. The array values, 0=""Unknown"", 1=""Not Supported"" and 2=""Disabled"" are self-explanatory. The value, 3=""Enabled"" indicates that the power management features are currently enabled but the exact feature set is unknown or the information is unavailable. ""Power Saving Modes Entered Automatically"" (4) describes that a device can change its power state based on usage or other criteria. ""Power State Settable"" (5) indicates that the SetPowerState method is supported. ""Power Cycling Supported"" (6) indicates that the SetPowerState method can be invoked with the PowerState input variable set to 5 (""Power Cycle""). ""Timed Power On Supported"" (7) indicates that the SetPowerState method can be invoked with the PowerState input variable set to 5 (""Power Cycle"") and the Time parameter set to a specific date and time, or interval, for power-on.")> _
 	Public ReadOnly Property PowerManagementCapabilities() As PowerManagementCapabilitiesValues()
 		Get
-			' There is no null branch here. Each element goes through Int32 into the enum, and 0
+			' A missing value reads Nothing. Each element goes through Int32 into the enum, and 0
 			' means Unknown in this enum rather than a missing value.
 			Dim arrEnumVals As System.Array = CType(curObj("PowerManagementCapabilities"),System.Array)
+			If (arrEnumVals Is Nothing) Then
+				Return Nothing
+			End If
 			Dim arrRet(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
 			Dim c As Integer = 0
 			c = 0
@@ -1267,7 +1270,7 @@ Public Class PortableBattery
 	Dim tickString as string = String.Empty
 	' Ticks past the whole second, times 1000, divided by 10,000 ticks per millisecond, gives
 	' microseconds. Half a second is 5,000,000 ticks, which becomes 500000.
-	milliseconds = ([date].Ticks - (new DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks) * 1000 / TimeSpan.TicksPerMillisecond
+	milliseconds = ([date].Ticks - (new DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks) * 1000 \ TimeSpan.TicksPerMillisecond
 	tickString = (milliseconds.ToString())
 	' This keeps the fraction at six characters, so together with the dot and the four-character
 	' offset the result stays 25 long.
@@ -1355,8 +1358,8 @@ Public Class PortableBattery
 		strPath = "root\CimV2:Win32_PortableBattery"
 		' For example, "Portable Battery" gives
 		' root\CimV2:Win32_PortableBattery.DeviceID="Portable Battery". The key is inserted
-		' verbatim between the quotes.
-		strPath = String.Concat(strPath, String.Concat(".DeviceID=", String.Concat("""",String.Concat(keyDeviceID,""""))))
+		' between the quotes with backslashes and quotes escaped.
+		strPath = String.Concat(strPath, String.Concat(".DeviceID=", String.Concat("""",String.Concat(keyDeviceID.Replace("\", "\\").Replace("""", "\"""),""""))))
 		Return strPath
 	End Function
 	
@@ -1511,7 +1514,7 @@ Public Class PortableBattery
 			' Object(). Raw objects are copied first and then replaced in place by wrappers.
 			ObjectCollection.CopyTo(array, index)
 			Dim nCtr As Integer
-			For nCtr = 0 to array.Length - 1
+			For nCtr = index to index + ObjectCollection.Count - 1
 				array.SetValue(New PortableBattery(CType(array.GetValue(nCtr),ManagementObject)),nCtr)
 			Next
 		End Sub
