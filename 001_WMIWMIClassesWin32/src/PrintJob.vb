@@ -136,7 +136,7 @@ Public Class PrintJob
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = PrintJob.CreatedClassName
                     End If
                 End If
@@ -848,7 +848,7 @@ Public Class PrintJob
         ' "000500".
         Dim microsec As Long = CType(((([date].Ticks - dtTemp.Ticks) _
                         * 1000)  _
-                        / 10000),Long)
+                        \ 10000),Long)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the field to the six digits the format has room for, so the result stays 25
         ' characters long.
@@ -958,7 +958,7 @@ Public Class PrintJob
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyName As String) As String
         Dim strPath As String = "root\CimV2:Win32_PrintJob"
-        strPath = (strPath + ".Name=" + Global.Microsoft.VisualBasic.ChrW(34) + keyName + Global.Microsoft.VisualBasic.ChrW(34))
+        strPath = (strPath + ".Name=" + Global.Microsoft.VisualBasic.ChrW(34) + keyName.Replace("\", "\\").Replace("""", "\""") + Global.Microsoft.VisualBasic.ChrW(34))
         Return strPath
     End Function
     
@@ -1123,10 +1123,10 @@ Public Class PrintJob
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ' After this copy the array holds raw ManagementObject values. The loop then replaces
-            ' each slot with a PrintJob that wraps the object in it.
+            ' each slot the copy filled with a PrintJob that wraps the object in it.
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + Me.ObjectCollection.Count - 1
                 array.SetValue(New PrintJob(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next
         End Sub
