@@ -136,7 +136,7 @@ Public Class PrinterController
                     ' class or one derived from it.
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -504,11 +504,12 @@ Public Class PrinterController
     
     Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_PrinterController"
-        ' Builds the key path from the two references as their text appears. For example, keys
-        ' "A" and "D" give root\CimV2:Win32_PrinterController.Antecedent=A,Dependent=D. Both
+        ' Builds the key path from the two references, each quoted with its backslashes and
+        ' quotes escaped. For example, keys A and D give
+        ' root\CimV2:Win32_PrinterController.Antecedent="A",Dependent="D". Both
         ' keys must be non-null, or ToString throws.
-        strPath = (strPath + (".Antecedent=" + keyAntecedent.ToString))
-        strPath = (strPath + (",Dependent=" + keyDependent.ToString))
+        strPath = (strPath + (".Antecedent=""" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = (strPath + (",Dependent=""" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -637,8 +638,8 @@ Public Class PrinterController
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            nCtr = 0
-            Do While (nCtr < array.Length)
+            nCtr = index
+            Do While (nCtr < (index + ObjectCollection.Count))
                 ' After the raw copy, each element is replaced by a wrapper. The target array
                 ' must therefore accept both ManagementObject and PrinterController, for
                 ' example an Object array.
