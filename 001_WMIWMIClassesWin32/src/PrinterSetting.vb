@@ -134,7 +134,7 @@ Public Class PrinterSetting
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -305,13 +305,17 @@ Public Class PrinterSetting
     End Sub
     
     Private Shared Function ConstructPath(ByVal keyElement As System.Management.ManagementPath, ByVal keySetting As System.Management.ManagementPath) As String
-        ' Builds the two-key path, with each reference's text inserted as it is. For example,
+        ' Builds the two-key path, with each reference's text escaped and quoted. For example,
         ' Element "A" and Setting "B" give
-        ' "root\CimV2:Win32_PrinterSetting.Element=A,Setting=B".
+        ' "root\CimV2:Win32_PrinterSetting.Element="A",Setting="B"".
         Dim strPath As String = "root\CimV2:Win32_PrinterSetting"
-        strPath = String.Concat(strPath, String.Concat(".Element=", keyElement.ToString()))
-        strPath = String.Concat(strPath, String.Concat(",Setting=", keySetting.ToString()))
+        strPath = String.Concat(strPath, String.Concat(".Element=", QuoteKey(keyElement.ToString())))
+        strPath = String.Concat(strPath, String.Concat(",Setting=", QuoteKey(keySetting.ToString())))
         Return strPath
+    End Function
+    
+    Private Shared Function QuoteKey(ByVal value As String) As String
+        Return String.Concat("""", value.Replace("\", "\\").Replace("""", "\"""), """")
     End Function
     
     Public Shared Function GetInstances() As PrinterSettingCollection
@@ -443,7 +447,7 @@ Public Class PrinterSetting
             ' place. Its element type must hold both, such as an Object array.
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New PrinterSetting(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next
         End Sub
