@@ -174,7 +174,7 @@ Public Class PrinterShare
                     ' An empty or missing __CLASS, such as on an unbound object, falls back to
                     ' the generated class name rather than returning Nothing.
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = PrinterShare.CreatedClassName
                     End If
                 End If
@@ -348,13 +348,13 @@ Public Class PrinterShare
     ''' <summary>
     ''' Both keys must be non-Nothing, because ToString is called on each. For example,
     ''' antecedent text A and dependent text D give
-    ''' "root\CimV2:Win32_PrinterShare.Antecedent=A,Dependent=D". The key texts are appended
-    ''' exactly as ToString returns them.
+    ''' root\CimV2:Win32_PrinterShare.Antecedent="A",Dependent="D". The key texts are quoted,
+    ''' with their backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_PrinterShare"
-        strPath = String.Concat(strPath, (".Antecedent=" + keyAntecedent.ToString))
-        strPath = String.Concat(strPath, (",Dependent=" + keyDependent.ToString))
+        strPath = String.Concat(strPath, (".Antecedent=""" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = String.Concat(strPath, (",Dependent=""" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -520,7 +520,7 @@ Public Class PrinterShare
             ' example Object(). A PrinterShare() array cannot take the first copy.
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New PrinterShare(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next
         End Sub
