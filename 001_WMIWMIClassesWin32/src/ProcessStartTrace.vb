@@ -152,7 +152,7 @@ Public Class ProcessStartTrace
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -873,7 +873,7 @@ Public Class ProcessStartTrace
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To (array.Length - 1)
+            For i = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New ProcessStartTrace(CType(array.GetValue(i),System.Management.ManagementObject)), i)
             Next i
         End Sub
