@@ -116,7 +116,7 @@ Public Class ProcessStopTrace
                     strRet = CStr(curObj("__CLASS"))
                     ' Falls back to the fixed class name when the object reports no __CLASS
                     ' value.
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -598,8 +598,9 @@ Public Class ProcessStopTrace
             ' wrapper. So the target array's element type must accept both ManagementObject
             ' and ProcessStopTrace, for example Object().
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Dim last As Integer = index + ObjectCollection.Count
+            Do While (i < last)
                 array.SetValue(New ProcessStopTrace(CType(array.GetValue(i), ManagementObject)), i)
                 i = (i + 1)
             Loop
