@@ -315,7 +315,7 @@ Partial Public Class ProgramGroup
             ' types, for example Object().
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + ObjectCollection.Count - 1
                 array.SetValue(New ProgramGroup(CType(array.GetValue(nCtr), System.Management.ManagementObject)), nCtr)
             Next
         End Sub
@@ -482,7 +482,7 @@ Partial Public Class ProgramGroup
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -681,9 +681,9 @@ Partial Public Class ProgramGroup
         ' The namespace and class are fixed here, independent of any scope passed alongside
         ' the key.
         Dim strRet As String = "root\CimV2:Win32_ProgramGroup"
-        ' The key is placed between double quotes exactly as given. For example, "All
-        ' Users:Accessories" becomes .Name="All Users:Accessories".
-        strRet = strRet & ".Name=" & """" & keyName & """"
+        ' The key is placed between double quotes, with backslashes and quotes escaped. For
+        ' example, "All Users:Accessories" becomes .Name="All Users:Accessories".
+        strRet = strRet & ".Name=" & """" & keyName.Replace("\", "\\").Replace("""", "\""") & """"
         Return strRet
     End Function
 
