@@ -171,7 +171,7 @@ Public Class ProgramGroupContents
                     ' CreatedClassName.
                     strRet = CType(curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is System.String.Empty)) Then
+                                OrElse (strRet = System.String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -335,12 +335,13 @@ Public Class ProgramGroupContents
     End Sub
 
     Private Shared Function ConstructPath(ByVal keyGroupComponent As Management.ManagementPath, ByVal keyPartComponent As Management.ManagementPath) As String
-        ' Keys are appended as their ToString text. Keys A and B give
-        ' "root\CimV2:Win32_ProgramGroupContents.GroupComponent=A,PartComponent=B". A Nothing
+        ' Keys are appended as their ToString text, quoted, with backslashes and quotes escaped.
+        ' Keys A and B give
+        ' "root\CimV2:Win32_ProgramGroupContents.GroupComponent="A",PartComponent="B"". A Nothing
         ' key throws on ToString.
         Dim strPath As String = "root\CimV2:Win32_ProgramGroupContents"
-        strPath = (strPath + ".GroupComponent=" + keyGroupComponent.ToString())
-        strPath = (strPath + (",PartComponent=" + keyPartComponent.ToString()))
+        strPath = (strPath + ".GroupComponent=""" + keyGroupComponent.ToString().Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = (strPath + (",PartComponent=""" + keyPartComponent.ToString().Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
 
@@ -474,7 +475,7 @@ Public Class ProgramGroupContents
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + Me.ObjectCollection.Count - 1
                 array.SetValue(New ProgramGroupContents(CType(array.GetValue(nCtr), Management.ManagementObject)), nCtr)
             Next
         End Sub
