@@ -132,7 +132,7 @@ Public Class Proxy
                     ' below keeps the name at "Win32_Proxy" in that case.
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -323,9 +323,9 @@ Public Class Proxy
     Private Shared Function ConstructPath(ByVal keyServerName As String) As String
         Dim strPath As String = "root\CimV2:Win32_Proxy"
         ' Builds the object path from the key value. For example, "HOST1" gives
-        ' root\CimV2:Win32_Proxy.ServerName="HOST1". The value is placed between the quotes as
-        ' given.
-        strPath = String.Concat(strPath, String.Concat(".ServerName=", String.Concat("""", String.Concat(keyServerName, """"))))
+        ' root\CimV2:Win32_Proxy.ServerName="HOST1". The value is placed between the quotes, with
+        ' backslashes and quotes escaped.
+        strPath = String.Concat(strPath, String.Concat(".ServerName=", String.Concat("""", String.Concat(keyServerName.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
     
@@ -494,7 +494,7 @@ Public Class Proxy
             ' array.
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New Proxy(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next
         End Sub
