@@ -114,7 +114,7 @@ Public Class QuickFixEngineering
                     ' fixed name.
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -525,7 +525,7 @@ Public Class QuickFixEngineering
         Dim initializer As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks past the whole second are divided by 10 to give microseconds. For example,
         ' 2,500 ticks gives 250, which is written as "000250".
-        Dim microsec As Long = ((CType(([date].Ticks - initializer.Ticks), long) * 1000) / 10000)
+        Dim microsec As Long = ((CType(([date].Ticks - initializer.Ticks), long) * 1000) \ 10000)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
@@ -563,8 +563,8 @@ Public Class QuickFixEngineering
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyHotFixID As String, ByVal keyServicePackInEffect As String) As String
         Dim strPath As String = "root\CimV2:Win32_QuickFixEngineering"
-        strPath = String.Concat(strPath, String.Concat(".HotFixID=", String.Concat("""", String.Concat(keyHotFixID, """"))))
-        strPath = String.Concat(strPath, String.Concat(",ServicePackInEffect=", String.Concat("""", String.Concat(keyServicePackInEffect, """"))))
+        strPath = String.Concat(strPath, String.Concat(".HotFixID=", String.Concat("""", String.Concat(keyHotFixID.Replace("\", "\\").Replace("""", "\"""), """"))))
+        strPath = String.Concat(strPath, String.Concat(",ServicePackInEffect=", String.Concat("""", String.Concat(keyServicePackInEffect.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
     
@@ -691,8 +691,8 @@ Public Class QuickFixEngineering
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
                 array.SetValue(New QuickFixEngineering(CType(array.GetValue(i), ManagementObject)), i)
                 i = (i + 1)
             Loop
