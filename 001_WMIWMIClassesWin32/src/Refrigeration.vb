@@ -141,7 +141,7 @@ Public Class Refrigeration
                 If (curObj.ClassPath Is Nothing) = False Then
                     Dim strRet As String = CType(curObj("__CLASS"), String)
                     If ((strRet Is Nothing) = False) _
-                            AndAlso (strRet Is String.Empty) = False Then
+                            AndAlso (strRet = String.Empty) = False Then
                         Return strRet
                     End If
                 End If
@@ -385,8 +385,8 @@ Public Class Refrigeration
         Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
         This_device_is_asking_for_an_unknown_resource_type_ = 17
         Reinstall_the_drivers_for_this_device_ = 18
-        Failure_using_the_VxD_loader_ = 19
-        Your_registry_might_be_corrupted_ = 20
+        Failure_using_the_VxD_loader_ = 20
+        Your_registry_might_be_corrupted_ = 19
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         This_device_is_disabled_ = 22
         System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
@@ -693,6 +693,9 @@ Public Class Refrigeration
         Get
             Dim arrEnumVals As System.Array
             arrEnumVals = CType(curObj("PowerManagementCapabilities"), System.Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             Dim iCount As Integer = 0
             Dim retArr() As PowerManagementCapabilitiesValues
             ' The result has exactly as many entries as the WMI array, and an empty array
@@ -1079,7 +1082,7 @@ Public Class Refrigeration
         ' Ticks times 1000 over TicksPerMillisecond (10000) equals ticks / 10, that is,
         ' microseconds. For example, 1234560 ticks give 123456.
         Dim microsec As Long = (([date].Ticks - dtTemp.Ticks) * 1000) _
-                    / TimeSpan.TicksPerMillisecond
+                    \ TimeSpan.TicksPerMillisecond
         Dim strMicrosec As String = microsec.ToString
         ' Keeps at most six digits; the field is then left-padded to six.
         If (strMicrosec.Length > 6) Then
@@ -1139,12 +1142,12 @@ Public Class Refrigeration
 
     Private Shared Function ConstructPath(keyDeviceID As String) As String
         Dim strPath As String
-        ' Builds an object path keyed on DeviceID, with the key inserted as given. For
-        ' example, "ABC" gives root\CimV2:Win32_Refrigeration.DeviceID="ABC".
+        ' Builds an object path keyed on DeviceID, with the key quoted and its backslashes and
+        ' quotes escaped. For example, "ABC" gives root\CimV2:Win32_Refrigeration.DeviceID="ABC".
         strPath = "root\CimV2:Win32_Refrigeration"
         strPath = (((strPath + ".DeviceID=") _
                     + """") _
-                    + (keyDeviceID + """"))
+                    + (keyDeviceID.Replace("\", "\\").Replace("""", "\""") + """"))
         ConstructPath = strPath
         Exit Function
     End Function
@@ -1309,8 +1312,8 @@ Public Class Refrigeration
         Public Sub CopyTo(array As System.Array, index As Integer) Implements ICollection.CopyTo
             Dim i As Integer
             ObjectCollection.CopyTo(array, index)
-            For i = 0 To array.Length - 1
-                ' The raw ManagementObjects are copied first, then each slot is replaced with
+            For i = index To index + ObjectCollection.Count - 1
+                ' The raw ManagementObjects are copied first, then each copied slot is replaced with
                 ' a Refrigeration wrapper. The array's element type must therefore accept
                 ' both, as Object does.
                 array.SetValue(New Refrigeration(CType(array.GetValue(i), ManagementObject)), i)
