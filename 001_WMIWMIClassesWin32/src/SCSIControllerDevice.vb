@@ -33,7 +33,7 @@ Public Class SCSIControllerDevice
             If Not (curObj Is Nothing) Then
                 If Not (curObj.ClassPath Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -765,13 +765,13 @@ Public Class SCSIControllerDevice
 
     Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
         ' Builds a WMI object path from both keys in the fixed order Antecedent, then
-        ' Dependent, inserting the key texts exactly as ToString returns them. For keys whose
-        ' text is A and B, the result is
-        ' root\CimV2:Win32_SCSIControllerDevice.Antecedent=A,Dependent=B. Passing Nothing for
+        ' Dependent, inserting each key text as a quoted string with its backslashes and quotes
+        ' escaped. For keys whose text is A and B, the result is
+        ' root\CimV2:Win32_SCSIControllerDevice.Antecedent="A",Dependent="B". Passing Nothing for
         ' either key throws a NullReferenceException.
         Dim strPath As String = "root\CimV2:Win32_SCSIControllerDevice"
-        strPath = strPath & ".Antecedent=" & keyAntecedent.ToString()
-        strPath = strPath & ",Dependent=" & keyDependent.ToString()
+        strPath = strPath & ".Antecedent=""" & keyAntecedent.ToString().Replace("\", "\\").Replace("""", "\""") & """"
+        strPath = strPath & ",Dependent=""" & keyDependent.ToString().Replace("\", "\\").Replace("""", "\""") & """"
         Return strPath
     End Function
 
@@ -884,11 +884,12 @@ Public Class SCSIControllerDevice
         End Property
 
         Public Sub CopyTo(ByVal array As System.Array,ByVal index As Integer) Implements ICollection.CopyTo
-            ' Copies the raw WMI objects first, then replaces each slot with a wrapper around
+            ' Copies the raw WMI objects first, then replaces each copied slot with a wrapper around
             ' it. The array's element type therefore has to accept both, such as Object.
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Dim last As Integer = index + ObjectCollection.Count
+            Do While (i < last)
                 array.SetValue(New SCSIControllerDevice(CType(array.GetValue(i),ManagementObject)),i)
                 i = (i + 1)
             Loop
