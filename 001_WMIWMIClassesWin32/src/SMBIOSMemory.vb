@@ -138,7 +138,7 @@ Public Class SMBIOSMemory
             ' there is no object or no class value, as during construction.
             If (curObj IsNot Nothing) AndAlso (curObj.ClassPath IsNot Nothing) Then
                 strRet = CStr(curObj("__CLASS"))
-                If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -935,6 +935,9 @@ Public Class SMBIOSMemory
             ' Each raw element is converted to the enum in turn. Values outside 0 to 7 are kept as
             ' unnamed enum values.
             Dim arrEnumVals As System.Array = CType(curObj("PowerManagementCapabilities"),System.Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             Dim count As Integer = 0
             Dim arrEnumNames((arrEnumVals.Length) - 1) As PowerManagementCapabilitiesValues
             count = 0
@@ -1379,8 +1382,8 @@ Public Class SMBIOSMemory
         Dim dtTemp As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks past the whole second, times 1000 over TicksPerMillisecond, is the tick count
         ' divided by 10, which gives microseconds. For example, 1234560 leftover ticks give
-        ' 123456. Sub-microsecond ticks are rounded by CLng.
-        Dim microsec As Long = CLng(((([date].Ticks - dtTemp.Ticks) * 1000) / System.TimeSpan.TicksPerMillisecond))
+        ' 123456. Sub-microsecond ticks are dropped.
+        Dim microsec As Long = CLng(((([date].Ticks - dtTemp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond))
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the microsecond field at six characters so the total length stays 25.
         If (strMicrosec.Length > 6) Then
@@ -1646,11 +1649,11 @@ Public Class SMBIOSMemory
         End Property
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' The array first receives ManagementObjects, then each slot is replaced by a wrapper.
+            ' The array first receives ManagementObjects, then each copied slot is replaced by a wrapper.
             ' Its element type must therefore accept both, as Object does.
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
                 array.SetValue(New SMBIOSMemory(CType(array.GetValue(i),ManagementObject)), i)
                 i = (i + 1)
             Loop
@@ -1952,9 +1955,9 @@ Public Class SMBIOSMemory
         
         Reinstall_the_drivers_for_this_device_ = 18
         
-        Failure_using_the_VxD_loader_ = 19
+        Failure_using_the_VxD_loader_ = 20
         
-        Your_registry_might_be_corrupted_ = 20
+        Your_registry_might_be_corrupted_ = 19
         
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         
