@@ -127,7 +127,7 @@ Public Class SecurityDescriptor
                     ' fixed name is used only when the object has no class path or an empty
                     ' __CLASS.
                     strRet = CType(curObj("__CLASS"), String)
-                    If strRet Is Nothing OrElse strRet Is String.Empty Then strRet = CreatedClassName
+                    If strRet Is Nothing OrElse strRet = String.Empty Then strRet = CreatedClassName
                 End If
             End If
             ManagementClassName = strRet
@@ -513,7 +513,7 @@ Public Class SecurityDescriptor
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + ObjectCollection.Count - 1
                 ' The raw ManagementObject copies are replaced so callers receive
                 ' SecurityDescriptor wrappers.
                 array.SetValue( _
