@@ -137,7 +137,7 @@ Public Class SecuritySettingAccess
 				If (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CType(curObj("__CLASS"), String)
                        If ((strRet Is Nothing) _
-                                   OrElse (strRet Is String.Empty) = True) Then
+                                   OrElse (strRet = String.Empty) = True) Then
                            strRet = CreatedClassName
                        End If
                    End If
@@ -468,13 +468,13 @@ Public Class SecuritySettingAccess
 
        ''' <summary>
        ''' The key order is fixed as SecuritySetting, then Trustee, and each key's text is inserted
-       ''' as ToString returns it. With keys that print as A and B, the result is
-       ''' root\CimV2:Win32_SecuritySettingAccess.SecuritySetting=A,Trustee=B.
+       ''' quoted, with backslashes and quotes escaped. With keys that print as A and B, the result is
+       ''' root\CimV2:Win32_SecuritySettingAccess.SecuritySetting="A",Trustee="B".
        ''' </summary>
        Private Shared Function ConstructPath(ByVal keySecuritySetting As ManagementPath, ByVal keyTrustee As ManagementPath) As String
            Dim strPath As String = "root\CimV2:Win32_SecuritySettingAccess"
-           strPath = String.Concat(strPath, String.Concat(".SecuritySetting=", keySecuritySetting.ToString()))
-           strPath = String.Concat(strPath, String.Concat(",Trustee=", keyTrustee.ToString()))
+           strPath = String.Concat(strPath, String.Concat(".SecuritySetting=""", keySecuritySetting.ToString().Replace("\", "\\").Replace("""", "\"""), """"))
+           strPath = String.Concat(strPath, String.Concat(",Trustee=""", keyTrustee.ToString().Replace("\", "\\").Replace("""", "\"""), """"))
            Return strPath
        End Function
        #End Region
@@ -614,7 +614,7 @@ Public Class SecuritySettingAccess
            Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
                ObjectCollection.CopyTo(array, index)
                Dim i As Integer
-               For i = 0 To array.Length - 1 Step i + 1
+               For i = index To index + ObjectCollection.Count - 1 Step 1
                    array.SetValue(New SecuritySettingAccess(CType(array.GetValue(i), System.Management.ManagementObject)), i)
                Next
            End Sub
