@@ -125,7 +125,7 @@ Public Class SecuritySettingAuditing
                                 = false) Then
                         strRet = CType(Me.curObj("__CLASS"),String)
                         If ((strRet Is Nothing)  _
-                                    OrElse (strRet Is String.Empty)) Then
+                                    OrElse (strRet = String.Empty)) Then
                             strRet = CreatedClassName
                         End If
                     End If
@@ -444,13 +444,13 @@ Public Class SecuritySettingAuditing
 
         ''' <summary>
         ''' For example, keys A and B give
-        ''' "root\CimV2:Win32_SecuritySettingAuditing.SecuritySetting=A,Trustee=B". Each key is
-        ''' inserted exactly as its ToString returns it, and neither may be Nothing.
+        ''' "root\CimV2:Win32_SecuritySettingAuditing.SecuritySetting="A",Trustee="B"". Each key is
+        ''' inserted as a quoted string with its backslashes and quotes escaped, and neither may be Nothing.
         ''' </summary>
         Private Shared Function ConstructPath(keySecuritySetting As System.Management.ManagementPath, keyTrustee As System.Management.ManagementPath) As String
             Dim strPath As String = "root\CimV2:Win32_SecuritySettingAuditing"
-            strPath = String.Concat(strPath, String.Concat(".SecuritySetting=", keySecuritySetting.ToString()))
-            strPath = String.Concat(strPath, String.Concat(",Trustee=", keyTrustee.ToString()))
+            strPath = String.Concat(strPath, String.Concat(".SecuritySetting=""", keySecuritySetting.ToString().Replace("\", "\\").Replace("""", "\"""), """"))
+            strPath = String.Concat(strPath, String.Concat(",Trustee=""", keyTrustee.ToString().Replace("\", "\\").Replace("""", "\"""), """"))
             Return strPath
         End Function
 
@@ -587,8 +587,8 @@ Public Class SecuritySettingAuditing
             ' The raw ManagementObjects are copied first and then replaced in place by wrappers.
             ' The array's element type must accept both, for example Object().
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 array.SetValue(New SecuritySettingAuditing(CType(array.GetValue(i), System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
