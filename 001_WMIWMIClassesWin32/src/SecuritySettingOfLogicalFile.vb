@@ -101,7 +101,7 @@ Public Class SecuritySettingOfLogicalFile
             ' ManagementObjects it wrote.
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1 Step 1
+            For i = index To index + ObjectCollection.Count - 1 Step 1
                 ' Each slot is replaced in place by a new wrapper around the ManagementObject that
                 ' the library copy placed there, so the caller's array ends up holding
                 ' SecuritySettingOfLogicalFile items rather than raw WMI objects.
@@ -355,7 +355,7 @@ Public Class SecuritySettingOfLogicalFile
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -670,11 +670,11 @@ Public Class SecuritySettingOfLogicalFile
     '     The constructed path.
     Private Shared Function ConstructPath(ByVal keyElement As System.Management.ManagementPath, ByVal keySetting As System.Management.ManagementPath) As String
         ' For keys whose path text is A and B, the result is
-        ' root\CimV2:Win32_SecuritySettingOfLogicalFile.Element=A,Setting=B. Both key texts are
-        ' inserted exactly as ToString returns them.
+        ' root\CimV2:Win32_SecuritySettingOfLogicalFile.Element="A",Setting="B". Both key texts are
+        ' quoted, with backslashes and double quotes in them escaped.
         Dim strPath As String = "root\CimV2:Win32_SecuritySettingOfLogicalFile"
-        strPath = String.Concat(strPath, String.Concat(".Element=", keyElement.ToString))
-        strPath = String.Concat(strPath, String.Concat(",Setting=", keySetting.ToString))
+        strPath = String.Concat(strPath, String.Concat(".Element=""", keyElement.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
+        strPath = String.Concat(strPath, String.Concat(",Setting=""", keySetting.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
         Return strPath
     End Function
     
