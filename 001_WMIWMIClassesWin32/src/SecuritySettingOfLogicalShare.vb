@@ -177,7 +177,7 @@ Public Class SecuritySettingOfLogicalShare
                     ' report its own class name.
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If (((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) = true) Then
+                                OrElse (strRet = String.Empty)) = true) Then
                         strRet = CreatedClassName
                     end if
                 end if
@@ -395,13 +395,13 @@ Public Class SecuritySettingOfLogicalShare
     ''' <summary>
     ''' Builds a full object path from the two key references. The keys are appended in the
     ''' order Element then Setting. For example, paths whose ToString gives A and B produce
-    ''' root\CimV2:Win32_SecuritySettingOfLogicalShare.Element=A,Setting=B. A Nothing key fails
+    ''' root\CimV2:Win32_SecuritySettingOfLogicalShare.Element="A",Setting="B". A Nothing key fails
     ''' on ToString before any WMI call.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyElement As System.Management.ManagementPath, ByVal keySetting As System.Management.ManagementPath) As String
         Dim strPath as String = "root\CimV2:Win32_SecuritySettingOfLogicalShare"
-        strPath = System.String.Concat(strPath, ".Element="+keyElement.ToString)
-        strPath = System.String.Concat(strPath, ",Setting="+keySetting.ToString)
+        strPath = System.String.Concat(strPath, ".Element="""+keyElement.ToString.Replace("\", "\\").Replace("""", "\""")+"""")
+        strPath = System.String.Concat(strPath, ",Setting="""+keySetting.ToString.Replace("\", "\\").Replace("""", "\""")+"""")
         Return strPath
     End Function
 
@@ -602,9 +602,9 @@ Public Class SecuritySettingOfLogicalShare
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim i as Integer
-            i = 0
-            do while (i < array.Length)
-                ' The array is first filled with raw management objects. Each slot is then
+            i = index
+            do while (i < (index + Me.ObjectCollection.Count))
+                ' The array is first filled with raw management objects. Each copied slot is then
                 ' replaced with a typed wrapper, which repeats the class check per item.
                 array.SetValue(New SecuritySettingOfLogicalShare(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
