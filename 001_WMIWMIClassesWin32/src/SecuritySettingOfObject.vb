@@ -122,14 +122,14 @@ Public Class SecuritySettingOfObject
 		End Property
 		
 		''' <summary>
-		''' The raw objects are copied in first, then every slot of the array is overwritten with a
+		''' The raw objects are copied in first, then every copied slot of the array is overwritten with a
 		''' wrapper around the object it held, so callers receive SecuritySettingOfObject items
 		''' rather than ManagementObject items.
 		''' </summary>
 		Public Sub CopyTo(ByVal [array] As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo([array], index)
-			Dim i As Integer = 0
-			Do While (i < [array].Length)
+			Dim i As Integer = index
+			Do While (i < (index + ObjectCollection.Count))
 				[array].SetValue(New SecuritySettingOfObject(CType([array].GetValue(i),System.Management.ManagementObject)), i)
 				i = (i + 1)
 			Loop
@@ -333,7 +333,7 @@ Public Class SecuritySettingOfObject
 				if (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing) _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
