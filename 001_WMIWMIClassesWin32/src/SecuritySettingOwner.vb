@@ -215,7 +215,7 @@ Public Class SecuritySettingOwner
                     ' constant.
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -348,12 +348,12 @@ Public Class SecuritySettingOwner
     '				Desc	:	This helper function resolves the multi-part reference key strings.
     '================================================================================================================
     Private Shared Function ConstructPath(ByVal keyOwner As ManagementPath, ByVal keySecuritySetting As ManagementPath) As String
-        ' The key parts are joined as text with no quoting or escaping added, so each key's
-        ' ToString must already be a valid reference. For example, keys whose text is A and B
-        ' give root\CimV2:Win32_SecuritySettingOwner.Owner=A,SecuritySetting=B.
+        ' Each key's ToString text is quoted, with backslashes and quotes escaped. For example,
+        ' keys whose text is A and B give
+        ' root\CimV2:Win32_SecuritySettingOwner.Owner="A",SecuritySetting="B".
         Dim strPath As String = "root\CimV2:Win32_SecuritySettingOwner"
-        strPath = String.Concat(strPath, (".Owner=" + keyOwner.ToString))
-        strPath = String.Concat(strPath, (",SecuritySetting=" + keySecuritySetting.ToString))
+        strPath = String.Concat(strPath, (".Owner=""" + keyOwner.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = String.Concat(strPath, (",SecuritySetting=""" + keySecuritySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
 
@@ -570,8 +570,8 @@ Public Class SecuritySettingOwner
             ' The raw ManagementObjects are copied into the array first, then each element is
             ' replaced in place by a SecuritySettingOwner wrapping it.
             ObjectCollection.CopyTo([array], index)
-            Dim i As Integer = 0
-            Do While (i < [array].Length)
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
                 [array].SetValue(New SecuritySettingOwner(CType([array].GetValue(i), ManagementObject)), i)
                 i = (i + 1)
             Loop
