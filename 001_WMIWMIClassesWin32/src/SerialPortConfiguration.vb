@@ -168,7 +168,7 @@ Public Class SerialPortConfiguration
 			If (Not (Me.curObj) Is Nothing) Then
 				If (Not (Me.curObj.ClassPath) Is Nothing) Then
 					strRet = CType(Me.curObj("__CLASS"),String)
-					If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+					If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -1129,9 +1129,9 @@ Public Class SerialPortConfiguration
 	Private Shared Function ConstructPath(ByVal keyName As String) As String
 		Dim strPath As String = "root\CimV2:Win32_SerialPortConfiguration"
 		' Builds the key path from the Name key. Example: keyName COM1 gives
-		' root\CimV2:Win32_SerialPortConfiguration.Name="COM1". keyName is inserted exactly as
-		' given between double quotes.
-		strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName, """"))))
+		' root\CimV2:Win32_SerialPortConfiguration.Name="COM1". keyName is inserted between
+		' double quotes, with backslashes and quotes escaped.
+		strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
 		Return strPath
 	End Function
 	
@@ -1284,8 +1284,8 @@ Public Class SerialPortConfiguration
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
 			Me.ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			For i = 0 To (array.Length - 1)
-				' Each slot is overwritten with a wrapper around the ManagementObject just
+			For i = index To (index + Me.ObjectCollection.Count - 1)
+				' Each copied slot is overwritten with a wrapper around the ManagementObject just
 				' copied into it. The array must therefore accept both ManagementObject and
 				' SerialPortConfiguration values, for example an Object array.
 				array.SetValue(New SerialPortConfiguration(CType(array.GetValue(i),ManagementObject)), i)
