@@ -123,7 +123,7 @@ Public Class SerialPortSetting
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                Or (strRet Is String.Empty)) Then
+                                Or (strRet = String.Empty)) Then
                         strRet = SerialPortSetting.CreatedClassName
                     End If
                 End If
@@ -290,10 +290,15 @@ Public Class SerialPortSetting
         Dim strPath As String = "root\CimV2:Win32_SerialPortSetting"
         ' Both key paths are inserted through ToString, so neither argument may be Nothing.
         ' For key paths whose text is A and B, the result is
-        ' root\CimV2:Win32_SerialPortSetting.Element=A,Setting=B.
-        strPath = String.Concat(strPath, String.Concat(".Element=", keyElement.ToString))
-        strPath = String.Concat(strPath, String.Concat(",Setting=", keySetting.ToString))
+        ' root\CimV2:Win32_SerialPortSetting.Element="A",Setting="B", with any backslash or
+        ' double quote in A and B escaped by a backslash.
+        strPath = String.Concat(strPath, String.Concat(".Element=", QuoteKey(keyElement.ToString)))
+        strPath = String.Concat(strPath, String.Concat(",Setting=", QuoteKey(keySetting.ToString)))
         Return strPath
+    End Function
+
+    Private Shared Function QuoteKey(ByVal keyPath As String) As String
+        Return String.Concat("""", keyPath.Replace("\", "\\").Replace("""", "\"""), """")
     End Function
 
     Public Shared Function GetInstances() As SerialPortSettingCollection
@@ -423,12 +428,12 @@ Public Class SerialPortSetting
         End Property
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' The raw ManagementObject values are copied first and then each slot is
+            ' The raw ManagementObject values are copied first and then each copied slot is
             ' overwritten with a wrapper. The target array must therefore accept both
             ' ManagementObject and SerialPortSetting values, for example an Object array.
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + ObjectCollection.Count - 1
                 array.SetValue(New SerialPortSetting(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
             Next
         End Sub
