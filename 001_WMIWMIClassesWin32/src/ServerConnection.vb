@@ -166,7 +166,7 @@ Public Class ServerConnection
                             = false) Then
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -726,7 +726,7 @@ Public Class ServerConnection
         ' (ticks x 1000) / 10000 is ticks / 10, which is the sub-second part in microseconds:
         ' 1,234,560 leftover ticks give 123456.
         Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) * 1000) _
-                            / 10000),Long)
+                            \ 10000),Long)
         Dim strMicrosec As String = CType(microsec,String)
         ' Limits the microsecond field to six characters so the whole string keeps the
         ' 25-character CIM layout.
@@ -776,13 +776,13 @@ Public Class ServerConnection
     'Static method to get the composite path of the WMI object
     '
     Private Shared Function ConstructPath(ByVal keyComputerName As String, ByVal keyShareName As String, ByVal keyUserName As String) As String
-        ' Builds a keyed path from the three key values placed between double quotes. For example
-        ' "PC1", "share" and "user" give
+        ' Builds a keyed path from the three key values placed between double quotes, with
+        ' backslashes and quotes escaped. For example "PC1", "share" and "user" give
         ' root\CimV2:Win32_ServerConnection.ComputerName="PC1",ShareName="share",UserName="user".
         Dim strPath As String = "root\CimV2:Win32_ServerConnection"
-        strPath = (strPath + (".ComputerName=" + ("""" + (keyComputerName + """"))))
-        strPath = (strPath + (",ShareName=" + ("""" + (keyShareName + """"))))
-        strPath = (strPath + (",UserName=" + ("""" + (keyUserName + """"))))
+        strPath = (strPath + (".ComputerName=" + ("""" + (keyComputerName.Replace("\", "\\").Replace("""", "\""") + """"))))
+        strPath = (strPath + (",ShareName=" + ("""" + (keyShareName.Replace("\", "\\").Replace("""", "\""") + """"))))
+        strPath = (strPath + (",UserName=" + ("""" + (keyUserName.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
     
@@ -934,8 +934,8 @@ Public Class ServerConnection
             ' Object().
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            i = 0
-            Do While (i < array.Length)
+            i = index
+            Do While (i < (index + ObjectCollection.Count))
                 array.SetValue(New ServerConnection(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
