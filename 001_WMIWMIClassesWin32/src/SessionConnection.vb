@@ -175,7 +175,7 @@ Public Class SessionConnection
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -386,13 +386,13 @@ Public Class SessionConnection
         Dim RetVal As String
         ' Builds a full object path from the two keys, for example
         ' "root\CimV2:Win32_SessionConnection.Antecedent=" followed by the first key's text,
-        ' then ",Dependent=" and the second key's text. Both keys must be non-Nothing, because
-        ' ToString is called on each.
+        ' then ",Dependent=" and the second key's text, each quoted with backslashes and quotes
+        ' escaped. Both keys must be non-Nothing, because ToString is called on each.
         RetVal = "root\CimV2:Win32_SessionConnection"
-        RetVal = (RetVal + ".Antecedent="  _
-                    + keyAntecedent.ToString)
-        RetVal = (RetVal + (",Dependent="  _
-                    + keyDependent.ToString))
+        RetVal = (RetVal + ".Antecedent="""  _
+                    + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """")
+        RetVal = (RetVal + (",Dependent="""  _
+                    + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return RetVal
     End Function
     
@@ -559,8 +559,8 @@ Public Class SessionConnection
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Dim tmp As Integer
             Me.ObjectCollection.CopyTo(array, index)
-            tmp = 0
-            Do While (tmp < array.Length)
+            tmp = index
+            Do While (tmp < (index + Me.ObjectCollection.Count))
                 ' Overwrites every copied ManagementObject in place with a SessionConnection
                 ' wrapper. The target array's element type must accept both types, for example
                 ' an Object array, or SetValue throws.
