@@ -142,7 +142,7 @@ Public Class ShareToDirectory
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = ShareToDirectory.CreatedClassName
                     End If
                 End If
@@ -315,14 +315,18 @@ Public Class ShareToDirectory
     
     ''' <summary>
     ''' Both keys must be non-Nothing, because ToString is called on each. Their text is
-    ''' appended unchanged. For example, keys whose ToString gives X and Y produce
-    ''' "root\CimV2:Win32_ShareToDirectory.Share=X,SharedElement=Y".
+    ''' quoted, with backslashes and quotes escaped. For example, keys whose ToString gives X
+    ''' and Y produce root\CimV2:Win32_ShareToDirectory.Share="X",SharedElement="Y".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyShare As System.Management.ManagementPath, ByVal keySharedElement As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_ShareToDirectory"
-        strPath = (strPath + ".Share="+keyShare.ToString)
-        strPath = (strPath + (",SharedElement="+keySharedElement.ToString))
+        strPath = (strPath + ".Share="+ShareToDirectory.QuoteKey(keyShare.ToString))
+        strPath = (strPath + (",SharedElement="+ShareToDirectory.QuoteKey(keySharedElement.ToString)))
         Return strPath
+    End Function
+    
+    Private Shared Function QuoteKey(ByVal key As String) As String
+        Return """" + key.Replace("\", "\\").Replace("""", "\""") + """"
     End Function
     
     Public Shared Function GetInstances() As ShareToDirectoryCollection
@@ -454,12 +458,12 @@ Public Class ShareToDirectory
         End Property
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' The raw ManagementObjects are copied first, and each array slot is then replaced
+            ' The raw ManagementObjects are copied first, and each copied slot is then replaced
             ' with a wrapper around the object it holds.
             Me.ObjectCollection.CopyTo(array, index)
             Dim i As Integer = 0
-            i = 0
-            Do While (i < array.Length)
+            i = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 array.SetValue(New ShareToDirectory(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
