@@ -139,7 +139,7 @@ Public Class SoundDevice
                     ' or the class value is missing.
                     strRet = CType(curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -597,6 +597,9 @@ Public Class SoundDevice
     Public ReadOnly Property PowerManagementCapabilities() As PowerManagementCapabilitiesValues()
         Get
             Dim arrData As System.Array = CType(curObj("PowerManagementCapabilities"), System.Array)
+            If (arrData Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrEnumValues(arrData.Length - 1) As PowerManagementCapabilitiesValues
             Dim intCounter As Integer = 0
             intCounter = 0
@@ -1120,9 +1123,9 @@ Public Class SoundDevice
     '''// Builds the WMI object path from the key property value.
     Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
         Dim strPath As String = "root\CimV2:Win32_SoundDevice"
-        ' The key is placed between double quotes as given. For example, keyDeviceID X gives
-        ' root\CimV2:Win32_SoundDevice.DeviceID="X".
-        strPath = String.Concat(strPath, String.Concat(".DeviceID=", String.Concat("""", String.Concat(keyDeviceID, """"))))
+        ' The key is placed between double quotes, with backslashes and quotes escaped. For
+        ' example, keyDeviceID X gives root\CimV2:Win32_SoundDevice.DeviceID="X".
+        strPath = String.Concat(strPath, String.Concat(".DeviceID=", String.Concat("""", String.Concat(keyDeviceID.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
 
@@ -1278,8 +1281,8 @@ Public Class SoundDevice
         Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
         This_device_is_asking_for_an_unknown_resource_type_ = 17
         Reinstall_the_drivers_for_this_device_ = 18
-        Failure_using_the_VxD_loader_ = 19
-        Your_registry_might_be_corrupted_ = 20
+        Failure_using_the_VxD_loader_ = 20
+        Your_registry_might_be_corrupted_ = 19
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         This_device_is_disabled_ = 22
         System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
@@ -1445,8 +1448,9 @@ Public Class SoundDevice
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Dim lastIndex As Integer = (index + Me.ObjectCollection.Count)
+            Do While (i < lastIndex)
                 array.SetValue(New SoundDevice(CType(array.GetValue(i), System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
