@@ -141,7 +141,7 @@ Public Class SubDirectory
                     ' An empty or missing __CLASS falls back to the fixed class name, so
                     ' callers never get Nothing from this property.
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -321,10 +321,11 @@ Public Class SubDirectory
     Private Shared Function ConstructPath(keyGroupComponent As System.Management.ManagementPath, keyPartComponent As System.Management.ManagementPath) As String
         ' Builds the full key path from both references, which must both be set because
         ' ToString is called on each. With keys G and P the result is
-        ' "root\CimV2:Win32_SubDirectory.GroupComponent=G,PartComponent=P".
+        ' "root\CimV2:Win32_SubDirectory.GroupComponent="G",PartComponent="P"", where
+        ' backslashes and double quotes inside G and P are escaped with a backslash.
         Dim strPath As String = "root\CimV2:Win32_SubDirectory"
-        strPath = String.Concat(strPath, String.Concat(".GroupComponent=", keyGroupComponent.ToString))
-        strPath = String.Concat(strPath, String.Concat(",PartComponent=", keyPartComponent.ToString))
+        strPath = String.Concat(strPath, String.Concat(".GroupComponent=""", keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
+        strPath = String.Concat(strPath, String.Concat(",PartComponent=""", keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
         Return strPath
     End Function
 
@@ -467,14 +468,14 @@ Public Class SubDirectory
         End Property
 
         ''' <summary>
-        ''' The raw management objects are copied first, then each slot is replaced in place by
+        ''' The raw management objects are copied first, then each copied slot is replaced in place by
         ''' a wrapper. Each wrapper creation repeats the class check and throws
         ''' ArgumentException for a foreign object.
         ''' </summary>
         Public Sub CopyTo(array As System.Array, index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To (array.Length - 1)
+            For i = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New SubDirectory(CType(array.GetValue(i), System.Management.ManagementObject)), i)
             Next
         End Sub
