@@ -132,7 +132,7 @@ Public Class SystemBootConfiguration
 					' Prefer the live object's __CLASS so a derived instance reports its own class
 					' name; fall back to the fixed name when it is missing.
 					strRet = CStr(curObj("__CLASS"))
-					If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+					If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -303,13 +303,13 @@ Public Class SystemBootConfiguration
 	'Private method to contruct the path.
 	Private Shared Function ConstructPath(keyElement As ManagementPath, keySetting As ManagementPath) As String
 	    ' Result is "root\CimV2:Win32_SystemBootConfiguration.Element=" + element path +
-	    ' ",Setting=" + setting path; the key values are appended exactly as their ToString
-	    ' returns them.
+	    ' ",Setting=" + setting path; each key value is quoted, with backslashes and quotes
+	    ' escaped.
 	    Dim strPath As String = "root\CimV2:Win32_SystemBootConfiguration"
 		
-		strPath = strPath + ".Element=" + keyElement.ToString()
+		strPath = strPath + ".Element=""" + keyElement.ToString().Replace("\", "\\").Replace("""", "\""") + """"
 		
-		strPath = strPath + ",Setting=" + keySetting.ToString()
+		strPath = strPath + ",Setting=""" + keySetting.ToString().Replace("\", "\\").Replace("""", "\""") + """"
 		
 	    Return strPath
 	End Function
@@ -347,11 +347,11 @@ Public Class SystemBootConfiguration
 		End Property
 
 		Public Sub CopyTo(array As System.Array, index As Integer) Implements ICollection.CopyTo
-			' The array first receives ManagementObjects, and each slot is then replaced by a
+			' The array first receives ManagementObjects, and each copied slot is then replaced by a
 			' wrapper, so its element type must accept both (for example Object()).
 			ObjectCollection.CopyTo(array, index)
 			Dim nCtr As Integer
-			For nCtr = 0 to array.Length - 1
+			For nCtr = index to index + ObjectCollection.Count - 1
 				array.SetValue(new SystemBootConfiguration(CType(array.GetValue(nCtr),ManagementObject)),nCtr)
 			Next 
 		End Sub
