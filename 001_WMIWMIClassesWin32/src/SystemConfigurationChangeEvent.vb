@@ -114,7 +114,7 @@ Public Class SystemConfigurationChangeEvent
                If (Not (curObj.ClassPath) Is Nothing) Then
                    strRet = CType(curObj("__CLASS"),String)
                    If ((strRet Is Nothing)  _
-                               OrElse (strRet Is String.Empty)) Then
+                               OrElse (strRet = String.Empty)) Then
                        strRet = CreatedClassName
                    End If
                End If
@@ -531,7 +531,7 @@ Public Class SystemConfigurationChangeEvent
            ' The array must therefore accept both types, such as an Object array.
            ObjectCollection.CopyTo(array, index)
            Dim i As Integer
-           For  i = 0 To array.Length - 1
+           For  i = index To index + ObjectCollection.Count - 1
                array.SetValue(New SystemConfigurationChangeEvent(CType(array.GetValue(i),ManagementObject)), i)
            Next
        End Sub
