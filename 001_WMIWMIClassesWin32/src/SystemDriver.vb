@@ -148,7 +148,7 @@ Public Class SystemDriver
                         AndAlso (Not (curObj.ClassPath) Is Nothing)) Then
                 strRet = CStr(curObj("__CLASS"))
                 If ((strRet Is Nothing) _
-                            OrElse (strRet Is String.Empty)) Then
+                            OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -894,11 +894,11 @@ Public Class SystemDriver
         dmtfDateTime = dmtfDateTime + "."
         Dim initializer1 As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' This is the fraction of the second in microseconds: ticks past the whole second
-        ' times 1000, divided by TicksPerMillisecond, i.e. ticks / 10. "/" is floating-point
-        ' division here and the result is rounded on assignment to Long, so 1,234,567 ticks
-        ' gives 123457 and 5,000,000 ticks gives 500000.
+        ' times 1000, divided by TicksPerMillisecond, i.e. ticks / 10. "\" is integer
+        ' division, so sub-microsecond ticks are dropped: 1,234,567 ticks give 123456 and
+        ' 5,000,000 ticks give 500000.
         Dim microsec As Long = ((([date].Ticks - initializer1.Ticks) * 1000) _
-                    / TimeSpan.TicksPerMillisecond)
+                    \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' The length guard keeps the microsecond field at six characters before padding, so
         ' the whole string stays at 25.
@@ -966,10 +966,10 @@ Public Class SystemDriver
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyName As String) As String
         ' Example: keyName afd yields root\CimV2:Win32_SystemDriver.Name="afd". The key is
-        ' inserted between the quotes exactly as given, and the namespace is always
-        ' root\CimV2.
+        ' inserted between the quotes with backslashes and quotes escaped, and the namespace
+        ' is always root\CimV2.
         Dim strPath As String = "root\CimV2:Win32_SystemDriver"
-        strPath = (strPath + (".Name=" + ("""" + (keyName + """"))))
+        strPath = (strPath + (".Name=" + ("""" + (keyName.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
 
@@ -1367,7 +1367,7 @@ Public Class SystemDriver
             ' Object array.
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + ObjectCollection.Count - 1
                 array.SetValue(New SystemDriver(CType(array.GetValue(nCtr), System.Management.ManagementObject)), nCtr)
             Next nCtr
         End Sub
