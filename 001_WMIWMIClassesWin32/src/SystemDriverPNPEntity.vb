@@ -162,7 +162,7 @@ Public Class SystemDriverPNPEntity
                         AndAlso (Not (curObj.ClassPath) Is Nothing)) Then
                 strRet = CType(curObj("__CLASS"),String)
                 If ((strRet Is Nothing)  _
-                            OrElse (strRet Is String.Empty)) Then
+                            OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -337,14 +337,15 @@ Public Class SystemDriverPNPEntity
     '''<summary>Private function to construct WMI path</summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As ManagementPath, ByVal keyDependent As ManagementPath) As String
         ' Builds a key path from both references. Paths whose text is P1 and P2 give
-        ' "root\CimV2:Win32_SystemDriverPNPEntity.Antecedent=P1,Dependent=P2". Both keys must
+        ' "root\CimV2:Win32_SystemDriverPNPEntity.Antecedent="P1",Dependent="P2"", with
+        ' backslashes and quotes inside P1 and P2 escaped. Both keys must
         ' be non-Nothing, because ToString is called on each.
         Dim strPath As String = "root\CimV2:Win32_SystemDriverPNPEntity"
         
-        strPath = ((strPath + ".Antecedent=") _
-                    + keyAntecedent.ToString)
-        strPath = ((strPath + ",Dependent=") _
-                    + keyDependent.ToString)
+        strPath = ((strPath + ".Antecedent=""") _
+                    + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = ((strPath + ",Dependent=""") _
+                    + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
     
@@ -490,7 +491,7 @@ Public Class SystemDriverPNPEntity
             ' wrappers. The array must accept both types, for example an Object array.
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To (index + ObjectCollection.Count) - 1
                 array.SetValue(New SystemDriverPNPEntity(CType(array.GetValue(i),ManagementObject)), i)
             Next i
         End Sub
