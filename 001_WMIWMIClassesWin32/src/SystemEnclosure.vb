@@ -105,7 +105,7 @@ Public Class SystemEnclosure
 				If (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CStr(curObj("__CLASS"))
 					If ((strRet Is Nothing) _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -395,6 +395,9 @@ Public Class SystemEnclosure
 		Get
 			' Entries are converted in order, so index i still lines up with TypeDescriptions(i).
 			Dim arrEnumVals As System.Array = CType(curObj("ChassisTypes"),System.Array)
+			If (arrEnumVals Is Nothing) Then
+				Return Nothing
+			End If
 			Dim arrEnumNames(arrEnumVals.Length - 1) As ChassisTypesValues
 			Dim i As Integer
 			i = 0
@@ -713,8 +716,8 @@ Public Class SystemEnclosure
 		dmtfDateTime = (dmtfDateTime + ".")
 		Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' Ticks past the whole second, times 1000, divided by 10,000 ticks per millisecond, gives
-		' microseconds: 5,000,000 ticks give 500000. Storing into a Long rounds any fraction.
-		Dim microsec As Long = ((([date].Ticks - initializer.Ticks)*1000)/TimeSpan.TicksPerMillisecond)
+		' microseconds: 5,000,000 ticks give 500000. Integer division drops any fraction.
+		Dim microsec As Long = ((([date].Ticks - initializer.Ticks)*1000)\TimeSpan.TicksPerMillisecond)
 		Dim strMicrosec As String = microsec.ToString
 		' The field is kept to at most six digits so the result stays 25 characters long.
 		If (strMicrosec.Length > 6) Then
@@ -1007,6 +1010,9 @@ Public Class SystemEnclosure
 		Get
 			' Entries stay in order, so index i lines up with ServiceDescriptions(i).
 			Dim arrEnumVals As System.Array = CType(curObj("ServicePhilosophy"),System.Array)
+			If (arrEnumVals Is Nothing) Then
+				Return Nothing
+			End If
 			Dim arrEnumNames(arrEnumVals.Length - 1) As ServicePhilosophyValues
 			Dim i As Integer
 			i = 0
@@ -1265,10 +1271,10 @@ Public Class SystemEnclosure
 	End Function
 	
 	Private Shared Function ConstructPath(ByVal keyTag As String) As String
-		' The key goes inside double quotes as given. Example: "System Enclosure 0" gives
-		' root\CimV2:Win32_SystemEnclosure.Tag="System Enclosure 0".
+		' The key goes inside double quotes, with backslashes and quotes escaped. Example:
+		' "System Enclosure 0" gives root\CimV2:Win32_SystemEnclosure.Tag="System Enclosure 0".
 		Dim strPath As String = "root\CimV2:Win32_SystemEnclosure"
-		strPath = String.Concat(strPath, String.Concat(".Tag=", String.Concat("""", String.Concat(keyTag, """"))))
+		strPath = String.Concat(strPath, String.Concat(".Tag=", String.Concat("""", String.Concat(keyTag.Replace("\", "\\").Replace("""", "\"""), """"))))
 		Return strPath
 	End Function
 	
@@ -1305,11 +1311,11 @@ Public Class SystemEnclosure
 		End Property
 		
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-			' The raw objects are copied first, then each slot is replaced by a wrapper over the
-			' object in it.
+			' The raw objects are copied first, then each copied slot is replaced by a wrapper over
+			' the object in it.
 			ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			For i = 0 To (array.Length - 1)
+			For i = index To (index + ObjectCollection.Count - 1)
 				array.SetValue(New SystemEnclosure(CType(array.GetValue(i),System.Management.ManagementObject)), i)
 			Next i
 		End Sub
