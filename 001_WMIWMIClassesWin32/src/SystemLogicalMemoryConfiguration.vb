@@ -131,7 +131,7 @@ Public Class SystemLogicalMemoryConfiguration
 			If (Not curObj Is Nothing) Then
 				If (Not curObj.ClassPath Is Nothing) Then
 					strRet = CType(curObj("__CLASS"),String)
-					If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+					If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -300,13 +300,19 @@ Public Class SystemLogicalMemoryConfiguration
     'ConstructPath is a private method that constructs a path based on the key properties of this WMI class.
     'This path will be used when the object is initialized based on a path.
     Private Shared Function ConstructPath(ByVal keyElement As ManagementPath, ByVal keySetting As ManagementPath) As String
-		' Builds a key path from the two references. For example, Element A and Setting B give
-		' "root\CimV2:Win32_SystemLogicalMemoryConfiguration.Element=A,Setting=B". Both keys must
+		' Builds a key path from the two references, each quoted with backslashes and quotes
+		' escaped. For example, Element A and Setting B give
+		' root\CimV2:Win32_SystemLogicalMemoryConfiguration.Element="A",Setting="B". Both keys must
 		' be non-null because ToString is called on each.
 		Dim strPath As String = "root\CimV2:Win32_SystemLogicalMemoryConfiguration"
-        strPath = String.Concat(strPath, ".Element=" + keyElement.ToString())
-        strPath = String.Concat(strPath, ",Setting=" + keySetting.ToString())
+        strPath = String.Concat(strPath, ".Element=" + QuoteKeyValue(keyElement.ToString()))
+        strPath = String.Concat(strPath, ",Setting=" + QuoteKeyValue(keySetting.ToString()))
 		Return strPath
+    End Function
+    
+    ' Quotes a key value for an object path, escaping backslashes and double quotes.
+    Private Shared Function QuoteKeyValue(ByVal value As String) As String
+		Return """" & value.Replace("\", "\\").Replace("""", "\""") & """"
     End Function
     
     Public Shared Function GetInstances() As SystemLogicalMemoryConfigurationCollection
@@ -433,9 +439,9 @@ Public Class SystemLogicalMemoryConfiguration
 			ObjectCollection.CopyTo(array, index)
 			Dim i As Integer 
 			' ObjectCollection.CopyTo first fills the array with raw ManagementObject values, then
-			' each slot is replaced by a wrapper. The array must therefore accept both types, for
+			' each copied slot is replaced by a wrapper. The array must therefore accept both types, for
 			' example Object().
-			For i = 0 To array.Length - 1 Step i + 1
+			For i = index To index + ObjectCollection.Count - 1 Step 1
 				array.SetValue(New SystemLogicalMemoryConfiguration(CType(array.GetValue(i),ManagementObject)), i)
 			Next i		
 		End Sub
