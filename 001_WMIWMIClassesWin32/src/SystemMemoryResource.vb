@@ -121,7 +121,7 @@ Public Class SystemMemoryResource
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -582,10 +582,10 @@ Public Class SystemMemoryResource
         Dim initializer As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         Dim dtTemp As System.DateTime = initializer
         ' (ticks * 1000) / 10000 equals ticks / 10, which is microseconds within the second.
-        ' The division is floating point and the cast rounds, so 1234567 ticks gives 123456.7
-        ' and then 123457.
+        ' The division is integer division and drops the remainder, so 1234567 ticks gives
+        ' 123456.
         Dim microsec As Long = CType((((([date].Ticks - dtTemp.Ticks)*1000)  _
-                    /10000)),Int64)
+                    \10000)),Int64)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps at most six digits so the microsecond field stays fixed-width and the total
         ' length stays 25.
@@ -763,13 +763,13 @@ Public Class SystemMemoryResource
         End Property
         
         ''' <summary>
-        ''' Copies the raw objects first, then replaces each array slot with a wrapper. Every
-        ''' element is cast to ManagementObject during that pass.
+        ''' Copies the raw objects first, then replaces each copied slot with a wrapper. Every
+        ''' copied element is cast to ManagementObject during that pass.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 array.SetValue(New SystemMemoryResource(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
