@@ -128,7 +128,7 @@ Public Class SystemNetworkConnections
             If curObj Is Nothing = False Then
                 If curObj.ClassPath Is Nothing = False Then
                     strRet = CStr(curObj("__CLASS"))
-                    If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                    If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -282,14 +282,14 @@ Public Class SystemNetworkConnections
     End Sub
 
     ''' <summary>
-    ''' Builds a key path without quoting. Example:
-    ''' "root\CimV2:Win32_SystemNetworkConnections.GroupComponent=" + group.ToString() +
-    ''' ",PartComponent=" + part.ToString().
+    ''' Builds a key path with each reference in double quotes, its backslashes and quotes escaped. Example:
+    ''' "root\CimV2:Win32_SystemNetworkConnections.GroupComponent=" + quoted group.ToString() +
+    ''' ",PartComponent=" + quoted part.ToString().
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_SystemNetworkConnections"
-        strPath = strPath & ".GroupComponent=" & keyGroupComponent.ToString()
-        strPath = strPath & ",PartComponent=" & keyPartComponent.ToString()
+        strPath = strPath & ".GroupComponent=""" & keyGroupComponent.ToString().Replace("\", "\\").Replace("""", "\""") & """"
+        strPath = strPath & ",PartComponent=""" & keyPartComponent.ToString().Replace("\", "\\").Replace("""", "\""") & """"
         Return strPath
     End Function
 
@@ -529,7 +529,7 @@ Public Class SystemNetworkConnections
             ' Object().
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New SystemNetworkConnections(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
