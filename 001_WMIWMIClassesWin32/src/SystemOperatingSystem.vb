@@ -133,7 +133,7 @@ Public Class SystemOperatingSystem
                    strRet = CType(curObj("__CLASS"), String)
 				
 				If ((strRet Is Nothing)  _
-							OrElse (strRet Is String.Empty)) Then
+							OrElse (strRet = String.Empty)) Then
 					strRet = CreatedClassName
 				End If
 			End If
@@ -335,14 +335,14 @@ Public Class SystemOperatingSystem
 	End Sub
 
        ''' <summary>
-       ''' The result has the form "root\CimV2:Win32_SystemOperatingSystem.GroupComponent=&lt;group
-       ''' path&gt;,PartComponent=&lt;part path&gt;". The namespace is fixed here and does not
-       ''' follow StaticScope.
+       ''' The result has the form root\CimV2:Win32_SystemOperatingSystem.GroupComponent="&lt;group
+       ''' path&gt;",PartComponent="&lt;part path&gt;", each path with its backslashes and quotes
+       ''' escaped. The namespace is fixed here and does not follow StaticScope.
        ''' </summary>
        Private Shared Function ConstructPath(ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath) As String
            Dim strPath As String = "root\CimV2:Win32_SystemOperatingSystem"
-           strPath = String.Concat(strPath, String.Concat(".GroupComponent=", keyGroupComponent.ToString))
-           strPath = String.Concat(strPath, String.Concat(",PartComponent=", keyPartComponent.ToString))
+           strPath = String.Concat(strPath, String.Concat(".GroupComponent=", Chr(34), keyGroupComponent.ToString.Replace("\", "\\").Replace(Chr(34), "\" & Chr(34)), Chr(34)))
+           strPath = String.Concat(strPath, String.Concat(",PartComponent=", Chr(34), keyPartComponent.ToString.Replace("\", "\\").Replace(Chr(34), "\" & Chr(34)), Chr(34)))
            Return strPath
        End Function
 
@@ -489,8 +489,8 @@ Public Class SystemOperatingSystem
            ''' </summary>
            Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
                ObjectCollection.CopyTo(array, index)
-               Dim i As Integer = 0
-               Do While (i < array.Length)
+               Dim i As Integer = index
+               Do While (i < (index + ObjectCollection.Count))
                    array.SetValue(New SystemOperatingSystem(CType(array.GetValue(i), System.Management.ManagementObject)), i)
                    i = (i + 1)
                Loop
