@@ -161,7 +161,7 @@ Public Class SystemPartitions
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = (CType(curObj("__CLASS"),String))
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -335,15 +335,16 @@ Public Class SystemPartitions
     End Sub
     
     ''' <summary>
-    ''' The key references are appended as given, so each must already be in WMI object path
-    ''' form. The result reads "root\CimV2:Win32_SystemPartitions.GroupComponent=&lt;group
-    ''' path&gt;,PartComponent=&lt;part path&gt;". Both keys are required, because Nothing fails
+    ''' Each key reference must already be in WMI object path form. It is appended as a quoted
+    ''' string with its backslashes and quotes escaped, so the result reads
+    ''' root\CimV2:Win32_SystemPartitions.GroupComponent=&quot;&lt;group
+    ''' path&gt;&quot;,PartComponent=&quot;&lt;part path&gt;&quot;. Both keys are required, because Nothing fails
     ''' at ToString.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_SystemPartitions"
-        strPath = String.Concat(strPath, (".GroupComponent=" + keyGroupComponent.ToString))
-        strPath = String.Concat(strPath, (",PartComponent=" + keyPartComponent.ToString))
+        strPath = String.Concat(strPath, (".GroupComponent=""" + keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = String.Concat(strPath, (",PartComponent=""" + keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -494,7 +495,7 @@ Public Class SystemPartitions
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1 Step 1
+            For i = index To index + ObjectCollection.Count - 1 Step 1
                 array.SetValue(New SystemPartitions(CType(array.GetValue(i),System.Management.ManagementObject)), i)
             Next i
         End Sub
