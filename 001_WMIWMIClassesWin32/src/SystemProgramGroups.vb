@@ -146,7 +146,7 @@ Public Class SystemProgramGroups
                     ' __CLASS, or a curObj with no ClassPath, falls back to the fixed name.
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is System.String.Empty)) Then
+                                OrElse (strRet = System.String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -336,16 +336,16 @@ Public Class SystemProgramGroups
 
     ''' <summary>
     ''' Both keys must be non-Nothing, because ToString is called on each. The values are appended
-    ''' as given, with no quoting or escaping. For example, keys A and B give
-    ''' "root\CimV2:Win32_SystemProgramGroups.Element=A,Setting=B".
+    ''' in double quotes, with backslashes and double quotes escaped. For example, keys A and B give
+    ''' "root\CimV2:Win32_SystemProgramGroups.Element="A",Setting="B"".
     ''' </summary>
     Private Shared Function ConstructPath( _
                     ByVal keyElement As System.Management.ManagementPath, _
                     ByVal keySetting As System.Management.ManagementPath _
                     ) As String
         Dim strPath As String = "root\CimV2:Win32_SystemProgramGroups"
-        strPath = (strPath + ".Element=" + keyElement.ToString)
-        strPath = (strPath + ",Setting=" + keySetting.ToString)
+        strPath = (strPath + ".Element=""" + keyElement.ToString.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = (strPath + ",Setting=""" + keySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
 
@@ -501,9 +501,9 @@ Public Class SystemProgramGroups
         ''' example an Object().
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            Dim count As Integer = 0
+            Dim count As Integer = index
             ObjectCollection.CopyTo(array, index)
-            Do While (count < array.Length)
+            Do While (count < (index + ObjectCollection.Count))
                 array.SetValue(New SystemProgramGroups(CType(array.GetValue(count), System.Management.ManagementObject)), count)
                 count = (count + 1)
             Loop
