@@ -165,7 +165,7 @@ Public Class SystemResources
                         AndAlso (Not (curObj.ClassPath) Is Nothing)) Then
                 strRet = CType(curObj("__CLASS"),String)
                 If ((strRet Is Nothing)  _
-                            OrElse (strRet Is String.Empty)) Then
+                            OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -367,12 +367,12 @@ Public Class SystemResources
     '/ Private function to construct the full path of an instance of this class.
     '/ </summary>
     Private Shared Function ConstructPath(ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath) As String
-        ' Both keys must be non-Nothing, because ToString is called on each. The key texts are
-        ' inserted as they are, without quoting. For example, keys G and P give
-        ' root\CimV2:Win32_SystemResources.GroupComponent=G,PartComponent=P.
+        ' Both keys must be non-Nothing, because ToString is called on each. Each key text is
+        ' put in double quotes, with backslashes and quotes escaped. For example, keys G and P give
+        ' root\CimV2:Win32_SystemResources.GroupComponent="G",PartComponent="P".
         Dim strPath As String = "root\CimV2:Win32_SystemResources"
-        strPath = String.Concat(strPath, String.Concat(".GroupComponent=", keyGroupComponent.ToString))
-        strPath = String.Concat(strPath, String.Concat(",PartComponent=", keyPartComponent.ToString))
+        strPath = String.Concat(strPath, String.Concat(".GroupComponent=""", keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
+        strPath = String.Concat(strPath, String.Concat(",PartComponent=""", keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
         Return strPath
     End Function
     
@@ -553,8 +553,8 @@ Public Class SystemResources
         '/ </summary>
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
                 ' Each ManagementObject copied into the array is replaced in place by a
                 ' SystemResources wrapper. The array must therefore accept SystemResources
                 ' elements, for example Object().
