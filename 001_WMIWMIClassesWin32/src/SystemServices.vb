@@ -147,7 +147,7 @@ Public Class SystemServices
                     ' is no object, no class path or no class name.
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -325,11 +325,11 @@ Public Class SystemServices
     
     Private Shared Function ConstructPath(keyGroupComponent As ManagementPath, keyPartComponent As ManagementPath) As String
         ' The namespace and class are fixed. Keys G and P give
-        ' "root\CimV2:Win32_SystemServices.GroupComponent=G,PartComponent=P"; the key text is
-        ' inserted as it stands.
+        ' "root\CimV2:Win32_SystemServices.GroupComponent="G",PartComponent="P""; each key
+        ' text is quoted, with its backslashes and double quotes escaped.
         Dim strPath As String = "root\CimV2:Win32_SystemServices"
-        strPath = String.Concat(strPath, CType(String.Concat(".GroupComponent=", keyGroupComponent.ToString),String))
-        strPath = String.Concat(strPath, CType(String.Concat(",PartComponent=", keyPartComponent.ToString),String))
+        strPath = String.Concat(strPath, CType(String.Concat(".GroupComponent=""", keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"),String))
+        strPath = String.Concat(strPath, CType(String.Concat(",PartComponent=""", keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"),String))
         Return strPath
     End Function
     
@@ -463,11 +463,10 @@ Public Class SystemServices
         Public Sub CopyTo(array As Array, index As Integer) Implements System.Collections.ICollection.CopyTo
             ' Raw objects are copied first and then replaced in place, so the array must
             ' accept both ManagementObject and SystemServices items, for example an Object
-            ' array. Every slot from 0 to the end is wrapped, so the array should be sized to
-            ' Count and index should be 0.
+            ' array. Only the slots just copied, from index on, are wrapped.
             ObjectCollection.CopyTo(array, index)
             Dim cnt As Integer
-            For cnt = 0 To array.Length - 1
+            For cnt = index To index + ObjectCollection.Count - 1
                 array.SetValue(New SystemServices(CType(array.GetValue(cnt),ManagementObject)), cnt)
             Next cnt
         End Sub
