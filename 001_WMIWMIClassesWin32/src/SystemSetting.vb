@@ -113,7 +113,7 @@ Public Class SystemSetting
             If Not (curObj Is Nothing) Then
                 If Not (curObj.ClassPath Is Nothing) Then
                     strRet = CStr(curObj("__CLASS"))
-                    If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                    If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -287,10 +287,11 @@ Public Class SystemSetting
     Private Shared Function ConstructPath(ByVal keyElement As System.Management.ManagementPath, ByVal keySetting As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_SystemSetting"
         ' Example: keyElement "A" and keySetting "B" give
-        ' root\CimV2:Win32_SystemSetting.Element=A,Setting=B. Both keys are inserted as their
-        ' ToString text, and neither argument may be Nothing.
-        strPath = String.Concat(strPath, ".", "Element", "=", keyElement.ToString())
-        strPath = String.Concat(strPath, ",", "Setting", "=", keySetting.ToString())
+        ' root\CimV2:Win32_SystemSetting.Element="A",Setting="B". Both keys are inserted as their
+        ' ToString text in double quotes, with backslashes and quotes escaped, and neither
+        ' argument may be Nothing.
+        strPath = String.Concat(strPath, ".", "Element", "=""", keyElement.ToString().Replace("\", "\\").Replace("""", "\"""), """")
+        strPath = String.Concat(strPath, ",", "Setting", "=""", keySetting.ToString().Replace("\", "\\").Replace("""", "\"""), """")
         Return strPath
     End Function
 
@@ -415,13 +416,13 @@ Public Class SystemSetting
         End Property
 
         ''' <summary>
-        ''' The raw ManagementObjects are copied first and then each slot is replaced by a wrapper.
+        ''' The raw ManagementObjects are copied first and then each copied slot is replaced by a wrapper.
         ''' The array must therefore accept both types, e.g. an Object array.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New SystemSetting(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
