@@ -134,7 +134,7 @@ Public Class SystemTimeZone
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is System.String.Empty)) Then
+                                OrElse (strRet = System.String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -304,12 +304,12 @@ Public Class SystemTimeZone
     ''' Both keys must be non-Nothing, because ToString is called on each. The result has the
     ''' form
     ''' root\CimV2:Win32_SystemTimeZone.Element=&lt;keyElement&gt;,Setting=&lt;keySetting&gt;,
-    ''' with each key inserted as its path text.
+    ''' with each key inserted as its path text in double quotes, with backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyElement As System.Management.ManagementPath, ByVal keySetting As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_SystemTimeZone"
-        strPath = (strPath + ".Element=" + keyElement.ToString)
-        strPath = (strPath + ",Setting=" + keySetting.ToString)
+        strPath = (strPath + ".Element=""" + keyElement.ToString.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = (strPath + ",Setting=""" + keySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
     
@@ -447,8 +447,8 @@ Public Class SystemTimeZone
             ' wrappers. The target array's element type must therefore accept both
             ' ManagementObject and SystemTimeZone, for example Object().
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 array.SetValue(New SystemTimeZone(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
