@@ -117,7 +117,7 @@ Public Class SystemUsers
 				If Not (curObj.ClassPath Is Nothing) Then
 					strRet = (CType(curObj("__CLASS"), String))
 					If ((strRet Is Nothing) _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -286,10 +286,11 @@ Public Class SystemUsers
 	Private Overloads Shared Function ConstructPath( _
 				ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath) As String
 		' Both keys must be non-Nothing, or ToString throws. With key strings G and P, the
-		' result is "root\CimV2:Win32_SystemUsers.GroupComponent=G,PartComponent=P".
+		' result is "root\CimV2:Win32_SystemUsers.GroupComponent="G",PartComponent="P"", with
+		' backslashes and quotes inside G and P escaped with a backslash.
 		Dim strPath As String = "root\CimV2:Win32_SystemUsers"
-		strPath = String.Concat(strPath, (".GroupComponent=" + keyGroupComponent.ToString))
-		strPath = String.Concat(strPath, (",PartComponent=" + keyPartComponent.ToString))
+		strPath = String.Concat(strPath, (".GroupComponent=""" + keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+		strPath = String.Concat(strPath, (",PartComponent=""" + keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
 		Return strPath
 	End Function
 
@@ -416,7 +417,7 @@ Public Class SystemUsers
 			' with SystemUsers wrappers.
 			ObjectCollection.CopyTo(array, index)
 			Dim idx As Integer
-			For idx = 0 To array.Length - 1
+			For idx = index To index + ObjectCollection.Count - 1
 				array.SetValue(New SystemUsers((CType(array.GetValue(idx), System.Management.ManagementObject))), idx)
 			Next idx
 		End Sub
