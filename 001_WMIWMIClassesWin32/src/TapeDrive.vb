@@ -214,7 +214,7 @@ Public Class TapeDrive
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -357,6 +357,9 @@ Public Class TapeDrive
     Public ReadOnly Property Capabilities() As TapeDrive.CapabilitiesValues()
         Get
             Dim arrCapabilities As System.Array = CType(curObj("Capabilities"),System.Array)
+            If (arrCapabilities Is Nothing) Then
+                Return Nothing
+            End If
             ' The result keeps WMI's order, so element i pairs with CapabilityDescriptions(i).
             Dim arrEnumValues((arrCapabilities.Length) - 1) As CapabilitiesValues
             Dim i As Integer = 0
@@ -1029,6 +1032,9 @@ Public Class TapeDrive
     Public ReadOnly Property PowerManagementCapabilities() As TapeDrive.PowerManagementCapabilitiesValues()
         Get
             Dim arrPowerManagementCapabilities As System.Array = CType(curObj("PowerManagementCapabilities"),System.Array)
+            If (arrPowerManagementCapabilities Is Nothing) Then
+                Return Nothing
+            End If
             ' Each element is converted to the enum in WMI's order.
             Dim arrEnumValues((arrPowerManagementCapabilities.Length) - 1) As PowerManagementCapabilitiesValues
             Dim i As Integer = 0
@@ -1402,7 +1408,7 @@ Public Class TapeDrive
         ' Multiplying ticks by 1000 and dividing by 10000 is the same as dividing ticks by
         ' ten, which gives microseconds. For example, 1,234,560 ticks past the second give
         ' 123,456 microseconds.
-        Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks)*CType(1000,Int64))/CType(10000,Int64))
+        Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks)*CType(1000,Int64))\CType(10000,Int64))
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
@@ -1525,8 +1531,8 @@ Public Class TapeDrive
     Private Shared Function ConstructPath(keyDeviceID As String) As String
         ' For the key TAPE0 the result is root\CimV2:Win32_TapeDrive.DeviceID="TAPE0".
         Dim strPath As String = "root\CimV2:Win32_TapeDrive"
-        ' The key is placed between double quotes exactly as given.
-        strPath = strPath & ".DeviceID=" & """" & keyDeviceID & """"
+        ' The key is placed between double quotes, with backslashes and quotes escaped.
+        strPath = strPath & ".DeviceID=" & """" & keyDeviceID.Replace("\", "\\").Replace("""", "\""") & """"
         Return strPath
     End Function
     
@@ -1698,12 +1704,12 @@ Public Class TapeDrive
         End Property
         
         Public Sub CopyTo(array As System.Array, index As Integer) Implements System.Collections.ICollection.CopyTo
-            ' The target array first receives the raw management objects, and each slot is
-            ' then replaced with a TapeDrive wrapper. The array's element type must therefore
+            ' The target array first receives the raw management objects, and each copied slot
+            ' is then replaced with a TapeDrive wrapper. The array's element type must therefore
             ' accept both, in practice Object.
             Me.ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 array.SetValue(New TapeDrive(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
@@ -2033,9 +2039,9 @@ Public Class TapeDrive
         
         Reinstall_the_drivers_for_this_device_ = 18
         
-        Failure_using_the_VxD_loader_ = 19
+        Failure_using_the_VxD_loader_ = 20
         
-        Your_registry_might_be_corrupted_ = 20
+        Your_registry_might_be_corrupted_ = 19
         
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         
