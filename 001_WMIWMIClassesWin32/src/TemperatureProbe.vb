@@ -80,7 +80,7 @@ Public Class TemperatureProbe
             ' values, such as an Object array.
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer = 0
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New TemperatureProbe(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
@@ -273,8 +273,8 @@ Public Class TemperatureProbe
         Windows_cannot_identify_all_the_resources_this_device_uses_ = 16
         This_device_is_asking_for_an_unknown_resource_type_ = 17
         Reinstall_the_drivers_for_this_device_ = 18
-        Failure_using_the_VxD_loader_ = 19
-        Your_registry_might_be_corrupted_ = 20
+        Failure_using_the_VxD_loader_ = 20
+        Your_registry_might_be_corrupted_ = 19
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         This_device_is_disabled_ = 22
         System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_ = 23
@@ -509,7 +509,7 @@ Public Class TemperatureProbe
             Dim strRet As String = CreatedClassName
             If Not (curObj) Is Nothing AndAlso Not (curObj.ClassPath) Is Nothing Then
                 strRet = CType(curObj("__CLASS"), String)
-                If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -1134,6 +1134,9 @@ Public Class TemperatureProbe
             ' unnamed values. An empty WMI array gives upper bound -1 on the next line, which
             ' yields an empty result.
             Dim arrEnumVals As System.Array = CType(curObj("PowerManagementCapabilities"), System.Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             Dim iCounter As Integer
             Dim arrRetEnums(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
 
@@ -1577,7 +1580,7 @@ Public Class TemperatureProbe
         initializer = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks are 100 ns, so ticks * 1000 / TicksPerMillisecond equals ticks / 10, which is
         ' microseconds. For example, 1,234,560 ticks past the second give 123456.
-        Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks) * 1000) / TimeSpan.TicksPerMillisecond)
+        Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
         Dim strMillisec As String = microsec.ToString
         ' Keeps the microsecond field at six characters, so the whole string stays at the 25
         ' characters ToDateTime demands.
@@ -1737,9 +1740,9 @@ Public Class TemperatureProbe
     ''' <returns>String representing the path</returns>
     Private Shared Function ConstructPath(keyDeviceID As String) As String
         ' For the key ABC the result is root\CimV2:Win32_TemperatureProbe.DeviceID="ABC". The
-        ' key is placed between the quotes exactly as given.
+        ' key is placed between the quotes with its backslashes and quotes escaped.
         Dim strConstruct As String = "root\CimV2:Win32_TemperatureProbe"
-        strConstruct = strConstruct & ".DeviceID=" & """" & keyDeviceID & """"
+        strConstruct = strConstruct & ".DeviceID=" & """" & keyDeviceID.Replace("\", "\\").Replace("""", "\""") & """"
         Return strConstruct
     End Function
 
