@@ -131,7 +131,7 @@ Public Class Thread
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -872,7 +872,7 @@ Public Class Thread
         ' the remainder divided by ten, i.e. microseconds: 2,500,000 ticks gives 250000. The
         ' result is cut to six digits and left-padded with zeros, so 500 µs becomes "000500".
         Dim microsec As Long = CType((((([date].Ticks - datetime2.Ticks) * 1000) _
-                        / TimeSpan.TicksPerMillisecond)),Long)
+                        \ TimeSpan.TicksPerMillisecond)),Long)
         tempString = microsec.ToString
         If (tempString.Length > 6) Then
             tempString = tempString.Substring(0, 6)
@@ -948,13 +948,13 @@ Public Class Thread
     
     ''' <summary>
     ''' Win32_Thread instances are addressed by both Handle and ProcessHandle, each quoted as a
-    ''' string. For example, "1234" and "4" give
+    ''' string with backslashes and quotes escaped. For example, "1234" and "4" give
     ''' root\CimV2:Win32_Thread.Handle="1234",ProcessHandle="4".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyHandle As String, ByVal keyProcessHandle As String) As String
         Dim strPath As String = "root\CimV2:Win32_Thread"
-        strPath = (strPath + ".Handle=" + """" + keyHandle + """")
-        strPath = (strPath + ",ProcessHandle=" + """" + keyProcessHandle + """")
+        strPath = (strPath + ".Handle=" + """" + keyHandle.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = (strPath + ",ProcessHandle=" + """" + keyProcessHandle.Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
     
@@ -1188,7 +1188,7 @@ Public Class Thread
             ' Object array.
             Me.ObjectCollection.CopyTo([array], index)
             Dim nCtr As Integer
-            For nCtr = 0 To ([array].Length - 1)
+            For nCtr = index To (index + Me.ObjectCollection.Count - 1)
                 [array].SetValue(New Thread(CType([array].GetValue(nCtr),ManagementObject)), nCtr)
             Next nCtr
         End Sub
