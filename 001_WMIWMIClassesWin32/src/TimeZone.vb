@@ -122,7 +122,7 @@ Public Class TimeZone
             If curObj Is Nothing = False Then
                 If curObj.ClassPath Is Nothing = False Then
                     strRet = CStr(curObj("__CLASS"))
-                    If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                    If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -784,12 +784,12 @@ Public Class TimeZone
     End Sub
 
     ''' <summary>
-    ''' The key is placed between double quotes as given. For example, "Eastern Standard Time"
+    ''' The key is placed between double quotes, with backslashes and quotes escaped. For example, "Eastern Standard Time"
     ''' becomes root\CimV2:Win32_TimeZone.StandardName="Eastern Standard Time".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyStandardName As String) As String
         Dim strPath As String = "root\CimV2:Win32_TimeZone"
-        strPath = String.Concat(strPath, String.Concat(".StandardName=", String.Concat("""", String.Concat(keyStandardName, """"))))
+        strPath = String.Concat(strPath, String.Concat(".StandardName=", String.Concat("""", String.Concat(keyStandardName.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
 
@@ -910,14 +910,14 @@ Public Class TimeZone
             End Get
         End Property
         ''' <summary>
-        ''' Raw ManagementObjects are copied first, then every slot is overwritten with a
+        ''' Raw ManagementObjects are copied first, then each copied slot is overwritten with a
         ''' TimeZone wrapper. The target array must therefore accept both types; an Object array
         ''' does.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer = 0
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 array.SetValue(New TimeZone(CType(array.GetValue(i), System.Management.ManagementObject)), i)
             Next i
         End Sub
