@@ -136,7 +136,7 @@ Public Class TokenGroups
                 if ((Not (curObj.ClassPath) Is Nothing)) then
                     strRet = CType(curObj("__CLASS"),String)
                     if (((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty))  _
+                                OrElse (strRet = String.Empty))  _
                                 = true) then
                         strRet = CreatedClassName
                     end if
@@ -503,8 +503,8 @@ Public Class TokenGroups
             ' has to be an Object array.
             ObjectCollection.CopyTo(array, index)
             Dim I As Integer
-            I = 0
-            Do While (I < array.Length)
+            I = index
+            Do While (I < (index + ObjectCollection.Count))
                 array.SetValue(New TokenGroups(CType(array.GetValue(I),ManagementObject)), I)
                 I = (I + 1)
             Loop
