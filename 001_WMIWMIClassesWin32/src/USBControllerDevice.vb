@@ -137,7 +137,7 @@ Public Class USBControllerDevice
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -529,14 +529,15 @@ Public Class USBControllerDevice
     End Sub
     
     ''' <summary>
-    ''' The keys are joined in Antecedent, Dependent order as their ToString text. For key paths
-    ''' A and D the result is root\CimV2:Win32_USBControllerDevice.Antecedent=A,Dependent=D.
+    ''' The keys are joined in Antecedent, Dependent order as their ToString text, each quoted
+    ''' with backslashes and quotes escaped. For key paths A and D the result is
+    ''' root\CimV2:Win32_USBControllerDevice.Antecedent="A",Dependent="D".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
         Dim strPath As String
         strPath = "root\CimV2:Win32_USBControllerDevice"
-        strPath = (strPath + ".Antecedent="+keyAntecedent.ToString)
-        strPath = (strPath + ",Dependent="+keyDependent.ToString)
+        strPath = (strPath + ".Antecedent=" + """" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = (strPath + ",Dependent=" + """" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
     
@@ -682,7 +683,7 @@ Public Class USBControllerDevice
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New USBControllerDevice(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
             Next
         End Sub
