@@ -136,7 +136,7 @@ Public Class USBHub
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -679,6 +679,9 @@ Public Class USBHub
         Get
             Dim arrEnumAry As System.Array
             arrEnumAry = CType(Me.curObj("PowerManagementCapabilities"),System.Array)
+            If (arrEnumAry Is Nothing) Then
+                Return Nothing
+            End If
             Dim arrEnum As Integer
             ' VB array bounds are upper indexes, so Length - 1 gives exactly one slot per
             ' source element.
@@ -1107,7 +1110,7 @@ Public Class USBHub
         ' Remainder ticks × 1000 / TicksPerMillisecond is ticks divided by 10, which is
         ' microseconds. For example 1,234,560 ticks gives 123456 and is written as ".123456".
         Dim microsec As Long = CType((([date].Ticks - tempDate.Ticks)  _
-                    * 1000 / TimeSpan.TicksPerMillisecond),Long)
+                    * 1000 \ TimeSpan.TicksPerMillisecond),Long)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
@@ -1176,9 +1179,9 @@ Public Class USBHub
     Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
         Dim strPath As String = "root\CimV2:Win32_USBHub"
         ' Worked example: key X gives root\CimV2:Win32_USBHub.DeviceID="X". The key is
-        ' inserted between quotes unchanged.
+        ' inserted between quotes, with backslashes and quotes escaped.
         strPath = String.Concat(strPath, _
-                String.Concat(".DeviceID=", String.Concat("""", String.Concat(keyDeviceID, """"))))
+                String.Concat(".DeviceID=", String.Concat("""", String.Concat(keyDeviceID.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
     
@@ -1455,7 +1458,7 @@ Public Class USBHub
         Public Sub CopyTo(ByVal [array] As Array, ByVal index As Integer) Implements ICollection.CopyTo
             Me.ObjectCollection.CopyTo([array], index)
             Dim i As Integer
-            For i=0 To ([array].Length - 1) Step 1
+            For i=index To (index + Me.ObjectCollection.Count - 1) Step 1
                 ' Elements are first copied as ManagementObject and then replaced in place by
                 ' wrappers. The array's element type must accept both, such as Object().
                 [array].SetValue(New USBHub(CType([array].GetValue(i),ManagementObject)), i)
@@ -1657,9 +1660,9 @@ Public Class USBHub
         
         Reinstall_the_drivers_for_this_device_ = 18
         
-        Failure_using_the_VxD_loader_ = 19
+        Failure_using_the_VxD_loader_ = 20
         
-        Your_registry_might_be_corrupted_ = 20
+        Your_registry_might_be_corrupted_ = 19
         
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
         
