@@ -139,7 +139,7 @@ Public Class UninterruptiblePowerSupply
 					strRet = CStr(curObj("__CLASS"))
 					' A missing or empty __CLASS falls back to the fixed class name, so this
 					' property never returns Nothing.
-					If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+					If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -793,6 +793,9 @@ Public Class UninterruptiblePowerSupply
 			' WMI's array is not of the enum type and cannot be cast as a whole, so it is
 			' copied element by element.
 			arrEnumArray = CType(curObj("PowerManagementCapabilities"),System.Array)
+			If arrEnumArray Is Nothing Then
+				Return Nothing
+			End If
 			Dim arrRetEnums((arrEnumArray.Length) - 1) As PowerManagementCapabilitiesValues
 			arrEnumCount = 0
 			Do While (arrEnumCount < arrEnumArray.Length)
@@ -1502,7 +1505,7 @@ End Function
 		' sub-second fraction.
 		Dim initializer As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' Ticks to microseconds: 2,500 ticks * 1000 / 10,000 = 250, later written "000250".
-		Dim microsec As Long = (((([date].Ticks - initializer.Ticks) * 1000) / TimeSpan.TicksPerMillisecond))
+		Dim microsec As Long = (((([date].Ticks - initializer.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond))
 		Dim strMicrosec As String = microsec.ToString()
 		' Keeps the microsecond field at six characters so the total length stays 25.
 		If (strMicrosec.Length > 6) Then
@@ -1709,11 +1712,11 @@ End Function
 	Private Shared Function ConstructPath(keyDeviceID As String) As String 
 		Dim strPath As String
 		strPath = "root\CimV2:Win32_UninterruptiblePowerSupply"
-		' The key value is placed between double quotes exactly as given, with nothing added
-		' or removed.
+		' The key value is placed between double quotes, with its backslashes and quotes
+		' escaped.
 		strPath = String.Concat(strPath,".DeviceID=")
 		strPath = String.Concat(strPath,"""")
-		strPath = String.Concat(strPath,keyDeviceID)
+		strPath = String.Concat(strPath,keyDeviceID.Replace("\", "\\").Replace("""", "\"""))
 		strPath = String.Concat(strPath,"""")
 		Return strPath
 	End Function
@@ -1902,8 +1905,9 @@ End Function
 			' The array is first filled with raw ManagementObjects, then each slot is replaced
 			' by a wrapper, so its element type must accept both, e.g. Object().
 			ObjectCollection.CopyTo(array,index)
-			Dim nCtr as Integer = 0
-			Do While (nCtr < array.Length)
+			Dim nCtr as Integer = index
+			Dim nEnd as Integer = index + ObjectCollection.Count
+			Do While (nCtr < nEnd)
 				array.SetValue(New UninterruptiblePowerSupply(CType(array.GetValue(nCtr),ManagementObject)),nCtr)
 				nCtr = (nCtr + 1)
 			Loop
@@ -2193,8 +2197,8 @@ End Function
 		[Windows_cannot_identify_all_the_resources_this_device_uses_] = 16
 		[This_device_is_asking_for_an_unknown_resource_type_] = 17
 		[Reinstall_the_drivers_for_this_device_] = 18
-		[Failure_using_the_VxD_loader_] = 19
-		[Your_registry_might_be_corrupted_] = 20
+		[Failure_using_the_VxD_loader_] = 20
+		[Your_registry_might_be_corrupted_] = 19
 		[System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_] = 21
 		[This_device_is_disabled_] = 22
 		[System_failure_Try_changing_the_driver_for_this_device_If_that_doesn_t_work_see_your_hardware_documentation_] = 23
