@@ -184,7 +184,7 @@ Public Class UserAccount
                 If ((Not (curObj.ClassPath) Is Nothing)) Then
                     strRet = CType(curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -986,9 +986,9 @@ Public Class UserAccount
         Dim initializer As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         tempDate = initializer
         ' Multiplying by 1000 and dividing by 10000 divides ticks by 10, giving microseconds, so
-        ' 2500 ticks become 250, written as "000250". The conversion from Double to Long rounds to
-        ' the nearest whole number.
-        Dim tempMicrosec As Long = CType(((([date].Ticks - tempDate.Ticks) * Long.Parse("1000")) / Double.Parse("10000")),Long)
+        ' 2500 ticks become 250, written as "000250". Integer division drops any part of a
+        ' microsecond.
+        Dim tempMicrosec As Long = CType(((([date].Ticks - tempDate.Ticks) * Long.Parse("1000")) \ Long.Parse("10000")),Long)
         tempString = tempMicrosec.ToString
         ' Keeps the microsecond field at six characters so the total length stays 25.
         If (tempString.Length > 6) Then
@@ -1139,11 +1139,11 @@ Public Class UserAccount
     '/ </summary>
     Private Shared Function ConstructPath(ByVal keyDomain As String, ByVal keyName As String) As String
         ' Builds a key path from both key properties. Domain D and Name N give
-        ' root\CimV2:Win32_UserAccount.Domain="D",Name="N". The values are inserted exactly as
-        ' given.
+        ' root\CimV2:Win32_UserAccount.Domain="D",Name="N". The values have their backslashes
+        ' and quotes escaped.
         Dim strPath As String = "root\CimV2:Win32_UserAccount"
-        strPath = String.Concat(strPath, String.Concat(".Domain=", String.Concat("""", String.Concat(keyDomain, """"))))
-        strPath = String.Concat(strPath, String.Concat(",Name=", String.Concat("""", String.Concat(keyName, """"))))
+        strPath = String.Concat(strPath, String.Concat(".Domain=", String.Concat("""", String.Concat(keyDomain.Replace("\", "\\").Replace("""", "\"""), """"))))
+        strPath = String.Concat(strPath, String.Concat(",Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
 
@@ -1336,7 +1336,7 @@ Public Class UserAccount
             ' ManagementObject it held, so the array ends up holding wrappers.
             ObjectCollection.CopyTo(array, index)
             Dim ctr As Integer
-            For ctr = 0 To (array.Length - 1)
+            For ctr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New UserAccount(CType(array.GetValue(ctr),System.Management.ManagementObject)), ctr)
             Next
         End Sub
@@ -1567,11 +1567,11 @@ Public Class UserAccount
         ''' Powers of two, so values combine as flags. AccountType returns 0 when the WMI value is
         ''' null.
         ''' </summary>
-        Temporary_duplicate_account = 1
-        Normal_account = 2
-        Interdomain_trust_account = 4
-        Workstation_trust_account = 8
-        Server_trust_account = 16
+        Temporary_duplicate_account = 256
+        Normal_account = 512
+        Interdomain_trust_account = 2048
+        Workstation_trust_account = 4096
+        Server_trust_account = 8192
         INVALID_ENUM_VALUE = 0
     End Enum
 
