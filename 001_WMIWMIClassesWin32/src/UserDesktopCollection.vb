@@ -48,8 +48,8 @@ Partial Public Class UserDesktop
 		
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
-			Dim i As Integer = 0
-			Do While (i < array.Length)
+			Dim i As Integer = index
+			Do While (i < (index + ObjectCollection.Count))
 				' The array first receives raw ManagementObjects, then each slot is replaced by a
 				' wrapper. Its element type must therefore accept both, such as Object.
 				array.SetValue(New UserDesktop(CType(array.GetValue(i),ManagementObject)), i)
