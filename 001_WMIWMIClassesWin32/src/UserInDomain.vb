@@ -144,7 +144,7 @@ Public Class UserInDomain
 					' fixed name.
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing) _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -344,12 +344,12 @@ Public Class UserInDomain
 	' Private method to construct the path when key properties are supplied as 
 	' parameters to the constructor.
        Private Shared Function ConstructPath(keyGroupComponent As System.Management.ManagementPath, keyPartComponent As System.Management.ManagementPath) As String
-           ' Both keys must be non-Nothing. Their text is appended without quoting, giving for
-           ' example root\CimV2:Win32_UserInDomain.GroupComponent=<group path
-           ' text>,PartComponent=<part path text>.
+           ' Both keys must be non-Nothing. Their text is escaped and quoted, giving for
+           ' example root\CimV2:Win32_UserInDomain.GroupComponent="<group path
+           ' text>",PartComponent="<part path text>".
            Dim strPath As String = "root\CimV2:Win32_UserInDomain"
-           strPath = (strPath + (".GroupComponent=" + keyGroupComponent.ToString))
-           strPath = (strPath + (",PartComponent=" + keyPartComponent.ToString))
+           strPath = (strPath + (".GroupComponent=""" + keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+           strPath = (strPath + (",PartComponent=""" + keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
            Return strPath
        End Function
 	
@@ -501,8 +501,8 @@ Public Class UserInDomain
            Public Sub CopyTo(array As System.Array, index As Integer) Implements ICollection.CopyTo
                ObjectCollection.CopyTo(array, index)
                Dim i As Integer
-               For i = 0 To array.Length - 1 Step 1
-                   ' Each slot is overwritten with a UserInDomain wrapper after the raw copy. The
+               For i = index To index + ObjectCollection.Count - 1 Step 1
+                   ' Each copied slot is overwritten with a UserInDomain wrapper after the raw copy. The
                    ' target array's element type must therefore hold both ManagementObject and
                    ' UserInDomain, for example Object().
                    array.SetValue(New UserInDomain(CType(array.GetValue(i), System.Management.ManagementObject)), i)
