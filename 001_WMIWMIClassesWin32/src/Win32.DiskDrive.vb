@@ -199,9 +199,9 @@ Public Class DiskDrive
 		
 		Reinstall_the_drivers_for_this_device_ = 18
 		
-		Your_registry_might_be_corrupted_ = 20
+		Your_registry_might_be_corrupted_ = 19
 		
-		Failure_using_the_VxD_loader_ = 19
+		Failure_using_the_VxD_loader_ = 20
 		
 		System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
 		
@@ -384,7 +384,7 @@ Public Class DiskDrive
 				If Not (curObj.ClassPath Is Nothing) Then
 					strRet = CStr(curObj("__CLASS"))
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -558,6 +558,9 @@ Public Class DiskDrive
 			' on every read. Codes without an enum member are kept as plain numbers. Per the
 			' description, entries line up by index with CapabilityDescriptions.
 			arrEnumVals = CType(curObj("Capabilities"),System.Array)
+			If (arrEnumVals Is Nothing) Then
+				Return Nothing
+			End If
 			Dim arrRetEnums(arrEnumVals.Length - 1) As CapabilitiesValues
 			Dim intCounter As Integer = 0
 			Do While (intCounter < arrEnumVals.Length)
@@ -1179,6 +1182,9 @@ Public Class DiskDrive
 		Get
 			Dim arrEnumVals As System.Array
 			arrEnumVals = CType(curObj("PowerManagementCapabilities"),System.Array)
+			If (arrEnumVals Is Nothing) Then
+				Return Nothing
+			End If
 			' Same conversion as Capabilities: a new typed array on every read, with unknown
 			' codes kept as numbers.
 			Dim arrRetEnums(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
@@ -1856,7 +1862,7 @@ Public Class DiskDrive
 		Dim tempDate As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' The ticks past the whole second, divided by ten, give microseconds: 2,500,000 ticks
 		' become 250000.
-		Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) / 10000)
+		Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ 10000)
 		tempString = microsec.ToString
 		' Caps the microsecond field at six digits so the result stays 25 characters long, the
 		' length ToDateTime requires.
@@ -2052,8 +2058,8 @@ Public Class DiskDrive
 	Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
 		Dim strPath As String = "root\CimV2:Win32_DiskDrive"
 		' {1} is a double quote, so the key ends up quoted. For a key K the result is
-		' root\CimV2:Win32_DiskDrive.DeviceID="K", with K inserted as given.
-		strPath = String.Format("{0}.DeviceID={1}{2}{1}",strPath,"""",keyDeviceID)
+		' root\CimV2:Win32_DiskDrive.DeviceID="K", with backslashes and quotes in K escaped.
+		strPath = String.Format("{0}.DeviceID={1}{2}{1}",strPath,"""",keyDeviceID.Replace("\", "\\").Replace("""", "\"""))
 		Return strPath
 	End Function
 	
@@ -2260,12 +2266,13 @@ Public Class DiskDrive
 		' 'index' represents the first slot the contents will be copied to.
 		
 		Public Sub CopyTo(ByVal [array] As Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-			' The array first receives the raw ManagementObjects, and then each element is
-			' replaced by a DiskDrive. The array's element type must accept both, which in
+			' The array first receives the raw ManagementObjects, and then each copied element
+			' is replaced by a DiskDrive. The array's element type must accept both, which in
 			' practice means Object.
 			ObjectCollection.CopyTo([array],index)
-			Dim i As Integer = 0
-			Do While (i < [array].Length)
+			Dim i As Integer = index
+			Dim lastIndex As Integer = (index + ObjectCollection.Count)
+			Do While (i < lastIndex)
 				[array].SetValue(New DiskDrive(CType([array].GetValue(i),ManagementObject)),i)
 				i = (i + 1)
 			Loop
