@@ -140,7 +140,7 @@ Public Class DeviceSettings
                 If (curObj.ClassPath Is Nothing) = false Then
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -315,12 +315,12 @@ Public Class DeviceSettings
     
     Private Shared Function ConstructPath(ByVal keyElement As ManagementPath, ByVal keySetting As ManagementPath) As String
         ' Both keys must be non-null. For element path E and setting path S the result is
-        ' "root\CimV2:Win32_DeviceSettings.Element=E,Setting=S", with each path's ToString text
-        ' inserted unchanged.
+        ' "root\CimV2:Win32_DeviceSettings.Element="E",Setting="S"", with each path's ToString text
+        ' quoted and its backslashes and quotes escaped.
         Dim strPath As String = "root\CimV2:Win32_DeviceSettings"
-        strPath = (strPath + ".Element=" & keyElement.ToString)
+        strPath = (strPath + ".Element=""" & keyElement.ToString.Replace("\", "\\").Replace("""", "\""") & """")
         strPath = (strPath + ("," _
-                    + ("Setting=" & keySetting.ToString)))
+                    + ("Setting=""" & keySetting.ToString.Replace("\", "\\").Replace("""", "\""") & """")))
         Return strPath
     End Function
     
@@ -447,7 +447,7 @@ Public Class DeviceSettings
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To (array.Length - 1)
+            For i = index To (index + ObjectCollection.Count - 1)
                 ' Each element copied in is replaced by a new DeviceSettings wrapper, so the
                 ' target array must be able to hold both ManagementObject and DeviceSettings, such
                 ' as an Object array.
