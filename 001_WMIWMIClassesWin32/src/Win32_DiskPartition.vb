@@ -152,7 +152,7 @@ If (Not (Me.curObj) Is Nothing) Then
 	If (Not (Me.curObj.ClassPath) Is Nothing) Then
 		strRet = CType(Me.curObj("__CLASS"),String)
 		If ((strRet Is Nothing)  _
-					OrElse (strRet Is System.String.Empty)) Then
+					OrElse (strRet = System.String.Empty)) Then
 			strRet = CreatedClassName
 		End If
 	End If
@@ -696,6 +696,9 @@ Get
 ' Each element is converted on its own. A number with no named member stays in the
 ' array as that bare number.
 Dim arrEnumVals As System.Array = CType(Me.curObj("PowerManagementCapabilities"),System.Array)
+If (arrEnumVals Is Nothing) Then
+	Return Nothing
+End If
 Dim arrRetEnums(arrEnumVals.Length - 1) As DiskPartition.PowerManagementCapabilitiesValues
 Dim i As Integer = 0
 Do While (i < arrEnumVals.Length)
@@ -1171,8 +1174,8 @@ Dim dtTemp As DateTime = secondsWithFraction
 ' become 123456.
 Dim microsec As Long = CLng((((([date].Ticks - dtTemp.Ticks)  _
 			* 1000) _
-			/ (TimeSpan.TicksPerMillisecond / 1000)) _
-			/ 1000))
+			\ (TimeSpan.TicksPerMillisecond \ 1000)) _
+			\ 1000))
 Dim valueStr As String = microsec.ToString
 ' Caps the microsecond field at six characters so the result keeps the fixed DMTF
 ' layout.
@@ -1262,11 +1265,11 @@ Private Overloads Shared Function ConstructPath(ByVal keyDeviceID As String) As 
 Dim strPath As String
 ' For DeviceID "Disk #0, Partition #0" this gives
 ' root\CimV2:Win32_DiskPartition.DeviceID="Disk #0, Partition #0". The key is inserted
-' as given, between double quotes.
+' between double quotes, with backslashes and quotes escaped.
 strPath = "root\CimV2:Win32_DiskPartition"
 strPath = (strPath + ".DeviceID="  _
 		+ ("""" _
-		+ (keyDeviceID + """")))
+		+ (keyDeviceID.Replace("\", "\\").Replace("""", "\""") + """")))
 Return strPath
 End Function
 
@@ -1443,8 +1446,8 @@ End Property
 Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
 Me.ObjectCollection.CopyTo(array, index)
 Dim i As Integer
-For i = 0 To (array.Length - 1)
-	' After the raw copy, each slot is replaced with a DiskPartition wrapper. The
+For i = index To (index + Me.ObjectCollection.Count - 1)
+	' After the raw copy, each copied slot is replaced with a DiskPartition wrapper. The
 	' array must therefore accept both ManagementObject and DiskPartition
 	' elements, as an Object() array does.
 	array.SetValue(New DiskPartition(CType(array.GetValue(i),System.Management.ManagementObject)), i)
@@ -1745,9 +1748,9 @@ This_device_is_asking_for_an_unknown_resource_type_ = 17
 
 Reinstall_the_drivers_for_this_device_ = 18
 
-Failure_using_the_VxD_loader_ = 19
+Failure_using_the_VxD_loader_ = 20
 
-Your_registry_might_be_corrupted_ = 20
+Your_registry_might_be_corrupted_ = 19
 
 System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
 
