@@ -183,7 +183,7 @@ Public Class VideoConfiguration
             If curObj Is Nothing = False Then
                 If curObj.ClassPath Is Nothing = False Then
                     strRet = CStr(curObj("__CLASS"))
-                    If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                    If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -1470,10 +1470,10 @@ Public Class VideoConfiguration
 
         ' For example, keys "A" and "B" give
         ' root\CimV2:Win32_VideoConfiguration.AdapterCompatibility="A",Name="B". Both key
-        ' values are inserted between double quotes exactly as passed.
+        ' values are inserted between double quotes, with backslashes and quotes escaped.
         Dim strPath As String = "root\CimV2:Win32_VideoConfiguration"
-        strPath = String.Concat(strPath, ".AdapterCompatibility=", """", keyAdapterCompatibility, """")
-        strPath = String.Concat(strPath, ",Name=", """", keyName, """")
+        strPath = String.Concat(strPath, ".AdapterCompatibility=", """", keyAdapterCompatibility.Replace("\", "\\").Replace("""", "\"""), """")
+        strPath = String.Concat(strPath, ",Name=", """", keyName.Replace("\", "\\").Replace("""", "\"""), """")
         Return strPath
 
     End Function
@@ -1674,7 +1674,7 @@ Public Class VideoConfiguration
             ' practice means Object().
             Me.ObjectCollection.CopyTo(array, index)
             Dim tmp As Integer
-            For tmp = 0 To array.Length - 1
+            For tmp = index To index + Me.ObjectCollection.Count - 1
                 array.SetValue(New VideoConfiguration(CType(array.GetValue(tmp), System.Management.ManagementObject)), tmp)
             Next tmp
 
