@@ -558,7 +558,7 @@ Public Class VolumeChangeEventCollection
   Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
     ObjectCollection.CopyTo(array, index)
     Dim nCtr As Integer
-    For nCtr = 0 To array.Length - 1
+    For nCtr = index To index + ObjectCollection.Count - 1
       array.SetValue(New VolumeChangeEvent(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
     Next
   End Sub
@@ -628,7 +628,7 @@ Public ReadOnly Property ManagementClassName() As String
       If Not curObj.ClassPath Is Nothing Then
         strRet = CType(curObj("__CLASS"), String)
         If ((strRet Is Nothing) _
-           OrElse (strRet Is String.Empty)) Then
+           OrElse (strRet = String.Empty)) Then
           strRet = CreatedClassName
         End If
       End If
