@@ -145,7 +145,7 @@ Public Class WindowsProductActivation
 				If (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CStr(curObj("__CLASS"))
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -481,8 +481,8 @@ Public Class WindowsProductActivation
 	Private Shared Function ConstructPath(ByVal keyServerName As String) As String
 		Dim strPath As String = "root\CimV2:Win32_WindowsProductActivation"
 		' Example: "HOST" gives root\CimV2:Win32_WindowsProductActivation.ServerName="HOST".
-		' The name is inserted between quotes as given.
-		strPath = String.Concat(strPath, String.Concat(".ServerName=", String.Concat("""", String.Concat(keyServerName, """"))))
+		' The name is inserted between quotes, with backslashes and quotes escaped.
+		strPath = String.Concat(strPath, String.Concat(".ServerName=", String.Concat("""", String.Concat(keyServerName.Replace("\", "\\").Replace("""", "\"""), """"))))
 		Return strPath
 	End Function
 	
@@ -752,13 +752,13 @@ Public Class WindowsProductActivation
 		End Property
 		
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-			Dim i As Integer = 0
+			Dim i As Integer = index
 			' The raw ManagementObjects are copied in first. Each one is then replaced in
 			' place by a wrapper.
 			ObjectCollection.CopyTo(array, index)
-			' The loop covers the array from 0 to its end, not only from index. Every slot
+			' The loop covers only the slots just copied, starting at index. Every such slot
 			' must hold an object of this class, or the wrapper constructor throws.
-			Do While (i < array.Length)
+			Do While (i < (index + ObjectCollection.Count))
 				array.SetValue(New WindowsProductActivation(CType(array.GetValue(i),ManagementObject)), i)
 				i = (i + 1)
 			Loop
