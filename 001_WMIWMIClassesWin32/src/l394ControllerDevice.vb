@@ -515,15 +515,15 @@ Public Class l394ControllerDevice
     
     ''' <summary>
     ''' Builds the key path from both references, for example
-    ''' root\CimV2:Win32_1394ControllerDevice.Antecedent=&lt;antecedent
-    ''' path&gt;,Dependent=&lt;dependent path&gt;. Both keys are required, and a Nothing
-    ''' argument throws NullReferenceException from ToString. Each path text is inserted exactly
-    ''' as ToString returns it.
+    ''' root\CimV2:Win32_1394ControllerDevice.Antecedent="&lt;antecedent
+    ''' path&gt;",Dependent="&lt;dependent path&gt;". Both keys are required, and a Nothing
+    ''' argument throws NullReferenceException from ToString. Each path text is enclosed in
+    ''' double quotes, with its backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As ManagementPath, ByVal keyDependent As ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_1394ControllerDevice"
-        strPath = (strPath + (".Antecedent=" + keyAntecedent.ToString))
-        strPath = (strPath + (",Dependent=" + keyDependent.ToString))
+        strPath = (strPath + (".Antecedent=""" + (keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """")))
+        strPath = (strPath + (",Dependent=""" + (keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """")))
         Return strPath
     End Function
     
@@ -668,7 +668,7 @@ Public Class l394ControllerDevice
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + ObjectCollection.Count - 1
                 array.SetValue(New l394ControllerDevice(CType(array.GetValue(nCtr),ManagementObject)),nCtr)
             Next
         End Sub
