@@ -47,7 +47,7 @@ Module Module1
             ' Ten units of padding in each direction around the measured text.
             Dim bm As Bitmap = New Bitmap(CInt(s.Width + 10), CInt(s.Height + 10))
             Dim gr As Graphics = Graphics.FromImage(bm)
-            gr.FillRectangle(New SolidBrush(Color.White), New Rectangle(0, 0, bm.Width, bm.Height))
+            gr.FillRectangle(Brushes.White, New Rectangle(0, 0, bm.Width, bm.Height))
             ' Translating to the far corner and then rotating 180 degrees draws the text
             ' upside-down inside the bitmap.
             gr.TranslateTransform(bm.Width, bm.Height)
@@ -65,7 +65,7 @@ Module Module1
             End If
             ev.Graphics.DrawImage(bm, New Point(leftMargin, topMargin))
             If upcPos <> -2 Then
-                gr.FillRectangle(New SolidBrush(Color.White), New Rectangle(0, 0, bm.Width, bm.Height))
+                gr.FillRectangle(Brushes.White, New Rectangle(0, 0, bm.Width, bm.Height))
                 ' These transforms compose with the ones from the first pass: translate then
                 ' rotate 180 again cancels them. So the bottom copy is drawn upright.
                 gr.TranslateTransform(bm.Width, bm.Height)
@@ -77,6 +77,12 @@ Module Module1
                 ' Sits the bitmap so its lower edge ends at MarginBounds.Height.
                 ev.Graphics.DrawImage(bm, New Point(leftMargin, ev.MarginBounds.Height - s.Height - 10))
             End If
+            gr.Dispose()
+            bm.Dispose()
+            g.Dispose()
+            m_pnl.Dispose()
+            font.Dispose()
+            barFont.Dispose()
         End If
         'print the string to page
         columnOneText = stringToPrint
@@ -119,9 +125,8 @@ Module Module1
             columnOneLines = MeasureStringLines(ev, columnOneText, printFont, New StringFormat, (ev.PageBounds.Width - (leftMargin * 2)) / 2, ev.PageBounds.Height - (topMargin * 2))
             Dim columnTwoRect As New RectangleF((ev.MarginBounds.Width / 2) + ev.MarginBounds.Left, yPos, (ev.PageBounds.Width - (leftMargin * 2)) / 2, ev.PageBounds.Height - (topMargin * 2))
             columnTwoLines = MeasureStringLines(ev, columnTwo, printFont, New StringFormat, ev.MarginBounds.Width / 2, ev.PageBounds.Height - (topMargin * 2))
-            ' Column two must fit strictly below linesPerPage, while column one may reach it
-            ' exactly.
-            If printLineCount + columnOneLines <= linesPerPage And printLineCount + columnTwoLines < linesPerPage Then
+            ' Both columns may reach linesPerPage exactly.
+            If printLineCount + columnOneLines <= linesPerPage And printLineCount + columnTwoLines <= linesPerPage Then
                 ev.Graphics.DrawString(columnOneText, printFont, Brushes.Black, columnOneRect, New StringFormat)
                 ev.Graphics.DrawString(columnTwo, printFont, Brushes.Black, columnTwoRect, New StringFormat)
                 'Advance by the taller of the two columns
