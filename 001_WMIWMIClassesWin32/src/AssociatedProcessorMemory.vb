@@ -123,7 +123,7 @@ Public Class AssociatedProcessorMemory
 				If (Not (Me.curObj.ClassPath) Is Nothing) Then
 					strRet = CType(Me.curObj("__CLASS"),String)
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -331,14 +331,15 @@ Public Class AssociatedProcessorMemory
 	
 	''' <summary>
 	''' Builds a path like
-	''' root\CimV2:Win32_AssociatedProcessorMemory.Antecedent=&lt;A&gt;,Dependent=&lt;D&gt;,
-	''' where &lt;A&gt; and &lt;D&gt; are the ToString text of the two key paths. ToString is
+	''' root\CimV2:Win32_AssociatedProcessorMemory.Antecedent="&lt;A&gt;",Dependent="&lt;D&gt;",
+	''' where &lt;A&gt; and &lt;D&gt; are the ToString text of the two key paths, with
+	''' backslashes and quotes escaped. ToString is
 	''' called on both keys, so neither may be Nothing.
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
 		Dim strPath As String = "root\CimV2:Win32_AssociatedProcessorMemory"
-		strPath = (strPath + (".Antecedent=" + keyAntecedent.ToString))
-		strPath = (strPath + (",Dependent=" + keyDependent.ToString))
+		strPath = (strPath + (".Antecedent=""" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+		strPath = (strPath + (",Dependent=""" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
 		Return strPath
 	End Function
 	
@@ -469,7 +470,7 @@ Public Class AssociatedProcessorMemory
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
 			Me.ObjectCollection.CopyTo(array, index)
 			Dim nCtr As Integer
-			For nCtr = 0 To (array.Length - 1)
+			For nCtr = index To (index + Me.ObjectCollection.Count - 1)
 				array.SetValue(New AssociatedProcessorMemory(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
 			Next 
 		End Sub
