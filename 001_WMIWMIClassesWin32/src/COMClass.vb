@@ -104,7 +104,7 @@ Public Class COMClass
 					' therefore reports its own name, and a later Path assignment must match
 					' that class or one of its subclasses.
 					strRet = CStr(curObj("__CLASS"))
-					If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+					If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -410,7 +410,7 @@ Public Class COMClass
 		Dim dmtfDateTime As New String("*", 25)
 		Dim tempDate As DateTime = DateTime.MinValue
 		tempDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-		Dim ticksToAdd As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) / 10000),Long) 
+		Dim ticksToAdd As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) \ 10000),Long) 
 		Dim tempString01 As String = ticksToAdd.ToString
 		If tempString01.Length > 6 Then
 			tempString01 = tempString01.Substring(0, 6)
@@ -579,7 +579,7 @@ Public Class COMClass
 			' The array first receives raw ManagementObject values and then COMClass wrappers,
 			' so its element type must be able to hold both, such as Object.
 			ObjectCollection.CopyTo(array, index)
-			For i As Integer = 0 To array.Length - 1
+			For i As Integer = index To index + ObjectCollection.Count - 1
 				array.SetValue(New COMClass(CType(array.GetValue(i),System.Management.ManagementObject) ), i)
 			Next
 		End Sub
