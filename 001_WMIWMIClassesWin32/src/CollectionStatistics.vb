@@ -502,8 +502,8 @@ Public Class CollectionStatistics
         '''Type-safe CopyTo operation
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim count As Integer = 0
-            Do While (count < array.Length)
+            Dim count As Integer = index
+            Do While (count < (index + Me.ObjectCollection.Count))
                 ' The raw objects are copied in first and then each slot is replaced with a
                 ' wrapper. The target array must therefore accept CollectionStatistics values,
                 ' for example an Object array.
