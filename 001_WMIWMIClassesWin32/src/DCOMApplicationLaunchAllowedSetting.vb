@@ -160,7 +160,7 @@ Public Class DCOMApplicationLaunchAllowedSetting
 				If (curObj.ClassPath Is Nothing) = false Then
 					strRet = CType(curObj("__CLASS"),String)
 					If (((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) = true) Then
+								OrElse (strRet = String.Empty)) = true) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -361,13 +361,14 @@ Public Class DCOMApplicationLaunchAllowedSetting
 	'''</summary>
 	Private Shared Function ConstructPath(ByVal keyElement As ManagementPath, ByVal keySetting As ManagementPath) As String
 		' Worked example: keys "A" and "B" give
-		' "root\CimV2:Win32_DCOMApplicationLaunchAllowedSetting.Element=A,Setting=B". Each key is
-		' appended verbatim as its ToString text, and both keys must be non-Nothing.
+		' "root\CimV2:Win32_DCOMApplicationLaunchAllowedSetting.Element="A",Setting="B"". Each key
+		' is appended as its ToString text in double quotes, with backslashes and quotes escaped,
+		' and both keys must be non-Nothing.
 		Dim RetStr As String = "root\CimV2:Win32_DCOMApplicationLaunchAllowedSetting"
 		RetStr = (RetStr + ".Element=")
-		RetStr = (RetStr + keyElement.ToString)
+		RetStr = (RetStr + """" + keyElement.ToString.Replace("\", "\\").Replace("""", "\""") + """")
 		RetStr = (RetStr + ",Setting=")
-		RetStr = (RetStr + keySetting.ToString)
+		RetStr = (RetStr + """" + keySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """")
 		Return RetStr
 	End Function
 	
@@ -531,7 +532,7 @@ Public Class DCOMApplicationLaunchAllowedSetting
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			Me.ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			For i = 0 To (array.Length - 1)
+			For i = index To (index + Me.ObjectCollection.Count - 1)
 				array.SetValue(New DCOMApplicationLaunchAllowedSetting(CType(array.GetValue(i),ManagementObject)), i)
 			Next
 		End Sub
