@@ -171,7 +171,7 @@ Public Class IP4PersistedRouteTable
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -624,7 +624,7 @@ Public Class IP4PersistedRouteTable
         ' The ticks left over after whole seconds are divided by 10 to get microseconds. For
         ' example, 1230 leftover ticks give 123, written as "000123".
         Dim microsec As Long = ((([date].Ticks - valueDate.Ticks) * 1000)  _
-                    / 10000)
+                    \ 10000)
         Dim tempString As String = microsec.ToString
         ' At most six digits are kept, because the microsecond field has a fixed width in the
         ' 25-character format.
@@ -675,10 +675,10 @@ Public Class IP4PersistedRouteTable
     '''</summary>
     Private Shared Function ConstructPath(ByVal keyDestination As String, ByVal keyMask As String, ByVal keyMetric1 As Integer, ByVal keyNextHop As String) As String
         Dim strPath As String = "root\CimV2:Win32_IP4PersistedRouteTable"
-        strPath = String.Concat(strPath, String.Concat(".Destination=", String.Concat("""", String.Concat(keyDestination, """"))))
-        strPath = String.Concat(strPath, String.Concat(",Mask=", String.Concat("""", String.Concat(keyMask, """"))))
+        strPath = String.Concat(strPath, String.Concat(".Destination=", String.Concat("""", String.Concat(keyDestination.Replace("\", "\\").Replace("""", "\"""), """"))))
+        strPath = String.Concat(strPath, String.Concat(",Mask=", String.Concat("""", String.Concat(keyMask.Replace("\", "\\").Replace("""", "\"""), """"))))
         strPath = String.Concat(strPath, String.Concat(",Metric1=", keyMetric1.ToString))
-        strPath = String.Concat(strPath, String.Concat(",NextHop=", String.Concat("""", String.Concat(keyNextHop, """"))))
+        strPath = String.Concat(strPath, String.Concat(",NextHop=", String.Concat("""", String.Concat(keyNextHop.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
     
@@ -844,8 +844,8 @@ Public Class IP4PersistedRouteTable
             ' IP4PersistedRouteTable elements, for example Object().
             Me.ObjectCollection.CopyTo(array, index)
             Dim i As Integer = 0
-            i = 0
-            Do While (i < array.Length)
+            i = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 array.SetValue(New IP4PersistedRouteTable(CType(array.GetValue(i),System.Management.ManagementObject)), i)
                 i = (i + 1)
             Loop
