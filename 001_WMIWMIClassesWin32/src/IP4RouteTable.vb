@@ -149,7 +149,7 @@ Public Class IP4RouteTable
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -899,7 +899,7 @@ Public Class IP4RouteTable
         ' "000250".
         Dim tempMil As UInt32 = (([date].Ticks - New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0).Ticks) _
                     * CType(1000, Int64)) _
-                    / TimeSpan.TicksPerMillisecond
+                    \ TimeSpan.TicksPerMillisecond
         Dim strMil As String = tempMil.ToString
         ' Keeps the microsecond field at six digits, so the total length stays 25.
         If (strMil.Length > 6) Then
@@ -1076,12 +1076,12 @@ Public Class IP4RouteTable
     End Sub
 
     ''' <summary>
-    ''' Values are inserted between quotes exactly as passed.
+    ''' Values are inserted between quotes, with backslashes and quotes escaped.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyDestination As String, ByVal keyNextHop As String) As String
         Dim strPath As String = "root\CimV2:Win32_IP4RouteTable"
-        strPath = (strPath & ".Destination=" & """" & keyDestination & """")
-        strPath = (strPath & ",NextHop=" & """" & keyNextHop & """")
+        strPath = (strPath & ".Destination=" & """" & keyDestination.Replace("\", "\\").Replace("""", "\""") & """")
+        strPath = (strPath & ",NextHop=" & """" & keyNextHop.Replace("\", "\\").Replace("""", "\""") & """")
         Return strPath
     End Function
 
