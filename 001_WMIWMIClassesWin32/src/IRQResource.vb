@@ -139,7 +139,7 @@ Public Class IRQResource
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -791,7 +791,7 @@ Public Class IRQResource
                 ([date].Second.ToString.PadLeft(2, "0"c) & "."))))))
         ' The ticks past the whole second, times 1000 and divided by 10000, equal ticks divided by
         ' 10, which is microseconds. For example, 1,234,560 ticks give 123456.
-        Dim microsec As Int64 = (((([date].Ticks - (New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks)*1000)/10000) Mod 1000000)
+        Dim microsec As Int64 = (((([date].Ticks - (New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks)*1000)\10000) Mod 1000000)
         tempString = microsec.ToString
         ' Caps the field at six characters so the total length stays at 25.
         If (tempString.Length > 6) Then
@@ -1028,12 +1028,12 @@ Public Class IRQResource
         End Property
         
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            ' The raw ManagementObjects are copied into the array first, then slots are
+            ' The raw ManagementObjects are copied into the array first, then the copied slots are
             ' overwritten with IRQResource wrappers. The array's element type must therefore
             ' accept IRQResource.
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New IRQResource(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
