@@ -160,7 +160,7 @@ Public Class ImplementedCategory
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -307,12 +307,13 @@ Public Class ImplementedCategory
     '/// </summary>
     Private Shared Function ConstructPath(ByVal keyCategory As ManagementPath, ByVal keyComponent As ManagementPath) As String
         ' Builds the full path with its namespace. For example, if the keys print as A and B, the
-        ' result is "root\CimV2:Win32_ImplementedCategory.Category=A,Component=B". Both keys must
+        ' result is "root\CimV2:Win32_ImplementedCategory.Category="A",Component="B"", with
+        ' backslashes and quotes inside A and B escaped. Both keys must
         ' be non-Nothing, because ToString is called on each.
         Dim strPath As String = "root\CimV2:Win32_ImplementedCategory"
-        strPath = (strPath + (".Category="  _
-                        + (keyCategory.ToString + ("," + ("Component="  _
-                        + keyComponent.ToString)))))
+        strPath = (strPath + (".Category="""  _
+                        + (keyCategory.ToString.Replace("\", "\\").Replace("""", "\""") + ("""," + ("Component="""  _
+                        + keyComponent.ToString.Replace("\", "\\").Replace("""", "\""") + """")))))
         Return strPath
     End Function
     
@@ -598,12 +599,12 @@ Public Class ImplementedCategory
         '/// be cast automatically to the type of the destination <paramref
         '/// name="array"/>.-or- One or more elements cannot be cast automatically to the type of destination <paramref name="array"/>.</exception>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            ' Copies the raw ManagementObjects first, then replaces each slot with a wrapper
+            ' Copies the raw ManagementObjects first, then replaces each copied slot with a wrapper
             ' around it. The destination's element type must therefore accept both
             ' ManagementObject and ImplementedCategory, for example Object().
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To (array.Length - 1)
+            For nCtr = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New ImplementedCategory(CType(array.GetValue(nCtr),ManagementObject)), nCtr)
             Next
         End Sub
