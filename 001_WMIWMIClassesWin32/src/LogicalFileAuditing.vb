@@ -145,7 +145,7 @@ Public Class LogicalFileAuditing
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -461,11 +461,12 @@ Public Class LogicalFileAuditing
     Private Shared Function ConstructPath(ByVal keySecuritySetting As ManagementPath, ByVal keyTrustee As ManagementPath) As String
         ' Builds a full object path from the two key references. With paths whose ToString
         ' gives S and T, the result is
-        ' "root\CimV2:Win32_LogicalFileAuditing.SecuritySetting=S,Trustee=T". A Nothing key
+        ' "root\CimV2:Win32_LogicalFileAuditing.SecuritySetting="S",Trustee="T"", with
+        ' backslashes and quotes inside S and T escaped. A Nothing key
         ' throws NullReferenceException at ToString.
         Dim strPath As String = "root\CimV2:Win32_LogicalFileAuditing"
-        strPath = (strPath + (".SecuritySetting=" + keySecuritySetting.ToString))
-        strPath = (strPath + (",Trustee=" + keyTrustee.ToString))
+        strPath = (strPath + (".SecuritySetting=""" + keySecuritySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = (strPath + (",Trustee=""" + keyTrustee.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
     
@@ -620,14 +621,14 @@ Public Class LogicalFileAuditing
         '''CopyTo provides the ability to copy the objects within
         '''a collection into an array
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' The raw ManagementObjects are copied first, then every slot of the array is
+            ' The raw ManagementObjects are copied first, then every copied slot of the array is
             ' replaced in place by a LogicalFileAuditing wrapper. The array's element type
             ' must therefore accept LogicalFileAuditing, or SetValue throws
             ' InvalidCastException.
             ObjectCollection.CopyTo(array, index)
             Dim count As Integer = 0
-            count = 0
-            Do While (count < array.Length)
+            count = index
+            Do While (count < (index + ObjectCollection.Count))
                 array.SetValue(New LogicalFileAuditing(CType(array.GetValue(count),ManagementObject)), count)
                 count = (count + 1)
             Loop
