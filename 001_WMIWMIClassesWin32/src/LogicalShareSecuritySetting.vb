@@ -151,7 +151,7 @@ Public Class LogicalShareSecuritySetting
                         If Not (curObj Is Nothing) Then
                                 If Not (curObj.ClassPath Is Nothing) Then
                                         strRet = CStr(curObj("__CLASS"))
-                                        If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                                        If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                                                 strRet = CreatedClassName
                                         End If
                                 End If
@@ -382,8 +382,9 @@ Public Class LogicalShareSecuritySetting
                 Dim strPath As String = "root\CimV2:Win32_LogicalShareSecuritySetting"
                 ' For keyName Public this gives
                 ' root\CimV2:Win32_LogicalShareSecuritySetting.Name="Public". Name is the
-                ' key property used to address the instance.
-                strPath = String.Concat(strPath, ".Name=", """", keyName, """")
+                ' key property used to address the instance. Backslashes and quotes in
+                ' keyName are escaped.
+                strPath = String.Concat(strPath, ".Name=", """", keyName.Replace("\", "\\").Replace("""", "\"""), """")
                 ConstructPath = strPath
         End Function
 
@@ -530,7 +531,7 @@ Public Class LogicalShareSecuritySetting
                         ' example Object().
                         ObjectCollection.CopyTo([array], index)
                         Dim nCtr As Integer
-                        For nCtr = 0 To [array].Length - 1
+                        For nCtr = index To index + ObjectCollection.Count - 1
                                 [array].SetValue(New LogicalShareSecuritySetting(CType([array].GetValue(nCtr),Management.ManagementObject)), nCtr)
                         Next nCtr
                 End Sub
