@@ -127,7 +127,7 @@ Public Class ModuleTrace
                     ' falls back to the fixed class name.
                     strRet = CType(curObj("__CLASS"),String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -494,7 +494,7 @@ Public Class ModuleTrace
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To (array.Length - 1)
+            For i = index To (index + Me.ObjectCollection.Count - 1)
                 ' The array first receives raw ManagementObjects, which are then replaced in
                 ' place by wrappers. Its element type must therefore accept both, for example
                 ' Object.
