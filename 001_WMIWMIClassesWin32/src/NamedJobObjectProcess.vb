@@ -131,7 +131,7 @@ Public Class NamedJobObjectProcess
 					' its own class name, not the fixed one.
 					strRet = CStr(curObj("__CLASS"))
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						' Falls back to the fixed name when the object has no class yet or
 						' __CLASS is empty.
 						strRet = CreatedClassName
@@ -298,12 +298,12 @@ Public Class NamedJobObjectProcess
 	
 	' Construct path from keys.
 	Private Shared Function ConstructPath(ByVal keyCollection As ManagementPath, ByVal keyMember As ManagementPath) As String
-		' Both keys must be non-null, since ToString is called on each. Example: keys "A" and
-		' "B" give "root\CimV2:Win32_NamedJobObjectProcess.Collection=A,Member=B". Each key is
-		' inserted as its ToString text, exactly as given.
+		' Both keys must be non-null, since ToString is called on each. Example: keys A and
+		' B give root\CimV2:Win32_NamedJobObjectProcess.Collection="A",Member="B". Each key is
+		' inserted as its ToString text in double quotes, with backslashes and quotes escaped.
 		Dim strPath As String = "root\CimV2:Win32_NamedJobObjectProcess"
-		strPath = String.Concat(strPath, String.Concat(".Collection=", keyCollection.ToString))
-		strPath = String.Concat(strPath, String.Concat(",Member=", keyMember.ToString))
+		strPath = String.Concat(strPath, String.Concat(".Collection=", String.Concat("""", keyCollection.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
+		strPath = String.Concat(strPath, String.Concat(",Member=", String.Concat("""", keyMember.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
 		Return strPath
 	End Function
 	
@@ -442,8 +442,8 @@ Public Class NamedJobObjectProcess
 		
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
-			Dim i As Integer = 0
-			Do While (i < array.Length)
+			Dim i As Integer = index
+			Do While (i < (index + ObjectCollection.Count))
 				' Elements are first copied as ManagementObject and then replaced in place by
 				' wrappers. The target array must therefore accept both types, for example an
 				' Object array.
