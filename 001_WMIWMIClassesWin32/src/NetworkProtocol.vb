@@ -138,7 +138,7 @@ Public Class NetworkProtocol
 				If (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -1075,11 +1075,11 @@ Public Class NetworkProtocol
 		dmtfDateTime = String.Concat(dmtfDateTime, ".")
 		Dim initializer As New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' The ticks left over below the whole second, times 1000 and divided by 10000, are
-		' microseconds; 1,234,560 remaining ticks give 123456. The division is floating-point,
-		' and CType rounds the result to the nearest whole number.
+		' microseconds; 1,234,560 remaining ticks give 123456. The division is integral, so
+		' any remainder below one microsecond is dropped.
 		Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) _
 						* 1000)  _
-						/ 10000),Long)
+						\ 10000),Long)
 		Dim strMicrosec As String = microsec.ToString
 		If (strMicrosec.Length > 6) Then
 			strMicrosec = strMicrosec.Substring(0, 6)
@@ -1218,7 +1218,7 @@ Public Class NetworkProtocol
 	''' </summary>
 	Private Shared Function ConstructPath(keyName As String) As String
 		Dim strPath As String = "root\CimV2:Win32_NetworkProtocol"
-		strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName, """"))))
+		strPath = String.Concat(strPath, String.Concat(".Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
 		Return strPath
 	End Function
 	
@@ -1347,8 +1347,8 @@ Public Class NetworkProtocol
 		
 		Public Sub CopyTo(array As System.Array, index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
-			Dim i As Integer = 0
-			Do While (i < array.Length)
+			Dim i As Integer = index
+			Do While (i < (index + ObjectCollection.Count))
 				array.SetValue(New NetworkProtocol(CType(array.GetValue(i),ManagementObject)), i)
 				i = (i + 1)
 			Loop 
