@@ -127,7 +127,7 @@ Public Class OperatingSystemQFE
 				If (Not (Me.curObj.ClassPath) Is Nothing) Then
 					strRet = CType(Me.curObj("__CLASS"), String)
 					If ((strRet Is Nothing) _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -292,13 +292,13 @@ Public Class OperatingSystemQFE
 	
 	''' <summary>
 	''' Both keys must be non-null, because ToString on Nothing throws. The key text is appended
-	''' as given, giving
-	''' "root\CimV2:Win32_OperatingSystemQFE.Antecedent=&lt;a&gt;,Dependent=&lt;d&gt;".
+	''' in double quotes, with backslashes and quotes escaped, giving
+	''' root\CimV2:Win32_OperatingSystemQFE.Antecedent="&lt;a&gt;",Dependent="&lt;d&gt;".
 	''' </summary>
 	Private Shared Function ConstructPath(ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath) As String
 		Dim strPath As String = "root\CimV2:Win32_OperatingSystemQFE"
-		strPath = (strPath + ".Antecedent=" + keyAntecedent.ToString)
-		strPath = (strPath + ",Dependent=" + keyDependent.ToString)
+		strPath = (strPath + ".Antecedent=""" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """")
+		strPath = (strPath + ",Dependent=""" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """")
 		Return strPath
 	End Function
 	
@@ -445,7 +445,7 @@ Public Class OperatingSystemQFE
 		Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
 			Me.ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			For i = 0 To (array.Length - 1) Step (i + 1)
+			For i = index To (index + Me.ObjectCollection.Count - 1) Step 1
 				Call array.SetValue(New OperatingSystemQFE(CType(array.GetValue(i), System.Management.ManagementObject)), i)
 			Next i
 		End Sub
