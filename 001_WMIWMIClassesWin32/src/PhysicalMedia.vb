@@ -158,7 +158,7 @@ Public Class PhysicalMedia
                     ' class name is used.
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is System.String.Empty)) Then
+                                OrElse (strRet = System.String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -885,9 +885,9 @@ Public Class PhysicalMedia
         Dim initializer2 As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         dateTimeValue = initializer2
         ' The remainder after whole seconds, in ticks, divided by 10 gives microseconds; 5000
-        ' ticks give 500, padded later to "000500". The "/" yields a Double, which CLng rounds
-        ' to the nearest whole number.
-        ticks = CLng(([date].Ticks - dateTimeValue.Ticks) * 1000 / System.TimeSpan.TicksPerMillisecond)
+        ' ticks give 500, padded later to "000500". The "\" divides whole numbers and drops any
+        ' remainder below one microsecond.
+        ticks = CLng(([date].Ticks - dateTimeValue.Ticks) * 1000 \ System.TimeSpan.TicksPerMillisecond)
         Dim microsecString As String = ticks.ToString()
         ' Keeps the microsecond field to no more than six characters so the result stays 25
         ' characters long.
@@ -996,11 +996,11 @@ Public Class PhysicalMedia
     End Sub
 
     Private Shared Function ConstructPath(ByVal keyTag As String) As String
-        ' The key is placed inside double quotes verbatim, so any escaping the object-path
-        ' syntax requires must already be in keyTag. For example, "ABC" gives
+        ' The key is placed inside double quotes, with backslashes and quotes escaped. For
+        ' example, "ABC" gives
         ' root\CimV2:Win32_PhysicalMedia.Tag="ABC".
         Dim strPath As String = "root\CimV2:Win32_PhysicalMedia"
-        strPath = String.Concat(strPath, String.Concat(".Tag=", String.Concat("""", String.Concat(keyTag, """"))))
+        strPath = String.Concat(strPath, String.Concat(".Tag=", String.Concat("""", String.Concat(keyTag.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
 
@@ -1132,8 +1132,8 @@ Public Class PhysicalMedia
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
-            Dim nCtr As Integer = 0
-            Do While (nCtr < array.Length)
+            Dim nCtr As Integer = index
+            Do While (nCtr < (index + ObjectCollection.Count))
                 ' The array first receives the raw objects from the inner collection and then
                 ' the wrappers. Its element type must therefore accept both, for example
                 ' Object.
