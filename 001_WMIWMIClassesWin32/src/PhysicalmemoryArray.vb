@@ -56,12 +56,12 @@ Public Class PhysicalmemoryArray
         End Property
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' The raw ManagementObjects are copied first, then each array element is replaced
+            ' The raw ManagementObjects are copied first, then each copied element is replaced
             ' by a wrapper. The array's element type must therefore accept both
             ' ManagementObject and PhysicalmemoryArray, for example Object().
             objCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + objCollection.Count))
                 array.SetValue(New PhysicalmemoryArray(CType(array.GetValue(i), ManagementObject)), i)
                 i = (i + 1)
             Loop
@@ -273,8 +273,8 @@ Public Class PhysicalmemoryArray
 
 
     Public Sub New(ByVal keyTag As String)
-        ' keyTag is placed as given between double quotes in the key Tag="…" of the object
-        ' path.
+        ' keyTag is placed between double quotes, with backslashes and quotes escaped, in the
+        ' key Tag="…" of the object path.
         Me.New(Nothing, New System.Management.ManagementPath(ConstructPath(keyTag)), Nothing)
     End Sub 'New
 
@@ -359,7 +359,7 @@ Public Class PhysicalmemoryArray
             ' path or no class name.
             If (Not (curObj) Is Nothing) AndAlso (Not (curObj.ClassPath) Is Nothing) Then
                 strRet = CType(curObj("__CLASS"), String)
-                If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+                If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -679,10 +679,10 @@ Public Class PhysicalmemoryArray
         ' hold only the fraction of a second.
         Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks × 1000 / TicksPerMillisecond gives microseconds. For example, 1,234,560 ticks
-        ' gives 123456. The result is a Double that is converted to Long on assignment.
+        ' gives 123456. The integer division drops any remainder below one microsecond.
         Dim dtMicrosec As Long = ((([date].Ticks - dtTemp.Ticks) _
                     * 1000) _
-                    / TimeSpan.TicksPerMillisecond)
+                    \ TimeSpan.TicksPerMillisecond)
         tempString = dtMicrosec.ToString()
 
         ' The field must be six characters wide, so a longer result keeps only its first six
@@ -814,7 +814,7 @@ Public Class PhysicalmemoryArray
 
         'Append the key part
         strPath = (strPath + (".Tag=" _
-                        + ("""" + (keyTag + """"))))
+                        + ("""" + (keyTag.Replace("\", "\\").Replace("""", "\""") + """"))))
         Return strPath
     End Function
 
