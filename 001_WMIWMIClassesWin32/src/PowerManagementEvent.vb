@@ -170,7 +170,7 @@ Public Class PowerManagementEvent
                     ' An empty or missing __CLASS, as on an unbound object, falls back to the
                     ' fixed class name.
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is System.String.Empty)) Then
+                                OrElse (strRet = System.String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -775,7 +775,7 @@ Public Class PowerManagementEvent
             ' array.
             Me.ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + Me.ObjectCollection.Count - 1
                 array.SetValue(New PowerManagementEvent(CType(array.GetValue(nCtr), System.Management.ManagementObject)), nCtr)
             Next nCtr
         End Sub
