@@ -132,7 +132,7 @@ Public Class QuotaSetting
             If Not curObj Is Nothing Then
                 If Not curObj.ClassPath Is Nothing Then
                     strRet = CType(curObj("__CLASS"), String)
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -565,9 +565,9 @@ Public Class QuotaSetting
 
     Private Shared Function ConstructPath(ByVal keyVolumePath As String) As String
         Dim strPath As String = "root\CimV2:Win32_QuotaSetting"
-        ' keyVolumePath is inserted as given between double quotes. For example, D: becomes
-        ' root\CimV2:Win32_QuotaSetting.VolumePath="D:".
-        strPath = String.Concat(strPath, String.Concat(".VolumePath=", String.Concat("""", String.Concat(keyVolumePath, """"))))
+        ' keyVolumePath is inserted between double quotes, with backslashes and quotes escaped.
+        ' For example, D: becomes root\CimV2:Win32_QuotaSetting.VolumePath="D:".
+        strPath = String.Concat(strPath, String.Concat(".VolumePath=", String.Concat("""", String.Concat(keyVolumePath.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
 
@@ -720,11 +720,11 @@ Public Class QuotaSetting
         End Property
 
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' Raw ManagementObjects are copied first and each slot is then replaced with a
+            ' Raw ManagementObjects are copied first and each copied slot is then replaced with a
             ' wrapper. The array must accept both types, so an Object() array is needed.
             ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To array.Length - 1 Step 1
+            For i = index To index + ObjectCollection.Count - 1 Step 1
                 array.SetValue(New QuotaSetting(CType(array.GetValue(i), ManagementObject)), i)
             Next i
         End Sub
