@@ -105,7 +105,7 @@ Public Class Registry
                    If Not (curObj.ClassPath Is Nothing) Then
                        strRet = CType(curObj("__CLASS"), String)
                        If ((strRet Is Nothing) _
-                                   OrElse (strRet Is String.Empty)) Then
+                                   OrElse (strRet = String.Empty)) Then
                            strRet = CreatedClassName
                        End If
                    End If
@@ -552,7 +552,7 @@ Public Class Registry
            ' remainder of 1234560 ticks gives 123456.
            Dim microsec As Int64 = CType(((([date].Ticks - initializer.Ticks) _
                            * 1000) _
-                           / System.TimeSpan.TicksPerMillisecond), Int64)
+                           \ System.TimeSpan.TicksPerMillisecond), Int64)
            Dim strMillisec As String = microsec.ToString
            ' Keeps the field at six characters so the whole string stays 25 long.
            If (strMillisec.Length > 6) Then
@@ -605,9 +605,9 @@ Public Class Registry
 	
 	Private Shared Function ConstructPath(ByVal keyName as string) as string
 		Dim strPath as string = "root\CimV2:Win32_Registry"
-           ' The key name is wrapped in double quotes as the Name key value. For a key X the path
-           ' is root\CimV2:Win32_Registry.Name="X".
-           strPath = String.Concat(strPath, ".Name=", """" + keyName + """")
+           ' The key name is wrapped in double quotes as the Name key value, with backslashes and
+           ' quotes escaped. For a key X the path is root\CimV2:Win32_Registry.Name="X".
+           strPath = String.Concat(strPath, ".Name=", """" + keyName.Replace("\", "\\").Replace("""", "\""") + """")
 		Return strPath
 	End Function
 	
@@ -735,14 +735,14 @@ Public Class Registry
            End Property
 
            ''' <summary>
-           ''' The array first receives the raw ManagementObjects, then its elements are replaced
+           ''' The array first receives the raw ManagementObjects, then the copied elements are replaced
            ''' with Registry wrappers. It must therefore accept both types, for example an Object
            ''' array.
            ''' </summary>
            Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
                ObjectCollection.CopyTo(array, index)
-               Dim i As Integer = 0
-               Do Until (i = array.Length)
+               Dim i As Integer = index
+               Do Until (i = index + ObjectCollection.Count)
                    array.SetValue(New Registry(CType(array.GetValue(i), ManagementObject)), i)
                    i = (i + 1)
                Loop
