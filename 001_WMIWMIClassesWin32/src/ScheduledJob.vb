@@ -156,7 +156,7 @@ Public Class ScheduledJob
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -804,7 +804,7 @@ Public Class ScheduledJob
         Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks after the whole second, divided by 10, give microseconds; a remainder of 4,560
         ' ticks gives 456, padded below to "000456".
-        Dim microsec As Long = CType((([date].Ticks - initializer.Ticks) * 1000 / 10000), Long)
+        Dim microsec As Long = CType((([date].Ticks - initializer.Ticks) * 1000 \ 10000), Long)
         strbuilder = New System.Text.StringBuilder
         strbuilder.Append(microsec.ToString)
         ' The microsecond field must stay at six characters to keep the whole string at 25.
@@ -1185,7 +1185,7 @@ Public Class ScheduledJob
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + ObjectCollection.Count - 1
                 ' The raw objects copied in are replaced in place by ScheduledJob wrappers, so the
                 ' target array must accept ScheduledJob elements.
                 array.SetValue(New ScheduledJob(CType(array.GetValue(nCtr), Management.ManagementObject)), nCtr)
