@@ -117,7 +117,7 @@ Public Class SecuritySetting
 					' Returns the object's actual class, which may be a subclass name. It
 					' falls back to Win32_SecuritySetting when __CLASS is empty.
 					strRet = CStr(curObj("__CLASS"))
-					If (strRet Is Nothing) OrElse (strRet Is String.Empty) Then
+					If (strRet Is Nothing) OrElse (strRet = String.Empty) Then
 						strRet = CreatedClassName
 					End If
 				End If
