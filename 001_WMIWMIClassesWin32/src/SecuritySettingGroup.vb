@@ -129,7 +129,7 @@ Public Class SecuritySettingGroup
                 If (Not (curObj.ClassPath) Is Nothing) Then
                     strRet = CType(curObj("__CLASS"), String)
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -295,14 +295,14 @@ Public Class SecuritySettingGroup
     End Sub
 
     ''' <summary>
-    ''' The result is "root\CimV2:Win32_SecuritySettingGroup.Group=g,SecuritySetting=s", where g
-    ''' and s are the keys' ToString values, inserted as they are. Both keys must be
+    ''' The result is "root\CimV2:Win32_SecuritySettingGroup.Group="g",SecuritySetting="s"", where g
+    ''' and s are the keys' ToString values, with backslashes and quotes escaped. Both keys must be
     ''' non-Nothing, or ToString throws NullReferenceException.
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyGroup As ManagementPath, ByVal keySecuritySetting As ManagementPath) As String
         Dim strPath As System.String = "root\CimV2:Win32_SecuritySettingGroup"
-        strPath = String.Concat(strPath, (".Group=" + keyGroup.ToString()))
-        strPath = String.Concat(strPath, (",SecuritySetting=" + keySecuritySetting.ToString()))
+        strPath = String.Concat(strPath, (".Group=""" + keyGroup.ToString().Replace("\", "\\").Replace("""", "\""") + """"))
+        strPath = String.Concat(strPath, (",SecuritySetting=""" + keySecuritySetting.ToString().Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPath
     End Function
 
@@ -432,7 +432,7 @@ Public Class SecuritySettingGroup
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
             Dim count As Integer
-            For count = 0 To array.Length - 1
+            For count = index To index + ObjectCollection.Count - 1
                 ' Each slot is replaced by a wrapper, so the array must accept
                 ' SecuritySettingGroup elements.
                 array.SetValue(New SecuritySettingGroup(CType(array.GetValue(count), ManagementObject)), count)
