@@ -117,7 +117,7 @@ Public Class ServerSession
                         AndAlso (Not (curObj.ClassPath) Is Nothing)) Then
                 strRet = CType(curObj("__CLASS"), String)
                 If ((strRet Is Nothing) _
-                            OrElse (strRet Is String.Empty)) Then
+                            OrElse (strRet = String.Empty)) Then
                     strRet = CreatedClassName
                 End If
             End If
@@ -653,7 +653,7 @@ Public Class ServerSession
         ' Ticks times 1000 divided by 10000 equals ticks divided by 10, which is microseconds.
         ' For example, 5,000,000 ticks gives 500000.
         Dim microsec As Long = CType(Math.Round(((([date].Ticks - dtTemp.Ticks) * 1000) _
-                        / 10000)), Long)
+                        \ 10000)), Long)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
@@ -701,8 +701,8 @@ Public Class ServerSession
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyComputerName As String, ByVal keyUserName As String) As String
         Dim strPath As String = "root\CimV2:Win32_ServerSession"
-        strPath = String.Concat(strPath, String.Concat(".ComputerName=", String.Concat("""", String.Concat(keyComputerName, """"))))
-        strPath = String.Concat(strPath, String.Concat(",UserName=", String.Concat("""", String.Concat(keyUserName, """"))))
+        strPath = String.Concat(strPath, String.Concat(".ComputerName=", String.Concat("""", String.Concat(keyComputerName.Replace("\", "\\").Replace("""", "\"""), """"))))
+        strPath = String.Concat(strPath, String.Concat(",UserName=", String.Concat("""", String.Concat(keyUserName.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
 
@@ -839,8 +839,8 @@ Public Class ServerSession
 
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
                 array.SetValue(New ServerSession(CType(array.GetValue(i), ManagementObject)), i)
                 i = (i + 1)
             Loop
