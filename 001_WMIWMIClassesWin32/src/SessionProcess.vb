@@ -137,7 +137,7 @@ Public Class SessionProcess
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -311,11 +311,11 @@ Public Class SessionProcess
     'Construct path from key properties.
     Private Shared Function ConstructPath(keyAntecedent As ManagementPath, keyDependent As ManagementPath) As String
         ' For example, keys A and B give
-        ' "root\CimV2:Win32_SessionProcess.Antecedent=A,Dependent=B". Both keys are required,
-        ' since ToString is called on each.
+        ' "root\CimV2:Win32_SessionProcess.Antecedent="A",Dependent="B"", with backslashes and
+        ' quotes inside A and B escaped. Both keys are required, since ToString is called on each.
         Dim strPathBuilder As String = "root\CimV2:Win32_SessionProcess"
-        strPathBuilder = (strPathBuilder + (".Antecedent=" + keyAntecedent.ToString))
-        strPathBuilder = (strPathBuilder + (",Dependent=" + keyDependent.ToString))
+        strPathBuilder = (strPathBuilder + (".Antecedent=""" + keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+        strPathBuilder = (strPathBuilder + (",Dependent=""" + keyDependent.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
         Return strPathBuilder
     End Function
     
