@@ -345,16 +345,17 @@ Public Class StartupCommand
     End Sub
     
     ''' <summary>
-    ''' Builds an object path from all four keys, each wrapped in double quotes as given.
+    ''' Builds an object path from all four keys, each wrapped in double quotes, with
+    ''' backslashes and quotes escaped.
     ''' Example: Command "a.exe", Location "Startup", Name "A" and User "Public" give
     ''' root\CimV2:Win32_StartupCommand.Command="a.exe",Location="Startup",Name="A",User="Public".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyCommand As String, ByVal keyLocation As String, ByVal keyName As String, ByVal keyUser As String) As String
         Dim strPath As String = "root\CimV2:Win32_StartupCommand"
-        strPath = System.String.Concat(strPath, ".Command="+"""" + keyCommand + """")
-        strPath = System.String.Concat(strPath, ",Location="+"""" + keyLocation + """")
-        strPath = System.String.Concat(strPath, ",Name="+"""" + keyName + """")
-        strPath = System.String.Concat(strPath, ",User="+"""" + keyUser + """")
+        strPath = System.String.Concat(strPath, ".Command="+"""" + keyCommand.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = System.String.Concat(strPath, ",Location="+"""" + keyLocation.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = System.String.Concat(strPath, ",Name="+"""" + keyName.Replace("\", "\\").Replace("""", "\""") + """")
+        strPath = System.String.Concat(strPath, ",User="+"""" + keyUser.Replace("\", "\\").Replace("""", "\""") + """")
         Return strPath
     End Function
     
@@ -516,12 +517,10 @@ Public Class StartupCommand
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ' The target array must accept both ManagementObject and StartupCommand values,
             ' such as an Object array. The first step fills it with ManagementObjects, and the
-            ' loop then replaces each one with a wrapper. The loop covers every slot from 0,
-            ' not only from index, so slots before index must also hold matching
-            ' ManagementObjects.
+            ' loop then replaces each one with a wrapper.
             Me.ObjectCollection.CopyTo(array, index)
             Dim i As Integer
-            For i = 0 To (array.Length - 1)
+            For i = index To (index + Me.ObjectCollection.Count - 1)
                 array.SetValue(New StartupCommand(CType(array.GetValue(i),System.Management.ManagementObject)), i)
             Next
         End Sub
