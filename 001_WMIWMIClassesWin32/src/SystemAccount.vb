@@ -141,7 +141,7 @@ Public Class SystemAccount
                     ' class name. The generated name is used when there is no object, no class
                     ' path or no value.
                     strRet = CStr(curObj("__CLASS"))
-                    If ((strRet Is Nothing) OrElse (strRet Is String.Empty)) Then
+                    If ((strRet Is Nothing) OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -534,7 +534,7 @@ Public Class SystemAccount
         Dim tempDateTime As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The part below whole seconds, in ticks, times 1000 over 10000 is microseconds. For
         ' example, 0.25 s is 2,500,000 ticks and becomes 250000.
-        Dim tempLong As Long = CLng((([date].Ticks - tempDateTime.Ticks) * 1000) / 10000)
+        Dim tempLong As Long = CLng((([date].Ticks - tempDateTime.Ticks) * 1000) \ 10000)
         tempString = tempLong.ToString
         ' The field has room for six digits only, so a longer text is cut rather than rounded.
         If (tempString.Length > 6) Then
@@ -595,10 +595,10 @@ Public Class SystemAccount
 
     Private Shared Function ConstructPath(ByVal keyDomain As String, ByVal keyName As String) As String
         Dim strPath As String = "root\CimV2:Win32_SystemAccount"
-        ' Key values are placed between double quotes as given. Domain "HOST" and name
-        ' "SYSTEM" give root\CimV2:Win32_SystemAccount.Domain="HOST",Name="SYSTEM".
-        strPath = String.Concat(strPath, String.Concat(".Domain=", String.Concat("""", String.Concat(keyDomain, """"))))
-        strPath = String.Concat(strPath, String.Concat(",Name=", String.Concat("""", String.Concat(keyName, """"))))
+        ' Key values are placed between double quotes, with backslashes and quotes escaped.
+        ' Domain "HOST" and name "SYSTEM" give root\CimV2:Win32_SystemAccount.Domain="HOST",Name="SYSTEM".
+        strPath = String.Concat(strPath, String.Concat(".Domain=", String.Concat("""", String.Concat(keyDomain.Replace("\", "\\").Replace("""", "\"""), """"))))
+        strPath = String.Concat(strPath, String.Concat(",Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
 
@@ -761,7 +761,7 @@ Public Class SystemAccount
             Dim I As Integer
             ' The raw objects are copied first and then replaced in place by SystemAccount
             ' wrappers. The array's element type must therefore accept both, such as Object.
-            For I = 0 To (array.Length - 1)
+            For I = index To (index + ObjectCollection.Count - 1)
                 array.SetValue(New SystemAccount(CType(array.GetValue(I), System.Management.ManagementObject)), I)
             Next I
         End Sub
