@@ -176,7 +176,7 @@ Public Class SystemTrace
                    If (Not (Me.curObj.ClassPath) Is Nothing) Then
                        strRet = CType(Me.curObj("__CLASS"), String)
                        If ((strRet Is Nothing) _
-                                   OrElse (strRet Is String.Empty)) Then
+                                   OrElse (strRet = String.Empty)) Then
                            strRet = CreatedClassName
                        End If
                    End If
@@ -603,7 +603,7 @@ Public Class SystemTrace
            End Property
 
            ''' <summary>
-           ''' Copies the raw ManagementObject values into the array first, then reads every slot
+           ''' Copies the raw ManagementObject values into the array first, then reads every copied slot
            ''' back and replaces it with a SystemTrace wrapper, so callers get wrappers rather than
            ''' ManagementObject instances. Each wrapped slot goes through the class-name check and
            ''' throws ArgumentException if it holds an object of an unrelated class.
@@ -611,8 +611,8 @@ Public Class SystemTrace
            Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
                Me.ObjectCollection.CopyTo(array, index)
                Dim i As Integer
-               i = 0
-               Do While (i < array.Length)
+               i = index
+               Do While (i < (index + Me.ObjectCollection.Count))
                    array.SetValue(New SystemTrace(CType(array.GetValue(i), ManagementObject)), i)
                    i = (i + 1)
                Loop
