@@ -112,7 +112,7 @@ Public Class ThreadStartTrace
 				If curObj.ClassPath Is Nothing = false Then
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing)  _
-								Or (strRet Is String.Empty)) Then
+								Or (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -795,10 +795,10 @@ Public Class ThreadStartTrace
 		
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
-			Dim i As Integer = 0
-			Do While (i < array.Length)
+			Dim i As Integer = index
+			Do While (i < (index + ObjectCollection.Count))
 				' The array first receives the raw ManagementObject values, and then each
-				' element is replaced by a wrapper. Its element type must therefore accept
+				' copied element is replaced by a wrapper. Its element type must therefore accept
 				' both, as an Object array does.
 				array.SetValue(New ThreadStartTrace(CType(array.GetValue(i),System.Management.ManagementObject)), i)
 				i = (i + 1)
