@@ -163,7 +163,7 @@ Public Class ThreadTrace
                     ' used only when there is no object, no class path, or no class value.
                     Dim strRet As String = CType(Me.curObj("__CLASS"), String)
                     If ((Not (strRet) Is Nothing) _
-                                AndAlso (Not (strRet) Is String.Empty)) Then
+                                AndAlso (Not (strRet) = String.Empty)) Then
                         Return strRet
                     End If
                 End If
@@ -597,14 +597,14 @@ Public Class ThreadTrace
         End Property
 
         ''' <summary>
-        ''' The array first receives the raw ManagementObjects, then each slot is replaced by a
+        ''' The array first receives the raw ManagementObjects, then each copied slot is replaced by a
         ''' ThreadTrace wrapper. Its element type must therefore accept both, for example
         ''' Object().
         ''' </summary>
         Public Sub CopyTo(ByVal [array] As Array, ByVal index As Integer) Implements ICollection.CopyTo
             Me.ObjectCollection.CopyTo([array], index)
             Dim nCtr As Integer
-            For nCtr = 0 To [array].Length - 1 Step (nCtr + 1)
+            For nCtr = index To index + Me.ObjectCollection.Count - 1 Step (nCtr + 1)
                 [array].SetValue(New ThreadTrace(CType([array].GetValue(nCtr), ManagementObject)), nCtr)
             Next
         End Sub
