@@ -117,7 +117,7 @@ Public Class Trustee
                 if(Not (curObj.ClassPath) is Nothing) then
                     strRet = CStr(curObj("__CLASS"))
                     if((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) then
+                                OrElse (strRet = String.Empty)) then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -557,7 +557,7 @@ Public Class Trustee
                     ICollection.CopyTo
             ObjectCollection.CopyTo(array,index)
             Dim i as Integer
-            For i = 0 To array.Length - 1
+            For i = index To index + ObjectCollection.Count - 1
                 ' Each copied ManagementObject is replaced by a Trustee in the same slot. The
                 ' target array's element type must accept both types, for example Object().
                 array.SetValue(New Trustee(CType(array.GetValue(i),System.Management.ManagementObject)),i)
