@@ -125,7 +125,7 @@ Public Class UTCTime
                     ' An empty __CLASS, as on an object not yet filled in, falls back to the
                     ' expected class name.
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
