@@ -202,7 +202,7 @@ Public Class UserDesktop
 				If (Not (curObj.ClassPath) Is Nothing) Then
 					strRet = CType(curObj("__CLASS"),String)
 					If ((strRet Is Nothing) _
-								OrElse (strRet Is System.String.Empty)) Then
+								OrElse (strRet = System.String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -408,11 +408,11 @@ Public Class UserDesktop
 	
 	Private Shared Function ConstructPath(ByVal keyElement As ManagementPath, ByVal keySetting As ManagementPath) As String
 		' With keys rendering as A and B, the result is
-		' root\CimV2:Win32_UserDesktop.Element=A,Setting=B. Key strings are appended as given,
-		' so any quoting has to be in them already.
+		' root\CimV2:Win32_UserDesktop.Element="A",Setting="B". Key strings are put in double
+		' quotes, with their backslashes and quotes escaped.
 		Dim strPath As String = "root\CimV2:Win32_UserDesktop"
-		strPath = (strPath + (".Element=" + keyElement.ToString))
-		strPath = (strPath + (",Setting=" + keySetting.ToString))
+		strPath = (strPath + (".Element=""" + keyElement.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
+		strPath = (strPath + (",Setting=""" + keySetting.ToString.Replace("\", "\\").Replace("""", "\""") + """"))
 		Return strPath
 	End Function
 	
