@@ -171,7 +171,7 @@ Public Class VideoSettings
                     ' A missing or empty __CLASS also falls back to the fixed class name, so
                     ' this property never returns Nothing.
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -384,12 +384,12 @@ Public Class VideoSettings
     
     Private Shared Function ConstructPath(ByVal keyElement As System.Management.ManagementPath, ByVal keySetting As System.Management.ManagementPath) As String
         Dim strPath As String = "root\CimV2:Win32_VideoSettings"
-        ' Key values are inserted as their ToString text, unquoted. For example, an Element of
-        ' A.x=1 and a Setting of B.y=2 give
-        ' "root\CimV2:Win32_VideoSettings.Element=A.x=1,Setting=B.y=2". Both keys must be
+        ' Key values are inserted as their ToString text in double quotes, with backslashes and
+        ' quotes escaped. For example, an Element of A.x=1 and a Setting of B.y=2 give
+        ' "root\CimV2:Win32_VideoSettings.Element="A.x=1",Setting="B.y=2"". Both keys must be
         ' non-Nothing, or ToString throws before any WMI call.
-        strPath = String.Concat(strPath, String.Concat(".Element=", keyElement.ToString))
-        strPath = String.Concat(strPath, String.Concat(",Setting=", keySetting.ToString))
+        strPath = String.Concat(strPath, String.Concat(".Element=""", keyElement.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
+        strPath = String.Concat(strPath, String.Concat(",Setting=""", keySetting.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
         Return strPath
     End Function
     
@@ -426,9 +426,9 @@ Public Class VideoSettings
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
-                ' After the raw copy, each slot is replaced by a VideoSettings wrapper. The
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
+                ' After the raw copy, each copied slot is replaced by a VideoSettings wrapper. The
                 ' target array's element type must therefore accept VideoSettings, for example
                 ' Object().
                 array.SetValue(New VideoSettings(CType(array.GetValue(i),System.Management.ManagementObject)), i)
