@@ -41,7 +41,7 @@ Public Class VoltageProbe
 
     ' <param name="keyDeviceID">Key DeviceID of the Win32_VoltageProbe instance.</param>
     Public Sub New(ByVal keyDeviceID As String)
-        ' keyDeviceID is placed between double quotes as given; see ConstructPath.
+        ' keyDeviceID is placed between double quotes, escaped; see ConstructPath.
         Me.New(Nothing, New ManagementPath(ConstructPath(keyDeviceID)), Nothing)
     End Sub
 
@@ -141,7 +141,7 @@ Public Class VoltageProbe
                     ' name can differ from Win32_VoltageProbe.
                     strRet = CStr(curObj("__CLASS"))
                     If ((strRet Is Nothing) _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -927,6 +927,9 @@ Public Class VoltageProbe
     Public ReadOnly Property PowerManagementCapabilities() As PowerManagementCapabilitiesValues()
         Get
             Dim arrEnumVals As System.Array = CType(Me.curObj("PowerManagementCapabilities"), System.Array)
+            If (arrEnumVals Is Nothing) Then
+                Return Nothing
+            End If
             ' The result is sized from the source array, so an empty WMI array gives an empty
             ' result (upper bound -1).
             Dim arrCurrVals(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
@@ -1452,7 +1455,7 @@ Public Class VoltageProbe
         ' Sub-second ticks times 1000, divided by ticks per millisecond, equals ticks / 10,
         ' the microsecond count. 1234560 leftover ticks give 123456.
         Dim microsec As Long = CType((CType((([date].Ticks - dtTemp.Ticks) _
-                                * 1000), Double) / TimeSpan.TicksPerMillisecond), Long)
+                                * 1000), Long) \ TimeSpan.TicksPerMillisecond), Long)
         strValue = CType(microsec, String)
         ' Keeps the microsecond field at six characters so the whole string stays 25 long, the
         ' length ToDateTime requires.
@@ -1626,9 +1629,10 @@ Public Class VoltageProbe
 
     ' Constructs the path for the object.
     Private Shared Function ConstructPath(ByVal keyDeviceID As String) As String
-        ' Example: keyDeviceID ABC gives root\CimV2:Win32_VoltageProbe.DeviceID="ABC".
+        ' Example: keyDeviceID ABC gives root\CimV2:Win32_VoltageProbe.DeviceID="ABC"; backslashes
+        ' and quotes in the key are escaped.
         Dim strPath As String = "root\CimV2:Win32_VoltageProbe"
-        strPath = String.Concat(strPath, ".DeviceID=", """", keyDeviceID, """")
+        strPath = String.Concat(strPath, ".DeviceID=", """", keyDeviceID.Replace("\", "\\").Replace("""", "\"""), """")
         Return strPath
     End Function
 
@@ -1825,8 +1829,8 @@ Public Class VoltageProbe
             ' VoltageProbe wrappers. The target array needs an element type that accepts both,
             ' such as Object.
             ObjectCollection.CopyTo(array, index)
-            Dim nCtr As Integer = 0
-            Do While (nCtr < array.Length)
+            Dim nCtr As Integer = index
+            Do While (nCtr < (index + ObjectCollection.Count))
                 array.SetValue(New VoltageProbe(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
                 nCtr = (nCtr + 1)
             Loop
@@ -2133,10 +2137,10 @@ Public Class VoltageProbe
         Reinstall_the_drivers_for_this_device_ = 18
 
         ' Failure using the VxD loader. 
-        Failure_using_the_VxD_loader_ = 19
+        Failure_using_the_VxD_loader_ = 20
 
         ' Your registry might be corrupted. 
-        Your_registry_might_be_corrupted_ = 20
+        Your_registry_might_be_corrupted_ = 19
 
         ' System failure: Try changing the driver for this device. If that does not work, see your hardware documentation. Windows is removing this device. 
         System_failure_Try_changing_the_driver_for_this_device_If_that_does_not_work_see_your_hardware_documentation_Windows_is_removing_this_device_ = 21
