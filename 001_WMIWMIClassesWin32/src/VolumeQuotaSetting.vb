@@ -120,7 +120,7 @@ Public Class VolumeQuotaSetting
                    strRet = CType(curObj("__CLASS"), String)
                    ' Falls back to the fixed class name when the wrapped object reports no class.
                    If ((strRet Is Nothing)  _
-                               OrElse (strRet Is String.Empty)) Then
+                               OrElse (strRet = String.Empty)) Then
                        strRet = CreatedClassName
                    End If
                End If
@@ -294,14 +294,14 @@ Public Class VolumeQuotaSetting
 	
 	Private Shared Function ConstructPath(	keyElement As ManagementPath, _
 											keySetting As ManagementPath) As [String]
-           ' Both keys are inserted as their path strings, unquoted. If keyElement.ToString() is
-           ' "A" and keySetting.ToString() is "B", the result is
-           ' "root\CimV2:Win32_VolumeQuotaSetting.Element=A,Setting=B". Either key being Nothing
-           ' throws a NullReferenceException.
+           ' Both keys are inserted as their path strings in double quotes, with backslashes and
+           ' quotes escaped. If keyElement.ToString() is "A" and keySetting.ToString() is "B",
+           ' the result is "root\CimV2:Win32_VolumeQuotaSetting.Element="A",Setting="B"". Either
+           ' key being Nothing throws a NullReferenceException.
            Dim strPath As System.String = "root\CimV2:Win32_VolumeQuotaSetting"
-           strPath = (strPath + ".Element=" + keyElement.ToString())
+           strPath = (strPath + ".Element=""" + keyElement.ToString().Replace("\", "\\").Replace("""", "\""") + """")
            strPath = (strPath + ("," _
-                           + ("Setting=" + keySetting.ToString())))
+                           + ("Setting=""" + keySetting.ToString().Replace("\", "\\").Replace("""", "\""") + """")))
            Return strPath
 	End Function
 	
@@ -333,10 +333,9 @@ Public Class VolumeQuotaSetting
            End Property
            Public Sub CopyTo(array As Array, index As Integer) Implements ICollection.CopyTo
                ObjectCollection.CopyTo(array, index)
-               ' After the raw copy, every slot of the array from 0 to the end is replaced by a
-               ' wrapper. Every slot must therefore hold a ManagementObject at this point, or the
-               ' cast or the class check fails.
-               For i As Integer = 0 To array.Length - 1
+               ' After the raw copy, each slot just copied, from index on, is replaced by a
+               ' wrapper.
+               For i As Integer = index To index + ObjectCollection.Count - 1
                    array.SetValue(New VolumeQuotaSetting(CType(array.GetValue(i), ManagementObject)), i)
                Next
            End Sub
