@@ -134,7 +134,7 @@ Public Class [Account]
                 If (Not (Me.curObj.ClassPath) Is Nothing) Then
                     strRet = CType(Me.curObj("__CLASS"),String)
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = [Account].CreatedClassName
                     End If
                 End If
@@ -595,7 +595,7 @@ Public Class [Account]
         ' microseconds, so 5,000,000 leftover ticks give 500000.
         Dim initializer As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         Dim microsec As Long = CType((([date].Ticks - initializer.Ticks) _
-                    * 1000 / 10000.0R), Long)
+                    * 1000 \ 10000), Long)
         Dim microsecStr As String = microsec.ToString()
         ' Keeps the microsecond field at six characters so the offset starts at position 21.
         If (microsecStr.Length > 6) Then
@@ -647,13 +647,13 @@ Public Class [Account]
     End Sub
     
     ''' <summary>
-    ''' Domain and Name together form the key and are quoted as given. For example, "D" and "N" give
+    ''' Domain and Name together form the key and are quoted, with backslashes and quotes escaped. For example, "D" and "N" give
     ''' root\CimV2:Win32_Account.Domain="D",Name="N".
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyDomain As String, ByVal keyName As String) As String
         Dim strPath As String = "root\CimV2:Win32_Account"
-        strPath = String.Concat(strPath, String.Concat(".Domain=", String.Concat("""", String.Concat(keyDomain, """"))))
-        strPath = String.Concat(strPath, String.Concat(",Name=", String.Concat("""", String.Concat(keyName, """"))))
+        strPath = String.Concat(strPath, String.Concat(".Domain=", String.Concat("""", String.Concat(keyDomain.Replace("\", "\\").Replace("""", "\"""), """"))))
+        strPath = String.Concat(strPath, String.Concat(",Name=", String.Concat("""", String.Concat(keyName.Replace("\", "\\").Replace("""", "\"""), """"))))
         Return strPath
     End Function
     
@@ -810,8 +810,8 @@ Public Class [Account]
         ''' </summary>
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
                 array.SetValue(New [Account](CType(array.GetValue(i),ManagementObject)), i)
                 i = (i + 1)
             Loop
