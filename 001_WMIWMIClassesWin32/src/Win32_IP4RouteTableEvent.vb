@@ -166,7 +166,7 @@ Public Class IP4RouteTableEvent
 					' A missing or empty __CLASS falls back to the built-in class name instead
 					' of returning Nothing.
 					If ((strRet Is Nothing)  _
-								OrElse (strRet Is String.Empty)) Then
+								OrElse (strRet = String.Empty)) Then
 						strRet = CreatedClassName
 					End If
 				End If
@@ -620,7 +620,7 @@ Public Class IP4RouteTableEvent
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 			ObjectCollection.CopyTo(array, index)
 			Dim i As Integer
-			For i = 0 To array.Length - 1
+			For i = index To index + ObjectCollection.Count - 1
 				' Each element is replaced in place with a wrapper, so the target array must
 				' accept both ManagementObject and IP4RouteTableEvent values, such as an
 				' Object array.
