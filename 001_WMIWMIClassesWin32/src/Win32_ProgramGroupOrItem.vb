@@ -157,7 +157,7 @@ Public Class ProgramGroupOrItem
                     ' An unbound object or one with no class name falls back to the fixed
                     ' class name.
                     If ((strRet Is Nothing)  _
-                                OrElse (strRet Is String.Empty)) Then
+                                OrElse (strRet = String.Empty)) Then
                         strRet = CreatedClassName
                     End If
                 End If
@@ -561,7 +561,7 @@ Public Class ProgramGroupOrItem
         ' Ticks times one tenth gives microseconds: 1,234,560 ticks past the second become
         ' 123456.
         microsec = (([date].Ticks - tempDate.Ticks)  _
-                    * (1000 / 10000))
+                    * 1000 \ 10000)
         strMicrosec = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
@@ -879,8 +879,8 @@ Public Class ProgramGroupOrItem
         '''</summary>
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
             ObjectCollection.CopyTo(array, index)
-            Dim i As Integer = 0
-            Do While (i < array.Length)
+            Dim i As Integer = index
+            Do While (i < (index + ObjectCollection.Count))
                 array.SetValue(New ProgramGroupOrItem(CType(array.GetValue(i),ManagementObject)), i)
                 i = (i + 1)
             Loop
