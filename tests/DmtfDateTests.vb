@@ -15,6 +15,8 @@ Public Class DmtfDateTests
         Assert.Equal(noon, BaseBoard.ToDateTime(BaseBoard.ToDmtfDateTime(noon)))
         ' A fraction of a second is written in microseconds and comes back whole.
         Assert.Equal(noon.AddTicks(1234560), COMClass.ToDateTime(COMClass.ToDmtfDateTime(noon.AddTicks(1234560))))
+        ' The microseconds are cut, not rounded: just under a whole second stays .999999.
+        Assert.StartsWith("20240305123045.999999", LogonSession.ToDmtfDateTime(noon.AddTicks(9999999)))
 
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() BaseBoard.ToDateTime("2024-03-05 12:30"))
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() BaseBoard.ToDateTime("2024AB05123045.000000+060"))

@@ -171,6 +171,42 @@ Public Class WmiLibraryTests
     End Sub
 
     <Fact>
+    Public Sub BindsAnAssociationByTheObjectPathsOfItsEnds()
+        Dim account As String = "root\CimV2:Win32_UserAccount.Domain=""LAPTOP"",Name=""alice"""
+        Dim sid As String = "root\CimV2:Win32_SID.SID=""S-1-5-21-7-1001"""
+        UseRepository(<instance class="Win32_AccountSID">
+                          <property name="Element" type="string"><%= account %></property>
+                          <property name="Setting" type="string"><%= sid %></property>
+                      </instance>)
+
+        Assert.Equal(sid, New AccountSID(New ManagementPath(account), New ManagementPath(sid)).Setting.Path)
+    End Sub
+
+    <Fact>
+    Public Sub CopiesTheInstancesIntoAnArrayFromAnIndex()
+        UseRepository(<instance class="Win32_Battery"><property name="DeviceID" type="string">BAT0</property></instance>,
+                      <instance class="Win32_Battery"><property name="DeviceID" type="string">BAT1</property></instance>)
+        Dim copied(2) As Object
+
+        Battery.GetInstances().CopyTo(copied, 1)
+
+        Assert.Null(copied(0))
+        Assert.Equal({"BAT0", "BAT1"}, {CType(copied(1), Battery).DeviceID, CType(copied(2), Battery).DeviceID})
+    End Sub
+
+    <Fact>
+    Public Sub ReadsProblemCode19AsTheRegistryAndAnAbsentCapabilityListAsNothing()
+        UseRepository(<instance class="Win32_Battery">
+                          <property name="DeviceID" type="string">BAT0</property>
+                          <property name="ConfigManagerErrorCode" type="uint32">19</property>
+                      </instance>)
+        Dim found As Battery = CType(Assert.Single(Battery.GetInstances()), Battery)
+
+        Assert.Equal(Battery.ConfigManagerErrorCodeValues.Your_registry_might_be_corrupted_, found.ConfigManagerErrorCode)
+        Assert.Null(found.PowerManagementCapabilities)
+    End Sub
+
+    <Fact>
     Public Sub ValueTypeConverterShowsNothingForAPropertyWithNoValue()
         Dim systemDisk As Xml.Linq.XElement = Disk("C:", 3, "System")
         systemDisk.Add(<property name="Size" type="uint64">500107862016</property>)
