@@ -12,7 +12,7 @@ Public Class SoundTests
                 End Using
             End Sub)
 
-        Assert.Equal(Enumerable.Repeat("keybd_event key=0xAF flags=0x0", 101), lines)
+        Assert.Equal(Enumerable.Repeat({"keybd_event key=0xAF flags=0x0", "keybd_event key=0xAF flags=0x2"}, 101).SelectMany(Function(pair) pair), lines)
     End Sub
 
 End Class

@@ -9,6 +9,7 @@ Public Class frmSoundTest
         ' top from any starting level.
         For i = 0 To 100 Step 1
             keybd_event(&HAF, 0, 0, 0)
+            keybd_event(&HAF, 0, KEYEVENTF_KEYUP, 0)
             Application.DoEvents()
         Next
     End Sub
