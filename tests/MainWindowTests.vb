@@ -114,6 +114,7 @@ Public Class MainWindowTests
 
                 Dim detail As String = report.Substring(summary.Length)
                 Assert.Contains(vbTab & "Hard Drive Size: 501 gb" & vbCrLf, detail)
+                Assert.Matches("Available Physical RAM: \d+\r\nAvailable Virtual RAM: \d+", detail)
                 Dim sections() As String = {"*Network Adapters*", "   Drive: ", "*NETWORK 2*", "*Operating System*", "*Hard Drives*",
                     "*Memory*", "*Cd Roms*", "*Motherbaord*", "*BIOS*", "*Processor*", "*Video Cards*", "*Hardware Devices*", "*Software*"}
                 Dim positions = sections.Select(Function(s) detail.IndexOf(s)).ToArray()

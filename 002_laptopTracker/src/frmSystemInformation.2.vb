@@ -206,7 +206,7 @@ Partial Public Class frmSystemInformation
         Next
 
         ' My.Computer.Info reports these values in bytes.
-        TextBox1.Text += "Available Physical RAM: " & My.Computer.Info.AvailablePhysicalMemory
+        TextBox1.Text += "Available Physical RAM: " & My.Computer.Info.AvailablePhysicalMemory & vbCrLf
 
         TextBox1.Text += "Available Virtual RAM: " & My.Computer.Info.AvailableVirtualMemory
 
@@ -391,7 +391,9 @@ Partial Public Class frmSystemInformation
             If subkey.GetValue("DisplayName") <> "" Then
                 Me.TextBox1.Text &= subkey.GetValue("DisplayName") & vbCrLf
             End If
+            subkey.Close()
         Next
+        root.Close()
 
         ProgressBar1.Value = 100
         Application.DoEvents()
