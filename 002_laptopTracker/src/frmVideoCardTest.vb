@@ -33,6 +33,16 @@ Public Class frmVideoCardTest
         testStartTime = Now
     End Sub
 
+    Private Sub frmVideoCardTest_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        tmrLines.Enabled = False
+        tmrCircles.Enabled = False
+        If gr IsNot Nothing Then
+            gr.Dispose()
+            gr = Nothing
+        End If
+        myCounter.Dispose()
+    End Sub
+
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLines.Click
         ' Once started, the timer is not stopped here, so lines and circles can run together.
         tmrLines.Enabled = True
@@ -71,7 +81,9 @@ Public Class frmVideoCardTest
                     R = Int(Rnd() * 253) + 1 'random RGB color
                     G = Int(Rnd() * 253) + 1
                     B = Int(Rnd() * 253) + 1
-                    gr.DrawLine(New Pen(Color.FromArgb(R, G, B)), 1, 1, pnX, pnY)
+                    Using linePen As New Pen(Color.FromArgb(R, G, B))
+                        gr.DrawLine(linePen, 1, 1, pnX, pnY)
+                    End Using
                 Next j
             Next i
         Next s
@@ -111,7 +123,9 @@ Public Class frmVideoCardTest
                     R = Int(Rnd() * 253) + 1 'random RGB color
                     G = Int(Rnd() * 253) + 1
                     B = Int(Rnd() * 253) + 1
-                    gr.DrawEllipse(New Pen(Color.FromArgb(R, G, B)), 1, 1, pnX, pnY)
+                    Using circlePen As New Pen(Color.FromArgb(R, G, B))
+                        gr.DrawEllipse(circlePen, 1, 1, pnX, pnY)
+                    End Using
                 Next j
             Next i
         Next s
