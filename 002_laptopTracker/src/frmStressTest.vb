@@ -15,6 +15,10 @@ Public Class frmStressTest
         testStartTime = Now
     End Sub
 
+    Private Sub frmStressTest_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        myCounter.Dispose()
+    End Sub
+
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Get the CPU usage.
         myCounter.CategoryName = "Processor"
