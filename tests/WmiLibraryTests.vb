@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Management
 Imports WMI.WMIClasses.Win32
 
-' The library's jobs through its own wrapper classes, over a repository that each test writes.
+' What the library does for its callers, through its own wrapper classes, over a repository that each test writes.
 Public Class WmiLibraryTests
     Implements IDisposable
 
