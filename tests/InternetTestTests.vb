@@ -20,8 +20,7 @@ Public Class InternetTestTests
     Public Sub ShowsWhetherTheConfiguredHostAnswered()
         Assert.Equal("127.0.0.1 answered.", ResultOfOpening("127.0.0.1"))
 
-        Dim unresolved As String = ResultOfOpening("no-such-host.invalid")
-        Assert.StartsWith("no-such-host.invalid did not answer", unresolved)
+        Assert.StartsWith("no-such-host.invalid did not answer", ResultOfOpening("no-such-host.invalid"))
     End Sub
 
 End Class
