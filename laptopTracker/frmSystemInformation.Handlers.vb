@@ -489,8 +489,8 @@ Partial Public Class frmSystemInformation
 
     Private Sub ViewHelpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewHelpToolStripMenuItem.Click
         ' The help file must sit next to the executable. An empty verb runs the default action
-        ' for .chm files. The last argument, 1, is SW_SHOWNORMAL.
-        Call ShellExecute(Me.Handle.ToInt32, "", Application.StartupPath() + "\system-information.chm", "", "C:\", 1)
+        ' for .chm files.
+        Call ShellExecute(Me.Handle.ToInt32, "", Application.StartupPath() + "\system-information.chm", "", "C:\", SW_SHOWNORMAL)
     End Sub
 
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
