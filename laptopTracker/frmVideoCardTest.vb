@@ -15,7 +15,7 @@ Public Class frmVideoCardTest
     Dim myCounter As New PerformanceCounter
     Dim testStartTime As System.DateTime
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmVideoCardTest_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         DoubleBuffered = True
         ' Drawing goes through this Graphics rather than the Paint event, so nothing redraws it
         ' when the window is repainted.
@@ -43,7 +43,7 @@ Public Class frmVideoCardTest
         myCounter.Dispose()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLines.Click
+    Private Sub btnLines_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLines.Click
         ' Once started, the timer is not stopped here, so lines and circles can run together.
         tmrLines.Enabled = True
     End Sub
@@ -52,7 +52,7 @@ Public Class frmVideoCardTest
     ''' Each tick draws 10 x 150 x 150 = 225,000 lines from (1,1) to random points, so a tick lasts
     ''' far longer than the interval.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrLines.Tick
+    Private Sub tmrLines_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrLines.Tick
         Dim pnX As Integer
         Dim pnY As Integer
         Dim R As Integer
