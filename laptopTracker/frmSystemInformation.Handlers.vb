@@ -25,15 +25,11 @@ Partial Public Class frmSystemInformation
         ' do not pile up old entries.
         importantInfo = "*********************System Info Report by ElsavexComputers.com*********************" + vbCrLf
 
-        Dim hostName As String
-        hostName = Dns.GetHostByName("localhost").HostName
-
-        importantInfo += "   Host Name: " + hostName + vbCrLf
+        importantInfo += "   Host Name: " + Dns.GetHostByName("localhost").HostName + vbCrLf
 
         Dim mgtClass As New ManagementClass("Win32_NetworkAdapterConfiguration")
 
-        Dim mgtObjects As ManagementObjectCollection = mgtClass.GetInstances
-        For Each mgtObject As ManagementObject In mgtObjects
+        For Each mgtObject As ManagementObject In mgtClass.GetInstances
             ' Only adapters with IP enabled add a MAC line to the summary. Disabled and virtual
             ' entries without IP are left out.
             If (mgtObject.Item("IPEnabled") = True) Then
@@ -497,9 +493,8 @@ Partial Public Class frmSystemInformation
         ' A new font is created each time a print is started.
         mainPrintFont = New Font("Arial", 8)
         ' Set margins 
-        Dim NewMargins As New Margins(20, 20, 20, 20)
         ' Margins are in hundredths of an inch, so 20 gives 0.2 inch on each side.
-        PrintDocument1.DefaultPageSettings.Margins = NewMargins
+        PrintDocument1.DefaultPageSettings.Margins = New Margins(20, 20, 20, 20)
 
         ' Optional - set to landscape mode 
         PrintDocument1.DefaultPageSettings.Landscape = False
