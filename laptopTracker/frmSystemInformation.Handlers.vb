@@ -76,13 +76,13 @@ Partial Public Class frmSystemInformation
                 TextBox1.Text += "   " + currentObject("Caption").ToString() + vbCrLf
                 TextBox1.Text += vbTab + currentObject("MACAddress").ToString() + vbCrLf
 
-                Dim ipAddress2 As Array = currentObject("IPAddress")
-                Dim arrIPAddress As String
+                Dim addresses As Array = currentObject("IPAddress")
+                Dim address As String
                 ' The array can hold several addresses, such as IPv4 and IPv6. Each one goes to
                 ' both the detail and the summary.
-                For Each arrIPAddress In ipAddress2
-                    TextBox1.Text += "IP Address: " & vbTab & arrIPAddress & vbCrLf
-                    importantInfo += "   IP Address: " + arrIPAddress + vbCrLf
+                For Each address In addresses
+                    TextBox1.Text += "IP Address: " & vbTab & address & vbCrLf
+                    importantInfo += "   IP Address: " + address + vbCrLf
                 Next
             Catch ex As Exception
 
