@@ -203,8 +203,8 @@ Public Class OperatingSystem
 		parsedDate = parsedDate.AddTicks(ticks)
 		Dim tzOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
 		Dim tzDispOffset As Integer = 0
-		Dim tzDispSign As Long = 0
-		Dim tzOffsetMins As Long = (tzOffset.Ticks / 600000000)
+		Dim OffsetToBeAdjusted As Long = 0
+		Dim tzOffsetMins As Long = (tzOffset.Ticks / TimeSpan.TicksPerMinute)
 		tempString = dmtf.Substring(22, 3)
 		If ("***" <> tempString) Then
 			tempString = dmtf.Substring(21, 4)
@@ -213,8 +213,8 @@ Public Class OperatingSystem
 			Catch e As Exception
 				Throw New ArgumentOutOfRangeException
 			End Try
-			tzDispSign = (tzOffsetMins - tzDispOffset)
-			parsedDate = parsedDate.AddMinutes(CType(tzDispSign,Double))
+			OffsetToBeAdjusted = (tzOffsetMins - tzDispOffset)
+			parsedDate = parsedDate.AddMinutes(CType(OffsetToBeAdjusted,Double))
 		End If
 		Return parsedDate
 	End Function
