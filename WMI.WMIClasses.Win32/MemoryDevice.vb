@@ -1707,18 +1707,12 @@ End Function
 ''' wrong-length input throws ArgumentOutOfRangeException.
 ''' </summary>
 Public Shared Function ToDateTime(ByVal dmtfDate As String) As DateTime
-	Dim initializer As Integer = DateTime.MinValue.Year
-	Dim year As Integer = initializer
-	Dim initializer1 As Integer = DateTime.MinValue.Month
-	Dim month As Integer = initializer1
-	Dim initializer2 As Integer = DateTime.MinValue.Day
-	Dim day As Integer = initializer2
-	Dim initializer3 As Integer = DateTime.MinValue.Hour
-	Dim hour As Integer = initializer3
-	Dim initializer4 As Integer = DateTime.MinValue.Minute
-	Dim minute As Integer = initializer4
-	Dim initializer5 As Integer = DateTime.MinValue.Second
-	Dim second As Integer = initializer5
+	Dim year As Integer = DateTime.MinValue.Year
+	Dim month As Integer = DateTime.MinValue.Month
+	Dim day As Integer = DateTime.MinValue.Day
+	Dim hour As Integer = DateTime.MinValue.Hour
+	Dim minute As Integer = DateTime.MinValue.Minute
+	Dim second As Integer = DateTime.MinValue.Second
 	Dim millisec As Long = 0
 	Dim tempString As String = dmtfDate
 	Dim dtmRet As DateTime = DateTime.MinValue
@@ -1788,7 +1782,7 @@ Public Shared Function ToDateTime(ByVal dmtfDate As String) As DateTime
 	Dim OffsetToBeAdjusted As Long = 0
 	' 600000000 ticks make one minute, so this is the local UTC offset in minutes. Two hours
 	' ahead of UTC gives 120.
-	Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
+	Dim OffsetMins As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
 	tempDate = tempString.Substring(22, 3)
 	' Three asterisks mean the offset is unknown, and the value is returned as written with no
 	' time-zone shift.
@@ -1816,7 +1810,7 @@ End Function
 Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 	Dim utcString As String = String.Empty
 	Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-	Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
+	Dim OffsetMins As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
 	' Offset minutes get only three digits. An offset beyond 999 minutes is handled by
 	' converting the value to UTC and writing +000.
 	If (Math.Abs(OffsetMins) > 999) Then
@@ -1824,7 +1818,7 @@ Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 		utcString = "+000"
 	Else
 		If (tickOffset.Ticks >= 0) Then
-			utcString = "+" + (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c)
+			utcString = "+" + (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c)
 		Else
 			' The minus sign is stripped from the number and written separately so the digits
 			' can be zero-padded. -300 stays -300 and -60 becomes -060.
@@ -1841,11 +1835,10 @@ Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 	dmtfDateTime += [date].Minute.ToString.PadLeft(2, "0"c)
 	dmtfDateTime += [date].Second.ToString.PadLeft(2, "0"c)
 	dmtfDateTime += "."
-	Dim initializer As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-	Dim dtTemp As DateTime = initializer
+	Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 	' Ticks past the whole second, times 1000 and divided by 10000, give microseconds. For
 	' example, 1234560 leftover ticks give 123456.
-	Dim microsec As Long = (((CType([date].Ticks, Long) - dtTemp.Ticks) * 1000) \ 10000)
+	Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
 	Dim strMicrosec As String = microsec.ToString
 	' Keeps the fraction within the six characters the format allows, so the whole string
 	' stays 25 characters long.
