@@ -279,9 +279,9 @@ Else
 ' of a class derived from this one.
 Dim mgmtAncestors As System.Array = CType(theObj("__DERIVATION"), System.Array)
 If (mgmtAncestors IsNot Nothing) Then
-	Dim strAncestor As Integer = 0
-	For strAncestor =0 To mgmtAncestors.Length -1
-		If (String.Compare(CStr(mgmtAncestors.GetValue(strAncestor)), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+	Dim ancestorIndex As Integer = 0
+	For ancestorIndex =0 To mgmtAncestors.Length -1
+		If (String.Compare(CStr(mgmtAncestors.GetValue(ancestorIndex)), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
 			Return True
 		End If
 	Next
