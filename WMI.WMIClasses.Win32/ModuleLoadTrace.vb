@@ -250,14 +250,14 @@ Public Class ModuleLoadTrace
         If ((theObj IsNot Nothing) AndAlso (String.Compare(CType(theObj ("__CLASS"), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0)) Then
             Return True
         Else
-            Dim results As System.Array
+            Dim ancestors As System.Array
             ' __DERIVATION lists the ancestor classes, so an instance of any class derived from
             ' this one also passes the check.
-            results = CType(theObj ("__DERIVATION"), System.Array)
-            If (results IsNot Nothing) Then
-                Dim propCount As Integer = 0
-                For propCount = 0 To results.Length - 1
-                    If (String.Compare(CType(results.GetValue(propCount), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+            ancestors = CType(theObj ("__DERIVATION"), System.Array)
+            If (ancestors IsNot Nothing) Then
+                Dim ancestorIndex As Integer = 0
+                For ancestorIndex = 0 To ancestors.Length - 1
+                    If (String.Compare(CType(ancestors.GetValue(ancestorIndex), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
                         Return True
                     End If
                 Next
@@ -515,9 +515,7 @@ Public Class ModuleLoadTrace
     '''the Path property. It can also be used by the Path class to initialize a brand new WMI object.
     '''</summary>
     Private Shared Function ConstructPath() As String
-        Dim strPath As String = "root\CimV2:Win32_ModuleLoadTrace"
-
-        Return strPath
+        Return "root\CimV2:Win32_ModuleLoadTrace"
     End Function
 
     '''<summary>
