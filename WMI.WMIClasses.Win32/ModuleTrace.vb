@@ -359,8 +359,7 @@ Public Class ModuleTrace
     End Sub
 
     Private Shared Function ConstructPath() As String
-        Dim strPath As String = "root\CimV2:Win32_ModuleTrace"
-        Return strPath
+        Return "root\CimV2:Win32_ModuleTrace"
     End Function
     
     '// Enumerator implementation for enumerating instances of the class.
