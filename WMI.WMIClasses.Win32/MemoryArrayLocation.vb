@@ -436,13 +436,13 @@ Public Class MemoryArrayLocation
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
-            Dim tmp As Integer = 0
-            tmp = index
-            Do While (tmp < (index + Me.ObjectCollection.Count))
+            Dim i As Integer = 0
+            i = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 ' Each raw object in the array is replaced by its wrapper. After the call the
                 ' array holds MemoryArrayLocation objects, not ManagementObject objects.
-                array.SetValue(New MemoryArrayLocation(CType(array.GetValue(tmp),System.Management.ManagementObject)), tmp)
-                tmp = (tmp + 1)
+                array.SetValue(New MemoryArrayLocation(CType(array.GetValue(i),System.Management.ManagementObject)), i)
+                i = (i + 1)
             Loop
         End Sub
         
