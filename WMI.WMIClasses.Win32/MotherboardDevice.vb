@@ -894,9 +894,8 @@ Public Class MotherboardDevice
 		' The local offset is looked up for the parsed wall time, not for the adjusted result.
 		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateVal)
 		Dim UTCOffset As Int64 = tickOffset.Ticks / TimeSpan.TicksPerMinute
-		Dim OffsetToBeAdjusted As Integer = 0
-		Dim sign As Int64 = 0
-		Dim UTCOffsetInMinutes As Int64 = UTCOffset
+		Dim dmtfOffset As Integer = 0
+		Dim OffsetToBeAdjusted As Int64 = 0
 		' The offset sits in characters 21-24 as a signed minute count, such as "+060" or
 		' "-300". When characters 22-24 are "***" no offset is applied and the parsed wall
 		' time is returned unchanged.
@@ -904,7 +903,7 @@ Public Class MotherboardDevice
 		If (String.CompareOrdinal(tempString, "***") <> 0) Then
 			tempString = strDateTime.Substring(21, 4)
 			Try 
-				OffsetToBeAdjusted = Int32.Parse(tempString)
+				dmtfOffset = Int32.Parse(tempString)
 			Catch e As Exception
 				Throw New ArgumentOutOfRangeException
 			End Try
@@ -912,8 +911,8 @@ Public Class MotherboardDevice
 			' (local offset − string offset) minutes. Example: a string offset of +060 on a
 			' machine at −300 adds −300 − 60 = −360 minutes, so 14:00 in the string becomes
 			' 08:00 local.
-			sign = UTCOffsetInMinutes - OffsetToBeAdjusted
-			dateVal = dateVal.AddMinutes(sign)
+			OffsetToBeAdjusted = UTCOffset - dmtfOffset
+			dateVal = dateVal.AddMinutes(OffsetToBeAdjusted)
 		End If
 		Return dateVal
 	End Function
