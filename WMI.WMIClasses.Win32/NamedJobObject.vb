@@ -243,11 +243,9 @@ Public Class NamedJobObject
 	Public ReadOnly Property BasicUIRestrictions() As BasicUIRestrictionsValues
 		Get
 			If (curObj("BasicUIRestrictions") Is Nothing) Then
-				Dim tmp As BasicUIRestrictionsValues
 				' A null property yields 0, which matches none of the defined flags. Callers
 				' must check IsBasicUIRestrictionsNull to tell null from "no restrictions".
-				tmp = CType(Nothing,BasicUIRestrictionsValues)
-				Return CType(tmp,BasicUIRestrictionsValues)
+				Return CType(Nothing,BasicUIRestrictionsValues)
 			Else
 				' Convert.ToInt32 accepts whatever integer type WMI returns. The value is a
 				' bit mask, so it can hold several flags at once.
