@@ -269,7 +269,7 @@ Public Class NamedJobObjectLimitSetting
 			' With AutoCommit on and a bound object, every setter writes the whole object with
 			' its own Put. Setting five limits costs five round trips. Set AutoCommit to
 			' False, assign the values, then call CommitObject to write once.
-			curObj("ActiveProcessLimit") = CType(Value, UInt32)
+			curObj("ActiveProcessLimit") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
@@ -302,7 +302,7 @@ Public Class NamedJobObjectLimitSetting
                Return CType(curObj("Affinity"), UInt32)
 		End Get
 		Set(ByVal Value As UInteger)
-			curObj("Affinity") = CType(Value, UInt32)
+			curObj("Affinity") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
@@ -355,7 +355,7 @@ Public Class NamedJobObjectLimitSetting
                Return CType(curObj("JobMemoryLimit"), UInt32)
            End Get
            Set(ByVal Value As UInteger)
-               curObj("JobMemoryLimit") = CType(Value, UInt32)
+               curObj("JobMemoryLimit") = Value
                If ((isEmbedded = False) _
                            AndAlso (AutoCommitProp = True)) Then
                    PrivateLateBoundObject.Put()
@@ -421,7 +421,7 @@ Public Class NamedJobObjectLimitSetting
                Return CType(curObj("MaximumWorkingSetSize"), UInt32)
 		End Get
 		Set(ByVal Value As UInteger)
-			curObj("MaximumWorkingSetSize") = CType(Value, UInt32)
+			curObj("MaximumWorkingSetSize") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
@@ -453,7 +453,7 @@ Public Class NamedJobObjectLimitSetting
                Return CType(curObj("MinimumWorkingSetSize"), UInt32)
 		End Get
 		Set(ByVal Value As UInteger)
-			curObj("MinimumWorkingSetSize") = CType(Value, UInt32)
+			curObj("MinimumWorkingSetSize") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
@@ -487,7 +487,7 @@ Public Class NamedJobObjectLimitSetting
 		Set(ByVal Value As System.UInt64)
 			' The unit is 100 nanoseconds, so one second is 10,000,000 and one minute is
 			' 600,000,000.
-			curObj("PerJobUserTimeLimit") = CType(Value, UInt64)
+			curObj("PerJobUserTimeLimit") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
@@ -519,7 +519,7 @@ Public Class NamedJobObjectLimitSetting
                Return CType(curObj("PerProcessUserTimeLimit"), System.UInt64)
 		End Get
 		Set(ByVal Value As System.UInt64)
-			curObj("PerProcessUserTimeLimit") = CType(Value, UInt64)
+			curObj("PerProcessUserTimeLimit") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
@@ -551,7 +551,7 @@ Public Class NamedJobObjectLimitSetting
                Return CType(curObj("PriorityClass"), UInt32)
 		End Get
 		Set(ByVal Value As UInteger)
-			curObj("PriorityClass") = CType(Value, UInt32)
+			curObj("PriorityClass") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
@@ -583,7 +583,7 @@ Public Class NamedJobObjectLimitSetting
                Return CType(curObj("ProcessMemoryLimit"), UInt32)
 		End Get
 		Set(ByVal Value As UInteger)
-			curObj("ProcessMemoryLimit") = CType(Value, UInt32)
+			curObj("ProcessMemoryLimit") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
@@ -619,7 +619,7 @@ Public Class NamedJobObjectLimitSetting
                Return CType(curObj("SchedulingClass"), UInt32)
 		End Get
 		Set(ByVal Value As UInteger)
-			curObj("SchedulingClass") = CType(Value, UInt32)
+			curObj("SchedulingClass") = Value
 			If ((isEmbedded = False)  _
 					AndAlso (AutoCommitProp = True)) Then
 				PrivateLateBoundObject.Put
