@@ -666,13 +666,13 @@ Public Class NamedJobObjectLimitSetting
 			Dim parents As System.Array
 			parents = CType(theObj("__DERIVATION"), System.Array)
 			If (Not (parents) Is Nothing) Then
-				Dim value As Integer
-				value = 0
-				Do While (value < parents.Length)
-					If (String.Compare(CType(parents.GetValue(value), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+				Dim ancestorIndex As Integer
+				ancestorIndex = 0
+				Do While (ancestorIndex < parents.Length)
+					If (String.Compare(CType(parents.GetValue(ancestorIndex), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
 						Return True
 					End If
-					value = (value + 1)
+					ancestorIndex = (ancestorIndex + 1)
 				Loop
 			End If
 		End If
