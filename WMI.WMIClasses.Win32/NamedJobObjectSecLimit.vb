@@ -228,7 +228,7 @@ Public Class NamedJobObjectSecLimit
             ' Reads Nothing when the key is unset, or when it was left out of the selected
             ' properties of a query.
             If Not (curObj("Collection") Is Nothing) Then
-                Return New ManagementPath(CStr(curObj("Collection").ToString()))
+                Return New ManagementPath(curObj("Collection").ToString())
             Else
                 Return Nothing
             End If
@@ -242,7 +242,7 @@ Public Class NamedJobObjectSecLimit
     Public ReadOnly Property Setting() As ManagementPath
         Get
             If Not (curObj("Setting") Is Nothing) Then
-                Return New ManagementPath(CStr(curObj("Setting").ToString()))
+                Return New ManagementPath(curObj("Setting").ToString())
             Else
                 Return Nothing
             End If
