@@ -2257,8 +2257,8 @@ Public Class NetworkAdapterConfiguration
                                      ByVal DNSDomainSuffixSearchOrder() As String, _
                                      ByVal DNSHostName As String, _
                                      ByVal DNSServerSearchOrder() As String) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2287,8 +2287,8 @@ Public Class NetworkAdapterConfiguration
 
     'Enables or disables IP filter security globally on all network adapters.
     Public Shared Function EnableIPFilterSec(ByVal IPFilterSecurityEnabled As Boolean) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2353,8 +2353,8 @@ Public Class NetworkAdapterConfiguration
                                       ByVal WINSHostLookupFile As String, _
                                       ByVal WINSScopeID As String) As UInt32
 
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2390,8 +2390,8 @@ Public Class NetworkAdapterConfiguration
 
     'Releases the DHCP leases of all network adapters of the computer system.
     Public Shared Function ReleaseDHCPLeaseAll() As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2422,8 +2422,8 @@ Public Class NetworkAdapterConfiguration
 
     'Renews the DHCP leases of all network adapters of the computer system.
     Public Shared Function RenewDHCPLeaseAll() As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2440,8 +2440,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets whether ARP always uses source routing.
     Public Shared Function SetArpAlwaysSourceRoute(ByVal ArpAlwaysSourceRoute As Boolean) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2460,8 +2460,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets whether Ethernet packets use 802.3 SNAP encoding.
     Public Shared Function SetArpUseEtherSNAP(ByVal ArpUseEtherSNAP As Boolean) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2480,8 +2480,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the path of the standard Internet database files (HOSTS, LMHOSTS, NETWORKS, PROTOCOLS).
     Public Shared Function SetDatabasePath(ByVal DatabasePath As String) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2500,8 +2500,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets whether dead gateway detection is enabled.
     Public Shared Function SetDeadGWDetect(ByVal DeadGWDetectEnabled As Boolean) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2520,8 +2520,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the default Type Of Service (TOS) of outgoing IP packets.
     Public Shared Function SetDefaultTOS(ByVal DefaultTOS As Byte) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2540,8 +2540,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the default Time To Live (TTL) of outgoing IP packets.
     Public Shared Function SetDefaultTTL(ByVal DefaultTTL As Byte) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2590,8 +2590,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the DNS domain suffixes appended to host names during name resolution.
     Public Shared Function SetDNSSuffixSearchOrder(ByVal DNSDomainSuffixSearchOrder() As String) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2626,8 +2626,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the memory allocated to the router's forward buffer.
     Public Shared Function SetForwardBufferMemory(ByVal ForwardBufferMemory As UInt32) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2665,8 +2665,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the Internet Group Management Protocol (IGMP) level.
     Public Shared Function SetIGMPLevel(ByVal IGMPLevel As Byte) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2701,8 +2701,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets whether zero-value broadcast addresses are used.
     Public Shared Function SetIPUseZeroBroadcast(ByVal IPUseZeroBroadcast As Boolean) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2739,8 +2739,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the IPX virtual network number of the computer system.
     Public Shared Function SetIPXVirtualNetworkNumber(ByVal IPXVirtualNetNumber As String) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2759,8 +2759,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the interval between TCP keep-alive retransmissions.
     Public Shared Function SetKeepAliveInterval(ByVal KeepAliveInterval As UInt32) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2779,8 +2779,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the TCP keep-alive time.
     Public Shared Function SetKeepAliveTime(ByVal KeepAliveTime As UInt32) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2800,8 +2800,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the Maximum Transmission Unit (MTU).
     Public Shared Function SetMTU(ByVal MTU As UInt32) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2821,8 +2821,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the number of packets the router can keep in its packet queue.
     Public Shared Function SetNumForwardPackets(ByVal NumForwardPackets As UInt32) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2842,8 +2842,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets whether black hole router detection is enabled.
     Public Shared Function SetPMTUBHDetect(ByVal PMTUBHDetectEnabled As Boolean) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2862,8 +2862,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets whether path MTU discovery is enabled.
     Public Shared Function SetPMTUDiscovery(ByVal PMTUDiscoveryEnabled As Boolean) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2898,8 +2898,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the number of times TCP retransmits a connect request.
     Public Shared Function SetTcpMaxConnectRetransmissions(ByVal TcpMaxConnectRetransmissions As UInt32) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2918,8 +2918,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the number of times TCP retransmits an unacknowledged data segment.
     Public Shared Function SetTcpMaxDataRetransmissions(ByVal TcpMaxDataRetransmissions As UInt32) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2938,8 +2938,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the maximum number of simultaneous TCP connections.
     Public Shared Function SetTcpNumConnections(ByVal TcpNumConnections As UInt32) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2958,8 +2958,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets whether TCP uses the RFC 1122 urgent pointer interpretation.
     Public Shared Function SetTcpUseRFC1122UrgentPointer(ByVal TcpUseRFC1122UrgentPointer As Boolean) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
@@ -2978,8 +2978,8 @@ Public Class NetworkAdapterConfiguration
 
     'Sets the default TCP receive window size.
     Public Shared Function SetTcpWindowSize(ByVal TcpWindowSize As UInt16) As UInt32
-        Dim f As Boolean = True
-        If (f = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim classObj As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
             Dim path As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
