@@ -1802,7 +1802,7 @@ Public Class NetworkAdapterConfiguration
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateResult)
 
         Dim tempOffset As Int32 = 0
-        Dim sign As Int64 = 0
+        Dim OffsetToBeAdjusted As Int64 = 0
         ' Converts ticks to minutes: 600,000,000 ticks of 100 ns make 60 s. A UTC+1 zone's
         ' 36,000,000,000 ticks therefore give 60.
         Dim tzOffset As Int64 = tempTimeSpan.Ticks / CDbl(600000000)
@@ -1823,8 +1823,8 @@ Public Class NetworkAdapterConfiguration
             ' Shifts from the string's zone into the local zone. Local UTC+1 (60) and a string
             ' offset of -300 give 60 - (-300) = 360 minutes, so 12:00 at UTC-5 becomes 18:00
             ' local.
-            sign = tzOffset - tempOffset
-            dateResult = dateResult.AddMinutes(CDbl(sign))
+            OffsetToBeAdjusted = tzOffset - tempOffset
+            dateResult = dateResult.AddMinutes(CDbl(OffsetToBeAdjusted))
         End If
         ' The result is wall-clock time in this process's zone, whatever zone the string was
         ' written in.
