@@ -1805,7 +1805,7 @@ Public Class NetworkAdapterConfiguration
         Dim OffsetToBeAdjusted As Int64 = 0
         ' Converts ticks to minutes: 600,000,000 ticks of 100 ns make 60 s. A UTC+1 zone's
         ' 36,000,000,000 ticks therefore give 60.
-        Dim tzOffset As Int64 = tempTimeSpan.Ticks / CDbl(600000000)
+        Dim tzOffset As Int64 = tempTimeSpan.Ticks / CDbl(TimeSpan.TicksPerMinute)
         ' Only the three digits are tested for the wildcard. When they are "***", no conversion is
         ' done and the parsed time is returned as if it were already local.
         tempString = dmtf.Substring(22, 3)
@@ -1841,7 +1841,7 @@ Public Class NetworkAdapterConfiguration
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         ' Uses the same scale as ToDateTime: 600,000,000 ticks are one minute, so UTC-5 gives
         ' -300.
-        Dim tzOffset As Int64 = tempTimeSpan.Ticks / CDbl(600000000)
+        Dim tzOffset As Int64 = tempTimeSpan.Ticks / CDbl(TimeSpan.TicksPerMinute)
         ' The suffix has room for three digits only. An offset beyond ±999 minutes is written as
         ' UTC with "+000", after the date itself has been converted to UTC.
         If Math.Abs(tzOffset) > 999 Then
@@ -1851,7 +1851,7 @@ Public Class NetworkAdapterConfiguration
             If (tempTimeSpan.Ticks >= 0) Then
                 ' Positive offsets are zero-padded to three digits: 60 minutes gives "+060" and
                 ' 330 gives "+330".
-                utcString = String.Concat("+", (tempTimeSpan.Ticks / CDbl(600000000)).ToString.PadLeft(3, "0"c))
+                utcString = String.Concat("+", (tempTimeSpan.Ticks / CDbl(TimeSpan.TicksPerMinute)).ToString.PadLeft(3, "0"c))
             Else
                 Dim offsetString As String
                 ' tzOffset is negative here. Its "-" is dropped and the rest padded, so -300 gives
@@ -1874,8 +1874,8 @@ Public Class NetworkAdapterConfiguration
         tempDateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks times 1000 over 10,000 is ticks over 10, which is microseconds. For example,
         ' 1,234,567 ticks gives 123456, as the integer division drops the rest.
-        Dim microsec As Int64 = CLng((([date].Ticks - tempDateTime.Ticks) * 1000) _
-                        \ 10000)
+        Dim microsec As Int64 = ((([date].Ticks - tempDateTime.Ticks) * 1000) _
+                        \ TimeSpan.TicksPerMillisecond)
         Dim tempString As String
         tempString = microsec.ToString
         ' Keeps the fraction field at most six characters wide, the width ToDateTime reads.
