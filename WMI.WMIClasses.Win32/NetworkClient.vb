@@ -353,48 +353,48 @@ Public Class NetworkClient
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
         Dim microsecond As Long = 0
-        Dim utcString As String = dmtfDate
+        Dim dmtf As String = dmtfDate
         Dim convertedUtc As Date = System.DateTime.MinValue
         Dim tempString As String = System.String.Empty
-        If (utcString Is Nothing) Then
+        If (dmtf Is Nothing) Then
             Throw New System.ArgumentOutOfRangeException
         End If
-        If (utcString.Length = 0) Then
+        If (dmtf.Length = 0) Then
             Throw New System.ArgumentOutOfRangeException
         End If
-        If (utcString.Length <> 25) Then
+        If (dmtf.Length <> 25) Then
             Throw New System.ArgumentOutOfRangeException
         End If
         
         Try
-            tempString = utcString.Substring(0, 4)
+            tempString = dmtf.Substring(0, 4)
             ' A field written as all asterisks is a wildcard. It keeps the DateTime.MinValue
             ' default (year 1, month 1, day 1, time 00:00:00), so a partly wildcarded string
             ' still gives a valid Date.
             If (("****" <> tempString) = true) Then
                 year = Int32.Parse(tempString)
             End If
-            tempString = utcString.Substring(4, 2)
+            tempString = dmtf.Substring(4, 2)
             If (("**" <> tempString) = true) Then
                 month = Int32.Parse(tempString)
             End If
-            tempString = utcString.Substring(6, 2)
+            tempString = dmtf.Substring(6, 2)
             If (("**" <> tempString) = true) Then
                 day = Int32.Parse(tempString)
             End If
-            tempString = utcString.Substring(8, 2)
+            tempString = dmtf.Substring(8, 2)
             If (("**" <> tempString) = true) Then
                 hour = Int32.Parse(tempString)
             End If
-            tempString = utcString.Substring(10, 2)
+            tempString = dmtf.Substring(10, 2)
             If (("**" <> tempString) = true) Then
                 minute = Int32.Parse(tempString)
             End If
-            tempString = utcString.Substring(12, 2)
+            tempString = dmtf.Substring(12, 2)
             If (("**" <> tempString) = true) Then
                 second = Int32.Parse(tempString)
             End If
-            tempString = utcString.Substring(15, 6)
+            tempString = dmtf.Substring(15, 6)
             If (("******" <> tempString) = true) Then
                 ' One microsecond is 10 ticks, so the six-digit field 123456 adds 1234560
                 ' ticks.
@@ -425,11 +425,11 @@ Public Class NetworkClient
         ' A minute is 600000000 ticks (10,000,000 per second times 60). In VB "/" is
         ' floating-point division, and CType to Long then rounds the result to whole minutes.
         Dim OrgUTCOffset As Long = CType((tickOffset.Ticks/600000000),Long)
-        tempString = utcString.Substring(22, 3)
+        tempString = dmtf.Substring(22, 3)
         If (("***" <> tempString) = true) Then
             ' Reads from index 21 so the sign is part of the parsed text. "+060" parses as 60
             ' and "-300" as -300.
-            tempString = utcString.Substring(21, 4)
+            tempString = dmtf.Substring(21, 4)
             Try 
                 UTCOffset = Int32.Parse(tempString)
             Catch e As System.Exception
@@ -451,12 +451,12 @@ Public Class NetworkClient
     Public Shared Function ToDmtfDateTime(ByVal [date] As Date) As String
         Dim utcString As String = String.Empty
         Dim tickOffsetSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim tickOffset As Long = CType((tickOffsetSpan.Ticks/600000000),Long)
-        Dim sign As String
-        sign = ""
+        Dim OffsetMins As Long = CType((tickOffsetSpan.Ticks/600000000),Long)
+        Dim strMicrosec As String
+        strMicrosec = ""
         ' The offset field holds only three digits. Offsets beyond 999 minutes are written as
         ' UTC with "+000".
-        If (System.Math.Abs(tickOffset) > 999) Then
+        If (System.Math.Abs(OffsetMins) > 999) Then
             [date] = [date].ToUniversalTime
             utcString = "+000"
         Else
@@ -468,7 +468,7 @@ Public Class NetworkClient
                 ' Negative offsets drop the minus sign from the number, pad what is left, and
                 ' then add the sign back. -60 becomes "-60", then "60", then "060", and
                 ' finally "-060".
-                utcString = tickOffset.ToString
+                utcString = OffsetMins.ToString
                 utcString = ("-"  _
                             + utcString.Substring(1, (utcString.Length - 1)).PadLeft(3, Global.Microsoft.VisualBasic.ChrW(48)))
             End If
@@ -481,16 +481,16 @@ Public Class NetworkClient
         dmtfDateTime = (dmtfDateTime + [date].Second.ToString.PadLeft(2, Global.Microsoft.VisualBasic.ChrW(48)))
         dmtfDateTime = (dmtfDateTime + ".")
         Dim initializer As Date = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        Dim dtMicrosec As Date = initializer
+        Dim dtTemp As Date = initializer
         ' Subtracts the whole-second value to get the sub-second ticks, then divides by 10 to
         ' get microseconds. For example, 1234560 ticks give 123456.
-        Dim microsec As Long = CType(((([date].Ticks - dtMicrosec.Ticks)*1000)\10000),Long)
-        sign = microsec.ToString
+        Dim microsec As Long = CType(((([date].Ticks - dtTemp.Ticks)*1000)\10000),Long)
+        strMicrosec = microsec.ToString
         ' The microsecond field is limited to six characters so the total length stays at 25.
-        If (sign.Length > 6) Then
-            sign = sign.Substring(0, 6)
+        If (strMicrosec.Length > 6) Then
+            strMicrosec = strMicrosec.Substring(0, 6)
         End If
-        dmtfDateTime = (dmtfDateTime + sign.PadLeft(6, Global.Microsoft.VisualBasic.ChrW(48)))
+        dmtfDateTime = (dmtfDateTime + strMicrosec.PadLeft(6, Global.Microsoft.VisualBasic.ChrW(48)))
         dmtfDateTime = (dmtfDateTime + utcString)
         Return dmtfDateTime
     End Function
