@@ -398,7 +398,7 @@ Public Class NetworkClient
             If (("******" <> tempString) = true) Then
                 ' One microsecond is 10 ticks, so the six-digit field 123456 adds 1234560
                 ' ticks.
-                microsecond = CType(Int64.Parse(tempString)*10,Long)
+                microsecond = Int64.Parse(tempString)*10
             End If
             If (((((((((year < 0)  _
                         OrElse (month < 0))  _
@@ -424,7 +424,7 @@ Public Class NetworkClient
         Dim OffsetToBeAdjusted As Long = 0
         ' A minute is 600000000 ticks (10,000,000 per second times 60). In VB "/" is
         ' floating-point division, and CType to Long then rounds the result to whole minutes.
-        Dim OrgUTCOffset As Long = CType((tickOffset.Ticks/600000000),Long)
+        Dim OrgUTCOffset As Long = CType((tickOffset.Ticks/TimeSpan.TicksPerMinute),Long)
         tempString = dmtf.Substring(22, 3)
         If (("***" <> tempString) = true) Then
             ' Reads from index 21 so the sign is part of the parsed text. "+060" parses as 60
@@ -451,7 +451,7 @@ Public Class NetworkClient
     Public Shared Function ToDmtfDateTime(ByVal [date] As Date) As String
         Dim utcString As String = String.Empty
         Dim tickOffsetSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType((tickOffsetSpan.Ticks/600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffsetSpan.Ticks/TimeSpan.TicksPerMinute),Long)
         Dim strMicrosec As String
         strMicrosec = ""
         ' The offset field holds only three digits. Offsets beyond 999 minutes are written as
@@ -463,7 +463,7 @@ Public Class NetworkClient
             ' Positive or zero offsets are padded to three digits, so 60 becomes "+060".
             If (tickOffsetSpan.Ticks >= 0) Then
                 utcString = ("+"  _
-                            + (tickOffsetSpan.Ticks/600000000).ToString.PadLeft(3, Global.Microsoft.VisualBasic.ChrW(48)))
+                            + (tickOffsetSpan.Ticks/TimeSpan.TicksPerMinute).ToString.PadLeft(3, Global.Microsoft.VisualBasic.ChrW(48)))
             Else
                 ' Negative offsets drop the minus sign from the number, pad what is left, and
                 ' then add the sign back. -60 becomes "-60", then "60", then "060", and
@@ -480,11 +480,10 @@ Public Class NetworkClient
         dmtfDateTime = (dmtfDateTime + [date].Minute.ToString.PadLeft(2, Global.Microsoft.VisualBasic.ChrW(48)))
         dmtfDateTime = (dmtfDateTime + [date].Second.ToString.PadLeft(2, Global.Microsoft.VisualBasic.ChrW(48)))
         dmtfDateTime = (dmtfDateTime + ".")
-        Dim initializer As Date = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        Dim dtTemp As Date = initializer
+        Dim dtTemp As Date = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Subtracts the whole-second value to get the sub-second ticks, then divides by 10 to
         ' get microseconds. For example, 1234560 ticks give 123456.
-        Dim microsec As Long = CType(((([date].Ticks - dtTemp.Ticks)*1000)\10000),Long)
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks)*1000)\TimeSpan.TicksPerMillisecond)
         strMicrosec = microsec.ToString
         ' The microsecond field is limited to six characters so the total length stays at 25.
         If (strMicrosec.Length > 6) Then
