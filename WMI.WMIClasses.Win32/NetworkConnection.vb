@@ -670,26 +670,26 @@ End Function
         ' daylight-saving rules for that moment.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(retDt)
 
-        Dim diff As Integer = 0
-        Dim utcOffset As Long = 0
+        Dim UTCOffset As Integer = 0
+        Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks is one minute, so this gives the local offset in minutes; "/"
         ' produces a Double, and the Long conversion rounds it.
-        Dim utcOffsetAsTimeSpan As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
         ' Only the three digits are tested for the wildcard. The next read takes four
         ' characters so that Int32.Parse also sees the sign, for example "-300".
-        Dim diffString As String = tempString.Substring(22, 3)
-        If (diffString <> "***") Then
-            diffString = tempString.Substring(21, 4)
+        Dim offsetString As String = tempString.Substring(22, 3)
+        If (offsetString <> "***") Then
+            offsetString = tempString.Substring(21, 4)
             Try
-                diff = Int32.Parse(diffString)
+                UTCOffset = Int32.Parse(offsetString)
             Catch e As Exception
                 throw new ArgumentOutOfRangeException
             End Try
 
             ' Moves the time from the string's zone into local time. A local offset of +60 and
             ' a string offset of -300 add 360 minutes.
-            utcOffset = (utcOffsetAsTimeSpan - diff)
-            retDt = retDt.AddMinutes(CType(utcOffset,Double))
+            OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+            retDt = retDt.AddMinutes(CType(OffsetToBeAdjusted,Double))
         End If
 
         return retDt
@@ -713,7 +713,7 @@ End Function
 
         Dim returnValue As String = string.Empty
         Dim retDate As DateTime
-        Dim tempMs As Long
+        Dim microsec As Long
         Dim tempString As String
         ' The offset is taken for the given date, so it includes daylight saving in effect at
         ' that time.
@@ -758,8 +758,8 @@ End Function
         retDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Converts the sub-second ticks to microseconds. 1,234,560 ticks times 1000, divided
         ' by 10,000 ticks per millisecond, gives 123,456.
-        tempMs = CType(((([date].Ticks - retDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond),Long)
-        tempString = tempMs.ToString()
+        microsec = CType(((([date].Ticks - retDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond),Long)
+        tempString = microsec.ToString()
 
         ' Keeps the microsecond field at six characters so the total length stays 25.
         If (tempString.Length > 6) Then
