@@ -602,7 +602,6 @@ End Function
         Dim second As Integer = initializer.Second
         Dim microsec As Long = 0
         Dim tempString As String = dmtfDate
-        Dim returnValue As DateTime = System.DateTime.MinValue
 
         If (tempString Is Nothing) Then
             Throw New ArgumentOutOfRangeException
@@ -649,7 +648,7 @@ End Function
             If tempStr <> "******" Then
                 ' Turns microseconds into ticks of 100 ns each, for example "123456" becomes
                 ' 1,234,560 ticks (0.123456 s).
-                microsec = CType((Int64.Parse(tempStr) * 10), Long)
+                microsec = (Int64.Parse(tempStr) * 10)
             End If
 
             If (year < 0) OrElse (month < 0) OrElse (day < 0) OrElse (hour < 0) OrElse (minute < 0) OrElse (minute < 0) OrElse (second < 0) OrElse (microsec < 0) Then
@@ -663,8 +662,7 @@ End Function
 
         ' This call is outside the Try, so a field such as month 13 is rejected by the
         ' DateTime constructor itself with ArgumentOutOfRangeException.
-        returnValue = New DateTime(year, month, day, hour, minute, second, 0)
-        Dim retDt As DateTime = returnValue
+        Dim retDt As DateTime = New DateTime(year, month, day, hour, minute, second, 0)
         retDt = retDt.AddTicks(microsec)
         ' The local zone offset is taken at the parsed wall-clock time, so it follows
         ' daylight-saving rules for that moment.
@@ -735,30 +733,30 @@ End Function
                 sign = "+"
                 ' The offset in minutes is padded to three digits, for example 60 becomes
                 ' "060".
-                absoluteUtcOffset = CType((tickOffset.Ticks / 600000000).ToString().PadLeft(3, "0"c),String)
+                absoluteUtcOffset = (tickOffset.Ticks / 600000000).ToString().PadLeft(3, "0"c)
             Else
                 sign = "-"
 
                 ' Drops the leading "-" from the minutes text because the sign is written
                 ' separately, for example -300 becomes "300".
-                absoluteUtcOffset = CType(utcOffsetAsLong.ToString().Substring(1, utcOffsetAsLong.ToString().Length - 1).PadLeft(3, "0"c),String)
+                absoluteUtcOffset = utcOffsetAsLong.ToString().Substring(1, utcOffsetAsLong.ToString().Length - 1).PadLeft(3, "0"c)
             End If
         End If
 
         ' Each field is zero-padded to its fixed width so that the result is 25 characters
         ' that ToDateTime can read back.
-        returnValue = CType([date].Year.ToString().PadLeft(4, "0"c),String)
-        returnValue = CType(returnValue + CType([date].Month.ToString().PadLeft(2, "0"c),String),String)
-        returnValue = CType(returnValue + CType([date].Day.ToString().PadLeft(2, "0"c),String),String)
-        returnValue = CType(returnValue + CType([date].Hour.ToString().PadLeft(2, "0"c),String),String)
-        returnValue = CType(returnValue + CType([date].Minute.ToString().PadLeft(2, "0"c),String),String)
-        returnValue = CType(returnValue + CType([date].Second.ToString().PadLeft(2, "0"c),String),String)
-        returnValue = CType(returnValue + ".",String)
+        returnValue = [date].Year.ToString().PadLeft(4, "0"c)
+        returnValue = returnValue + [date].Month.ToString().PadLeft(2, "0"c)
+        returnValue = returnValue + [date].Day.ToString().PadLeft(2, "0"c)
+        returnValue = returnValue + [date].Hour.ToString().PadLeft(2, "0"c)
+        returnValue = returnValue + [date].Minute.ToString().PadLeft(2, "0"c)
+        returnValue = returnValue + [date].Second.ToString().PadLeft(2, "0"c)
+        returnValue = returnValue + "."
 
         retDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Converts the sub-second ticks to microseconds. 1,234,560 ticks times 1000, divided
         ' by 10,000 ticks per millisecond, gives 123,456.
-        microsec = CType(((([date].Ticks - retDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond),Long)
+        microsec = ((([date].Ticks - retDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
         tempString = microsec.ToString()
 
         ' Keeps the microsecond field at six characters so the total length stays 25.
@@ -766,8 +764,8 @@ End Function
             tempString = tempString.Substring(0, 6)
         End If
 
-        returnValue = returnValue + CType(tempString.PadLeft(6, "0"c),String)
-        returnValue = CType(returnValue + sign + absoluteUtcOffset,String)
+        returnValue = returnValue + tempString.PadLeft(6, "0"c)
+        returnValue = returnValue + sign + absoluteUtcOffset
 
         Return returnValue
     End Function
