@@ -672,7 +672,7 @@ End Function
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks is one minute, so this gives the local offset in minutes; "/"
         ' produces a Double, and the Long conversion rounds it.
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         ' Only the three digits are tested for the wildcard. The next read takes four
         ' characters so that Int32.Parse also sees the sign, for example "-300".
         Dim offsetString As String = tempString.Substring(22, 3)
@@ -719,7 +719,7 @@ End Function
         Dim utcOffsetAsLong As Long
 
         Dim sign As String = string.Empty
-        utcOffsetAsLong = CType((tickOffset.Ticks / 600000000),Long)
+        utcOffsetAsLong = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         Dim absoluteUtcOffset As String
         
         ' The DMTF offset field holds only three digits. An offset beyond 999 minutes cannot
@@ -733,7 +733,7 @@ End Function
                 sign = "+"
                 ' The offset in minutes is padded to three digits, for example 60 becomes
                 ' "060".
-                absoluteUtcOffset = (tickOffset.Ticks / 600000000).ToString().PadLeft(3, "0"c)
+                absoluteUtcOffset = (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString().PadLeft(3, "0"c)
             Else
                 sign = "-"
 
