@@ -939,7 +939,7 @@ Public Class NetworkLoginProfile
         ' daylight-saving period uses the offset in force on that date, not today's.
         Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(datetime)
         Dim UTCOffset As Integer = 0
-        Dim OffsetToBeRounded As Long = 0
+        Dim OffsetToBeAdjusted As Long = 0
         Dim OffsetMins As Long = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute),Long)
         ' Offsets 22 to 24 are the offset minutes. "***" there means no offset is given, and
         ' the value is returned as written, with no conversion.
@@ -956,8 +956,8 @@ Public Class NetworkLoginProfile
             ' Shifts from the string's offset to local time. A string offset of +000 with a
             ' local offset of +60 adds 60 minutes. A string offset of +060 with a local offset
             ' of -300 subtracts 360 minutes.
-            OffsetToBeRounded = (OffsetMins - UTCOffset)
-            datetime = datetime.AddMinutes(CType(OffsetToBeRounded,Double))
+            OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+            datetime = datetime.AddMinutes(CType(OffsetToBeAdjusted,Double))
         End If
         Return datetime
     End Function
@@ -1185,7 +1185,7 @@ Public Class NetworkLoginProfile
         mgmtPath.ClassName = "Win32_NetworkLoginProfile"
         mgmtPath.NamespacePath = "root\CimV2"
         ' Enumerates the class directly with no query, so this overload does no filtering.
-        Dim ObjectSearcher As ManagementClass = New ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim clsObject As ManagementClass = New ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' A caller-supplied enumOptions is used as is, including its EnsureLocatable setting.
         If (enumOptions Is Nothing) Then
             enumOptions = New EnumerationOptions
@@ -1193,7 +1193,7 @@ Public Class NetworkLoginProfile
             ' filled in on each returned object.
             enumOptions.EnsureLocatable = true
         End If
-        Return New NetworkLoginProfileCollection(ObjectSearcher.GetInstances(enumOptions))
+        Return New NetworkLoginProfileCollection(clsObject.GetInstances(enumOptions))
     End Function
     
     Public Shared Function GetInstances(ByVal mgmtScope As ManagementScope, ByVal condition As String) As NetworkLoginProfileCollection
