@@ -912,7 +912,7 @@ Public Class NetworkLoginProfile
             ' 10), so "000230" gives 2300 ticks.
             tempString = dmtf.Substring(15, 6)
             If ("******" <> tempString) Then
-                ticks = (Int64.Parse(tempString) * CType((10000 / (Math.Pow(10, 3))),Long))
+                ticks = (Int64.Parse(tempString) * CType((System.TimeSpan.TicksPerMillisecond / (Math.Pow(10, 3))),Long))
             End If
             ' Int32.Parse accepts a leading minus, so a two-character field such as "-1"
             ' parses. Negative fields are turned away here.
@@ -998,9 +998,9 @@ Public Class NetworkLoginProfile
         dmtfDateTime = (dmtfDateTime + Global.Microsoft.VisualBasic.ChrW(46))
         ' Ticks past the whole second, times 1000 and divided by 10000 (that is, divided by
         ' 10), give microseconds. 2300 leftover ticks become 230, written as "000230".
-        Dim microsec As Long = (CType(((([date].Ticks - (New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks)  _
+        Dim microsec As Long = (((([date].Ticks - (New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks)  _
                         * 1000)  _
-                        \ 10000),Long))
+                        \ System.TimeSpan.TicksPerMillisecond))
         tempString = microsec.ToString
         ' Keeps the microsecond field at six characters so the whole string stays 25
         ' characters long.
