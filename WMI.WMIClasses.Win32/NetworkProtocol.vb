@@ -281,7 +281,7 @@ Public Class NetworkProtocol
 			' IsConnectionlessServiceNull tells them apart. Every Boolean capability property
 			' below follows this rule.
 			If (curObj("ConnectionlessService") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("ConnectionlessService"),Boolean)
 			End If
@@ -319,7 +319,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property GuaranteesDelivery() As Boolean
 		Get
 			If (curObj("GuaranteesDelivery") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("GuaranteesDelivery"),Boolean)
 			End If
@@ -347,7 +347,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property GuaranteesSequencing() As Boolean
 		Get
 			If (curObj("GuaranteesSequencing") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("GuaranteesSequencing"),Boolean)
 			End If
@@ -407,7 +407,7 @@ Public Class NetworkProtocol
 			' A missing size reads as 0, the same as a reported 0; IsMaximumAddressSizeNull
 			' tells them apart. MinimumAddressSize follows the same rule.
 			If (curObj("MaximumAddressSize") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			Else
 				' DirectCast needs the boxed value to be exactly UInt32; any other numeric
 				' type raises InvalidCastException.
@@ -448,7 +448,7 @@ Public Class NetworkProtocol
 			' stream-oriented value. IsMaximumMessageSizeNull is the only way to tell the two
 			' apart.
 			If (curObj("MaximumMessageSize") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			Else
 				Return DirectCast(curObj("MaximumMessageSize"),UInt32)
 			End If
@@ -477,7 +477,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property MessageOriented() As Boolean
 		Get
 			If (curObj("MessageOriented") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("MessageOriented"),Boolean)
 			End If
@@ -504,7 +504,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property MinimumAddressSize() As UInt32
 		Get
 			If (curObj("MinimumAddressSize") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			Else
 				Return DirectCast(curObj("MinimumAddressSize"),UInt32)
 			End If
@@ -545,7 +545,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property PseudoStreamOriented() As Boolean
 		Get
 			If (curObj("PseudoStreamOriented") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("PseudoStreamOriented"),Boolean)
 			End If
@@ -590,7 +590,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsBroadcasting() As Boolean
 		Get
 			If (curObj("SupportsBroadcasting") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsBroadcasting"),Boolean)
 			End If
@@ -618,7 +618,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsConnectData() As Boolean
 		Get
 			If (curObj("SupportsConnectData") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsConnectData"),Boolean)
 			End If
@@ -646,7 +646,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsDisconnectData() As Boolean
 		Get
 			If (curObj("SupportsDisconnectData") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsDisconnectData"),Boolean)
 			End If
@@ -674,7 +674,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsEncryption() As Boolean
 		Get
 			If (curObj("SupportsEncryption") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsEncryption"),Boolean)
 			End If
@@ -703,7 +703,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsExpeditedData() As Boolean
 		Get
 			If (curObj("SupportsExpeditedData") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsExpeditedData"),Boolean)
 			End If
@@ -734,7 +734,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsFragmentation() As Boolean
 		Get
 			If (curObj("SupportsFragmentation") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsFragmentation"),Boolean)
 			End If
@@ -763,7 +763,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsGracefulClosing() As Boolean
 		Get
 			If (curObj("SupportsGracefulClosing") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsGracefulClosing"),Boolean)
 			End If
@@ -791,7 +791,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsGuaranteedBandwidth() As Boolean
 		Get
 			If (curObj("SupportsGuaranteedBandwidth") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsGuaranteedBandwidth"),Boolean)
 			End If
@@ -819,7 +819,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsMulticasting() As Boolean
 		Get
 			If (curObj("SupportsMulticasting") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsMulticasting"),Boolean)
 			End If
@@ -851,7 +851,7 @@ Public Class NetworkProtocol
 	Public ReadOnly Property SupportsQualityofService() As Boolean
 		Get
 			If (curObj("SupportsQualityofService") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			Else
 				Return CType(curObj("SupportsQualityofService"),Boolean)
 			End If
@@ -1077,9 +1077,9 @@ Public Class NetworkProtocol
 		' The ticks left over below the whole second, times 1000 and divided by 10000, are
 		' microseconds; 1,234,560 remaining ticks give 123456. The division is integral, so
 		' any remainder below one microsecond is dropped.
-		Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) _
+		Dim microsec As Long = ((([date].Ticks - initializer.Ticks) _
 						* 1000)  _
-						\ 10000),Long)
+						\ 10000)
 		Dim strMicrosec As String = microsec.ToString
 		If (strMicrosec.Length > 6) Then
 			strMicrosec = strMicrosec.Substring(0, 6)
