@@ -1016,7 +1016,7 @@ Public Class NetworkProtocol
 		Dim OffsetToBeAdjusted As Long = 0
 		' Ticks are 100-nanosecond units, so dividing by 600,000,000 gives whole minutes. A
 		' local offset of two hours is 72,000,000,000 ticks, which gives 120.
-		Dim OrigOffset As Long = CType(tickOffset.Ticks / 600000000,Long)
+		Dim OrigOffset As Long = CType(tickOffset.Ticks / TimeSpan.TicksPerMinute,Long)
 		' Only the three offset digits are tested for asterisks. When they are "***" the
 		' parsed value is returned as it stands, with no time-zone adjustment.
 		tempString = dmtf.Substring(22, 3)
@@ -1046,7 +1046,7 @@ Public Class NetworkProtocol
 	Public Shared Function ToDmtfDateTime([date] As System.DateTime) As String
 		Dim utcString As String = String.Empty
 		Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000,Long)
+		Dim OffsetMins As Long = CType(tickOffset.Ticks / TimeSpan.TicksPerMinute,Long)
 		' Three digits hold at most 999 minutes. A larger offset cannot be written, so the
 		' value is converted to UTC and marked "+000".
 		If (System.Math.Abs(OffsetMins) > 999) Then
@@ -1057,7 +1057,7 @@ Public Class NetworkProtocol
 			If (tickOffset.Ticks >= 0) Then
 				' A positive offset is padded to three digits, so 60 minutes becomes "+060"
 				' and 330 becomes "+330".
-				tString = (tickOffset.Ticks / 600000000).ToString
+				tString = (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString
 				utcString = String.Concat("+", tString.PadLeft(3, "0"C))
 			Else
 				' For a negative offset the minus is dropped from the number's text before
@@ -1079,7 +1079,7 @@ Public Class NetworkProtocol
 		' any remainder below one microsecond is dropped.
 		Dim microsec As Long = ((([date].Ticks - initializer.Ticks) _
 						* 1000)  _
-						\ 10000)
+						\ TimeSpan.TicksPerMillisecond)
 		Dim strMicrosec As String = microsec.ToString
 		If (strMicrosec.Length > 6) Then
 			strMicrosec = strMicrosec.Substring(0, 6)
