@@ -581,7 +581,7 @@ Public Class NTDomain
       ' The new value goes into the in-memory object first. It is written to WMI at once only
       ' when AutoCommit is on and the object is not embedded; otherwise CommitObject must be
       ' called. Each assignment under AutoCommit costs its own round trip.
-      curObj("Roles") = CType(value, String())
+      curObj("Roles") = value
       If isEmbedded = False Then
         If AutoCommitProp = True Then
           PrivateLateBoundObject.Put()
@@ -751,33 +751,33 @@ Public Class NTDomain
       ' An all-asterisk field means "not specified". The component then keeps its default from
       ' DateTime.MinValue: year 1, month 1, day 1, time 00:00:00.
       If ("****" <> tempStr) Then
-        year = CType(Integer.Parse(tempStr), Integer)
+        year = Integer.Parse(tempStr)
       End If
       tempStr = tempString.Substring(4, 2)
       If ("**" <> tempStr) Then
-        month = CType(Integer.Parse(tempStr), Integer)
+        month = Integer.Parse(tempStr)
       End If
       tempStr = tempString.Substring(6, 2)
       If ("**" <> tempStr) Then
-        day = CType(Integer.Parse(tempStr), Integer)
+        day = Integer.Parse(tempStr)
       End If
       tempStr = tempString.Substring(8, 2)
       If ("**" <> tempStr) Then
-        hour = CType(Integer.Parse(tempStr), Integer)
+        hour = Integer.Parse(tempStr)
       End If
       tempStr = tempString.Substring(10, 2)
       If ("**" <> tempStr) Then
-        minute = CType(Integer.Parse(tempStr), Integer)
+        minute = Integer.Parse(tempStr)
       End If
       tempStr = tempString.Substring(12, 2)
       If ("**" <> tempStr) Then
-        second = CType(Integer.Parse(tempStr), Integer)
+        second = Integer.Parse(tempStr)
       End If
       tempStr = tempString.Substring(15, 6)
       If ("******" <> tempStr) Then
         ' One microsecond is 10 ticks, so "000250" becomes 2,500 ticks, which are added at the
         ' AddTicks call below.
-        microsec = CType(Long.Parse(tempStr), Long) * CType(10, Long)
+        microsec = Long.Parse(tempStr) * CType(10, Long)
       End If
       ' Integer.Parse accepts a leading sign, so a field such as "-5" parses successfully.
       ' Negative components are turned away here.
@@ -797,8 +797,7 @@ Public Class NTDomain
     End Try
     ' This constructor is outside the Try. Out-of-range parts such as month 13 or day 31 in a
     ' 30-day month therefore throw straight from DateTime. The result has an unspecified Kind.
-    Dim dt As DateTime = New DateTime(year, month, day, hour, minute, second, 0)
-    dateTimeVal = dt
+    dateTimeVal = New DateTime(year, month, day, hour, minute, second, 0)
     dateTimeVal = dateTimeVal.AddTicks(microsec)
     ' The offset is taken for the parsed moment, not for now, so a daylight saving change
     ' between now and that moment is honoured.
@@ -814,7 +813,7 @@ Public Class NTDomain
     If (tempStr <> "***") Then
       tempStr = tempString.Substring(21, 4)
       Try
-        OffsetToBeAdjusted = CType(Integer.Parse(tempStr), Integer)
+        OffsetToBeAdjusted = Integer.Parse(tempStr)
       Catch e As System.Exception
         e = e
         Throw New System.ArgumentOutOfRangeException
@@ -854,8 +853,7 @@ Public Class NTDomain
     End If
     ' The year is padded to four digits, so year 1 becomes "0001". The complete result is 14
     ' digits, a dot, six microsecond digits and the sign with three offset digits.
-    Dim year As String = [date].Year.ToString
-    dmtfDateTime = year.PadLeft(4, "0"c)
+    dmtfDateTime = [date].Year.ToString.PadLeft(4, "0"c)
     dmtfDateTime = (dmtfDateTime + [date].Month.ToString.PadLeft(2, "0"c))
     dmtfDateTime = (dmtfDateTime + [date].Day.ToString.PadLeft(2, "0"c))
     dmtfDateTime = (dmtfDateTime + [date].Hour.ToString.PadLeft(2, "0"c))
@@ -867,7 +865,7 @@ Public Class NTDomain
     Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
     ' Ticks times 1000 divided by 10000 is ticks divided by 10, which gives microseconds. For
     ' example, 1,234,560 ticks becomes 123456.
-    Dim microsec As Long = CType((([date].Ticks - dtTemp.Ticks) * 1000 \ 10000), Long)
+    Dim microsec As Long = (([date].Ticks - dtTemp.Ticks) * 1000 \ 10000)
     Dim strMicrosec As String = microsec.ToString
     If (strMicrosec.Length > 6) Then
       strMicrosec = strMicrosec.Substring(0, 6)
