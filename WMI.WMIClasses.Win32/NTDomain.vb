@@ -802,18 +802,18 @@ Public Class NTDomain
     ' The offset is taken for the parsed moment, not for now, so a daylight saving change
     ' between now and that moment is honoured.
     Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateTimeVal)
-    Dim OffsetToBeAdjusted As Integer = 0
-    Dim OffsetMins As Long = 0
+    Dim UTCOffset As Integer = 0
+    Dim OffsetToBeAdjusted As Long = 0
     ' There are 600,000,000 ticks in a minute, so this is the local UTC offset in whole minutes.
     ' For example, two hours is 72,000,000,000 ticks, which gives 120.
-    Dim OffsetToBeAdjustedInTicks As Long = CType(tickOffset.Ticks / 600000000, Long)
+    Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000, Long)
     ' Only the three digits after the sign are tested for "***". When they are given, positions
     ' 21 to 24 are parsed together with the sign as signed minutes, so "-300" becomes -300.
     tempStr = tempString.Substring(22, 3)
     If (tempStr <> "***") Then
       tempStr = tempString.Substring(21, 4)
       Try
-        OffsetToBeAdjusted = Integer.Parse(tempStr)
+        UTCOffset = Integer.Parse(tempStr)
       Catch e As System.Exception
         e = e
         Throw New System.ArgumentOutOfRangeException
@@ -821,8 +821,8 @@ Public Class NTDomain
       ' The shift is local offset minus the string's offset, which turns the stored time into
       ' local clock time. With a local offset of 60 and "+000" in the string, 60 minutes are
       ' added; with "+060" in the string, nothing changes.
-      OffsetMins = (OffsetToBeAdjustedInTicks - OffsetToBeAdjusted)
-      dateTimeVal = dateTimeVal.AddMinutes(CType(OffsetMins, Double))
+      OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+      dateTimeVal = dateTimeVal.AddMinutes(CType(OffsetToBeAdjusted, Double))
     End If
     Return dateTimeVal
   End Function
@@ -831,12 +831,12 @@ Public Class NTDomain
   Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
     Dim utcString As String = System.String.Empty
     Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-    Dim OffsetToBeAdjustedInTicks As Long = CType(tickOffset.Ticks / 600000000, Long)
-    Dim OffsetToBeAdjusted As String
+    Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000, Long)
+    Dim offsetString As String
     Dim dmtfDateTime As String = System.String.Empty
     ' A three-digit minute field cannot hold an offset above 999 minutes. In that case the value
     ' is converted to UTC and written with "+000" instead of a local offset.
-    If (System.Math.Abs(OffsetToBeAdjustedInTicks) > 999) Then
+    If (System.Math.Abs(OffsetMins) > 999) Then
       [date] = [date].ToUniversalTime
       utcString = "+000"
     Else
@@ -845,10 +845,10 @@ Public Class NTDomain
         ' "+330" and 60 minutes becomes "+060".
         utcString = ("+" + (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
       Else
-        OffsetToBeAdjusted = OffsetToBeAdjustedInTicks.ToString
+        offsetString = OffsetMins.ToString
         ' The minus sign is stripped before padding and then put back in front. For example, -60
         ' becomes "60", then "060", then "-060".
-        utcString = String.Concat("-", OffsetToBeAdjusted.Substring(1, (OffsetToBeAdjusted.Length - 1)).PadLeft(3, "0"c))
+        utcString = String.Concat("-", offsetString.Substring(1, (offsetString.Length - 1)).PadLeft(3, "0"c))
       End If
     End If
     ' The year is padded to four digits, so year 1 becomes "0001". The complete result is 14
