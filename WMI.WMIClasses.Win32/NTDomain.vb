@@ -806,7 +806,7 @@ Public Class NTDomain
     Dim OffsetToBeAdjusted As Long = 0
     ' There are 600,000,000 ticks in a minute, so this is the local UTC offset in whole minutes.
     ' For example, two hours is 72,000,000,000 ticks, which gives 120.
-    Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000, Long)
+    Dim OffsetMins As Long = CType(tickOffset.Ticks / TimeSpan.TicksPerMinute, Long)
     ' Only the three digits after the sign are tested for "***". When they are given, positions
     ' 21 to 24 are parsed together with the sign as signed minutes, so "-300" becomes -300.
     tempStr = tempString.Substring(22, 3)
@@ -831,7 +831,7 @@ Public Class NTDomain
   Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
     Dim utcString As String = System.String.Empty
     Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-    Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000, Long)
+    Dim OffsetMins As Long = CType(tickOffset.Ticks / TimeSpan.TicksPerMinute, Long)
     Dim offsetString As String
     Dim dmtfDateTime As String = System.String.Empty
     ' A three-digit minute field cannot hold an offset above 999 minutes. In that case the value
@@ -843,7 +843,7 @@ Public Class NTDomain
       If (tickOffset.Ticks >= 0) Then
         ' A positive offset is written as three padded digits. For example, 330 minutes becomes
         ' "+330" and 60 minutes becomes "+060".
-        utcString = ("+" + (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+        utcString = ("+" + (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
       Else
         offsetString = OffsetMins.ToString
         ' The minus sign is stripped before padding and then put back in front. For example, -60
@@ -865,7 +865,7 @@ Public Class NTDomain
     Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
     ' Ticks times 1000 divided by 10000 is ticks divided by 10, which gives microseconds. For
     ' example, 1,234,560 ticks becomes 123456.
-    Dim microsec As Long = (([date].Ticks - dtTemp.Ticks) * 1000 \ 10000)
+    Dim microsec As Long = (([date].Ticks - dtTemp.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond)
     Dim strMicrosec As String = microsec.ToString
     If (strMicrosec.Length > 6) Then
       strMicrosec = strMicrosec.Substring(0, 6)
