@@ -720,7 +720,7 @@ Public Class NTLogEvent
     ''' date as minutes after the sign.
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
-        Dim tmp As String
+        Dim dmtfDateTime As String
         Dim tempString As String = String.Empty
         Dim tickOffset As System.TimeSpan = ((New TimeSpan(System.TimeZone.CurrentTimeZone.GetUtcOffset([date]).Ticks)))
         Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000), Long)
@@ -742,13 +742,13 @@ Public Class NTLogEvent
         End If
         ' Every field has a fixed width, and ToDateTime reads by position. For example, year 1 is
         ' written as "0001".
-        tmp = [date].Year.ToString.PadLeft(4, CType("0", Char))
-        tmp = (tmp + [date].Month.ToString.PadLeft(2, CType("0", Char)))
-        tmp = (tmp + [date].Day.ToString.PadLeft(2, CType("0", Char)))
-        tmp = (tmp + [date].Hour.ToString.PadLeft(2, CType("0", Char)))
-        tmp = (tmp + [date].Minute.ToString.PadLeft(2, CType("0", Char)))
-        tmp = (tmp + [date].Second.ToString.PadLeft(2, CType("0", Char)))
-        tmp = (tmp + ".")
+        dmtfDateTime = [date].Year.ToString.PadLeft(4, CType("0", Char))
+        dmtfDateTime = (dmtfDateTime + [date].Month.ToString.PadLeft(2, CType("0", Char)))
+        dmtfDateTime = (dmtfDateTime + [date].Day.ToString.PadLeft(2, CType("0", Char)))
+        dmtfDateTime = (dmtfDateTime + [date].Hour.ToString.PadLeft(2, CType("0", Char)))
+        dmtfDateTime = (dmtfDateTime + [date].Minute.ToString.PadLeft(2, CType("0", Char)))
+        dmtfDateTime = (dmtfDateTime + [date].Second.ToString.PadLeft(2, CType("0", Char)))
+        dmtfDateTime = (dmtfDateTime + ".")
         ' Drops the sub-second part, so the tick difference below is the fraction of a second
         ' alone.
         Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
@@ -759,9 +759,9 @@ Public Class NTLogEvent
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
         End If
-        tmp = (tmp + strMicrosec.PadLeft(6, CType("0", Char)))
-        tmp = (tmp + tempString)
-        Return tmp
+        dmtfDateTime = (dmtfDateTime + strMicrosec.PadLeft(6, CType("0", Char)))
+        dmtfDateTime = (dmtfDateTime + tempString)
+        Return dmtfDateTime
     End Function
 
     Private Function ShouldSerializeTimeGenerated() As Boolean
