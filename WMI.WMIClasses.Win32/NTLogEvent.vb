@@ -665,7 +665,7 @@ Public Class NTLogEvent
             ' so "000123" becomes 1230 ticks and "500000" becomes 5,000,000 ticks, half a second.
             tokens = tempString.Substring(15, 6)
             If (Not ("******" = tokens)) Then
-                microsec = CType((Int64.Parse(tokens) * 10), Int64)
+                microsec = (Int64.Parse(tokens) * 10)
             End If
             ' Int32.Parse accepts a leading minus, so a field such as "-1" parses and must be
             ' rejected here.
@@ -754,7 +754,7 @@ Public Class NTLogEvent
         Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks times 1000 / 10000 is ticks / 10, which is microseconds. 5,000,000 ticks (half a
         ' second) give 500000, and 1230 ticks give 123, written as "000123".
-        Dim microsec As Long = CType((([date].Ticks - dtTemp.Ticks) * 1000 \ 10000), Long)
+        Dim microsec As Long = (([date].Ticks - dtTemp.Ticks) * 1000 \ 10000)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
