@@ -688,7 +688,7 @@ Public Class NTLogEvent
         returnValue = returnValue.AddTicks(microsec)
         ' The local offset is taken for the parsed moment itself, so daylight saving in effect at
         ' that date is honoured.
-        Dim tickOffset As System.TimeSpan = ((New TimeSpan(System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue).Ticks)))
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' One minute is 600,000,000 ticks, so an offset of +2 hours (72,000,000,000 ticks) gives
@@ -722,7 +722,7 @@ Public Class NTLogEvent
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim dmtfDateTime As String
         Dim tempString As String = String.Empty
-        Dim tickOffset As System.TimeSpan = ((New TimeSpan(System.TimeZone.CurrentTimeZone.GetUtcOffset([date]).Ticks)))
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000), Long)
         ' The offset field holds only three digits. An offset past 999 minutes cannot be written,
         ' so the date is converted to UTC and stamped +000.
