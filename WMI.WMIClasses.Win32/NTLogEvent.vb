@@ -693,7 +693,7 @@ Public Class NTLogEvent
         Dim OffsetToBeAdjusted As Long = 0
         ' One minute is 600,000,000 ticks, so an offset of +2 hours (72,000,000,000 ticks) gives
         ' 120.
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000), Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute), Long)
         ' The offset digits sit at positions 22-24. When they are wildcards no shift is made and
         ' the parsed fields are returned as they are.
         tokens = tempString.Substring(22, 3)
@@ -723,7 +723,7 @@ Public Class NTLogEvent
         Dim dmtfDateTime As String
         Dim tempString As String = String.Empty
         Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000), Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute), Long)
         ' The offset field holds only three digits. An offset past 999 minutes cannot be written,
         ' so the date is converted to UTC and stamped +000.
         If (System.Math.Abs(OffsetMins) > 999) Then
@@ -732,7 +732,7 @@ Public Class NTLogEvent
         Else
             ' Positive offsets are zero-padded to three digits, so 60 minutes becomes "+060".
             If (tickOffset.Ticks >= 0) Then
-                tempString = ("+" + (tickOffset.Ticks / 600000000).ToString.PadLeft(3, CType("0", Char)))
+                tempString = ("+" + (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, CType("0", Char)))
             Else
                 ' The minus sign is stripped from the text before padding and put back in front,
                 ' so -60 minutes becomes "-060" and not "0-60".
@@ -754,7 +754,7 @@ Public Class NTLogEvent
         Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks times 1000 / 10000 is ticks / 10, which is microseconds. 5,000,000 ticks (half a
         ' second) give 500000, and 1230 ticks give 123, written as "000123".
-        Dim microsec As Long = (([date].Ticks - dtTemp.Ticks) * 1000 \ 10000)
+        Dim microsec As Long = (([date].Ticks - dtTemp.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
