@@ -324,17 +324,17 @@ Public Class NTLogEventUser
             ' class derived from Win32_NTLogEventUser passes this check.
             Dim parentClasses As System.Array = CType(theObj("__DERIVATION"), System.Array)
             If (Not (parentClasses) Is Nothing) then
-                Dim surrogateCounter As Integer
-                surrogateCounter = 0
+                Dim ancestorIndex As Integer
+                ancestorIndex = 0
                 ' The guard before the Do loop makes an empty __DERIVATION array return False
                 ' without reading element zero.
-                If (surrogateCounter < parentClasses.Length) then
+                If (ancestorIndex < parentClasses.Length) then
                     Do
-                        If (String.Compare(CType(parentClasses.GetValue(surrogateCounter), String), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
+                        If (String.Compare(CType(parentClasses.GetValue(ancestorIndex), String), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
                             Return True
                         End If
-                        surrogateCounter = (surrogateCounter + 1)
-                    Loop While (surrogateCounter < parentClasses.Length)
+                        ancestorIndex = (ancestorIndex + 1)
+                    Loop While (ancestorIndex < parentClasses.Length)
                 End If
             End If
         End If
@@ -476,8 +476,8 @@ Public Class NTLogEventUser
     <Browsable(True)> _
     Public Shared Function CreateInstance() As NTLogEventUser
 
-        Dim outMgmtPath As ManagementPath
-        Dim OutInstance As ManagementClass
+        Dim mgmtPath As ManagementPath
+        Dim tmpMgmtClass As ManagementClass
         Dim currentMgmtScope As ManagementScope
         currentMgmtScope = Nothing
         
@@ -489,13 +489,13 @@ Public Class NTLogEventUser
             currentMgmtScope = statMgmtScope
         End If
         
-        outMgmtPath = New ManagementPath(CreatedClassName)
+        mgmtPath = New ManagementPath(CreatedClassName)
         
-        OutInstance = New ManagementClass(currentMgmtScope, outMgmtPath, Nothing)
+        tmpMgmtClass = New ManagementClass(currentMgmtScope, mgmtPath, Nothing)
         ' ManagementClass.CreateInstance returns a ManagementObject, so the bound constructor
         ' is chosen and the result is not embedded. The new instance exists only in memory
         ' until CommitObject calls Put.
-        Return New NTLogEventUser(OutInstance.CreateInstance)
+        Return New NTLogEventUser(tmpMgmtClass.CreateInstance)
     End Function
     
     'Deletes the bound WMI object.
