@@ -792,8 +792,7 @@ Public Class PhysicalMedia
         ' This runs outside the Try, so out-of-range field values such as month 13 or hour 25
         ' are rejected by the DateTime constructor itself, which also throws
         ' ArgumentOutOfRangeException.
-        initializer = New DateTime(year, month, day, hour, minute, second, 0)
-        parsedDate = initializer
+        parsedDate = New DateTime(year, month, day, hour, minute, second, 0)
         parsedDate = parsedDate.AddTicks(ticks)
         ' The local offset is taken for the unshifted wall-clock value. Near a daylight-saving
         ' change it is therefore the offset at that wall time, not at the final result.
@@ -867,27 +866,21 @@ Public Class PhysicalMedia
         dmtfDateTime = year.ToString().PadLeft(4, "0"c)
         Dim dateTimeValue As DateTime = DateTime.MinValue
         month = [date].Month
-        Dim month2 As String = dmtfDateTime
-        dmtfDateTime = String.Concat(month2, month.ToString().PadLeft(2, "0"c))
+        dmtfDateTime = String.Concat(dmtfDateTime, month.ToString().PadLeft(2, "0"c))
         day = [date].Day
-        Dim day2 As String = dmtfDateTime
-        dmtfDateTime = String.Concat(day2, day.ToString().PadLeft(2, "0"c))
+        dmtfDateTime = String.Concat(dmtfDateTime, day.ToString().PadLeft(2, "0"c))
         hour = [date].Hour
-        Dim hour2 As String = dmtfDateTime
-        dmtfDateTime = String.Concat(hour2, hour.ToString().PadLeft(2, "0"c))
+        dmtfDateTime = String.Concat(dmtfDateTime, hour.ToString().PadLeft(2, "0"c))
         minute = [date].Minute
-        Dim minute2 As String = dmtfDateTime
-        dmtfDateTime = String.Concat(minute2, minute.ToString().PadLeft(2, "0"c))
+        dmtfDateTime = String.Concat(dmtfDateTime, minute.ToString().PadLeft(2, "0"c))
         second = [date].Second
-        Dim second2 As String = dmtfDateTime
-        dmtfDateTime = String.Concat(second2, second.ToString().PadLeft(2, "0"c))
+        dmtfDateTime = String.Concat(dmtfDateTime, second.ToString().PadLeft(2, "0"c))
         dmtfDateTime = (dmtfDateTime & ".")
-        Dim initializer2 As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        dateTimeValue = initializer2
+        dateTimeValue = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The remainder after whole seconds, in ticks, divided by 10 gives microseconds; 5000
         ' ticks give 500, padded later to "000500". The "\" divides whole numbers and drops any
         ' remainder below one microsecond.
-        ticks = CLng(([date].Ticks - dateTimeValue.Ticks) * 1000 \ System.TimeSpan.TicksPerMillisecond)
+        ticks = ([date].Ticks - dateTimeValue.Ticks) * 1000 \ System.TimeSpan.TicksPerMillisecond
         Dim microsecString As String = ticks.ToString()
         ' Keeps the microsecond field to no more than six characters so the result stays 25
         ' characters long.
