@@ -842,7 +842,7 @@ Public Class PhysicalMedia
         Dim minute As Integer = initializer.Minute
         initializer = DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim ticks As Long = 0
+        Dim microsec As Long = 0
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType(tickOffset.Ticks / System.TimeSpan.TicksPerMinute, Long)
         ' The DMTF offset field holds only three digits, so an offset beyond 999 minutes
@@ -880,8 +880,8 @@ Public Class PhysicalMedia
         ' The remainder after whole seconds, in ticks, divided by 10 gives microseconds; 5000
         ' ticks give 500, padded later to "000500". The "\" divides whole numbers and drops any
         ' remainder below one microsecond.
-        ticks = ([date].Ticks - dateTimeValue.Ticks) * 1000 \ System.TimeSpan.TicksPerMillisecond
-        Dim microsecString As String = ticks.ToString()
+        microsec = ([date].Ticks - dateTimeValue.Ticks) * 1000 \ System.TimeSpan.TicksPerMillisecond
+        Dim microsecString As String = microsec.ToString()
         ' Keeps the microsecond field to no more than six characters so the result stays 25
         ' characters long.
         If (microsecString.Length > 6) Then
