@@ -265,7 +265,7 @@ Public Class DisplayControllerConfiguration
     Public ReadOnly Property RefreshRate() As Integer
         Get
             If (curObj("RefreshRate") Is Nothing) Then
-                Return CType(0,Integer)
+                Return 0
             Else
                 ' CType converts rather than unboxes, so unlike the UInteger properties a boxed
                 ' value of another numeric type is accepted. The description allows -1 as a valid
