@@ -351,8 +351,8 @@ Public Class DriverForDevice
     ''' </summary>
     Private Shared Function ConstructPath(ByVal keyAntecedent As Management.ManagementPath, ByVal keyDependent As Management.ManagementPath) As String
         Dim strPath As string = "root\CimV2:Win32_DriverForDevice"
-        strPath = String.Concat(strPath, String.Concat(".Antecedent=", String.Concat("""", CType(keyAntecedent.ToString,String).Replace("\", "\\").Replace("""", "\"""), """")))
-        strPath = String.Concat(strPath, String.Concat(",Dependent=", String.Concat("""", CType(keyDependent.ToString,String).Replace("\", "\\").Replace("""", "\"""), """")))
+        strPath = String.Concat(strPath, String.Concat(".Antecedent=", String.Concat("""", keyAntecedent.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
+        strPath = String.Concat(strPath, String.Concat(",Dependent=", String.Concat("""", keyDependent.ToString.Replace("\", "\\").Replace("""", "\"""), """")))
         Return strPath
     End Function
     #End Region
