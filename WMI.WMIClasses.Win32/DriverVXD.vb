@@ -690,7 +690,7 @@ Public Class DriverVXD
         Dim minute As Integer = initializer.Minute
         initializer = DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = String.Empty
         Dim dmtf As String = dmtfDate
         Dim dateResult As DateTime = DateTime.MinValue
@@ -739,7 +739,7 @@ Public Class DriverVXD
             If (("******" <> tempString) = true) Then
                 ' One microsecond is ten 100-nanosecond ticks. So "500000" becomes 5,000,000
                 ' ticks, which is half a second.
-                microsec = (Int64.Parse(tempString) * 10)
+                ticks = (Int64.Parse(tempString) * 10)
             End If
             ' Int32.Parse accepts a leading sign, so a two-character field such as "-1" parses.
             ' This check turns such values into the same exception as a parse failure.
@@ -750,7 +750,7 @@ Public Class DriverVXD
                         OrElse (minute < 0))  _
                         OrElse (minute < 0))  _
                         OrElse (second < 0))  _
-                        OrElse (microsec < 0)) Then
+                        OrElse (ticks < 0)) Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -762,7 +762,7 @@ Public Class DriverVXD
         ' Milliseconds are zero here because the whole fraction is added as ticks on the next
         ' line.
         dateResult = New DateTime(year, month, day, hour, minute, second, 0)
-        dateResult = dateResult.AddTicks(microsec)
+        dateResult = dateResult.AddTicks(ticks)
         ' The local offset is looked up for the parsed date itself, before the shift. The daylight
         ' saving rule in force on that date is therefore the one applied.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateResult)
@@ -835,18 +835,18 @@ Public Class DriverVXD
         Dim dateWithNoTicks As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Multiplying by 1000 and dividing by 10,000 is dividing by 10, which turns the sub-second
         ' ticks into microseconds. For example, 5,000,000 ticks (half a second) gives 500000.
-        Dim Ticks As Long = CType(((([date].Ticks - dateWithNoTicks.Ticks)  _
+        Dim microsec As Long = CType(((([date].Ticks - dateWithNoTicks.Ticks)  _
                     * 1000)  _
                     \ 10000),Long)
-        Dim strTicks As String = Ticks.ToString
+        Dim strMicrosec As String = microsec.ToString
         ' This keeps the microsecond field to six characters so the result stays 25 characters
         ' long.
-        If (strTicks.Length > 6) Then
-            strTicks = strTicks.Substring(0, 6)
+        If (strMicrosec.Length > 6) Then
+            strMicrosec = strMicrosec.Substring(0, 6)
         End If
         ' The string is written in local time with the local offset. ToDateTime on the same
         ' machine therefore computes a zero shift and returns the same clock time.
-        tempString = (tempString + (strTicks.PadLeft(6, "0"c) + strTimezone))
+        tempString = (tempString + (strMicrosec.PadLeft(6, "0"c) + strTimezone))
         Return tempString
     End Function
     
