@@ -694,7 +694,7 @@ Public Class DriverVXD
         Dim tempString As String = String.Empty
         Dim dmtf As String = dmtfDate
         Dim dateResult As DateTime = DateTime.MinValue
-        Dim tempMs As String = String.Empty
+        Dim strOffset As String = String.Empty
         If (dmtf Is Nothing) Then
             Throw New ArgumentOutOfRangeException
         End If
@@ -775,12 +775,12 @@ Public Class DriverVXD
         ' The offset is parsed from four characters so that the sign at position 21 is included.
         ' For example, "-300" parses to -300 minutes. A character there that is neither "+" nor
         ' "-" makes the parse fail.
-        tempMs = dmtf.Substring(21, 4)
+        strOffset = dmtf.Substring(21, 4)
         ' Only the three offset digits are tested for the wildcard. When they are "***", the value
         ' is taken as already local and no shift is applied.
         If (("***" <> tempString) = true) Then
             Try 
-                UTCOffset = Int32.Parse(tempMs)
+                UTCOffset = Int32.Parse(strOffset)
             Catch e As Exception
                 e = e
                 Throw New ArgumentOutOfRangeException
