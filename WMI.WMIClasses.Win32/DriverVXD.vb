@@ -789,7 +789,7 @@ Public Class DriverVXD
             ' "...120000.000000+060" read where the local offset is -300 gives 12:00 plus (-300 -
             ' 60) minutes, which is 06:00.
             OffsetToBeAdjusted = (OffsetMins - UTCOffset)
-            dateResult = dateResult.AddMinutes(CType(OffsetToBeAdjusted,Long))
+            dateResult = dateResult.AddMinutes(OffsetToBeAdjusted)
         End If
         Return dateResult
     End Function
@@ -835,9 +835,9 @@ Public Class DriverVXD
         Dim dateWithNoTicks As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Multiplying by 1000 and dividing by 10,000 is dividing by 10, which turns the sub-second
         ' ticks into microseconds. For example, 5,000,000 ticks (half a second) gives 500000.
-        Dim microsec As Long = CType(((([date].Ticks - dateWithNoTicks.Ticks)  _
+        Dim microsec As Long = ((([date].Ticks - dateWithNoTicks.Ticks)  _
                     * 1000)  _
-                    \ 10000),Long)
+                    \ 10000)
         Dim strMicrosec As String = microsec.ToString
         ' This keeps the microsecond field to six characters so the result stays 25 characters
         ' long.
