@@ -770,7 +770,7 @@ Public Class DriverVXD
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60). The "/"
         ' operator divides as Double, and CType rounds the result to the nearest whole minute.
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         tempString = dmtf.Substring(22, 3)
         ' The offset is parsed from four characters so that the sign at position 21 is included.
         ' For example, "-300" parses to -300 minutes. A character there that is neither "+" nor
@@ -800,7 +800,7 @@ Public Class DriverVXD
     Public Shared Function ToDmtfDateTime([date] As DateTime) As String
         Dim tempString As String = ""
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         Dim strTimezone As String = String.Empty
         ' The offset field holds only three digits, so an offset beyond ±999 minutes cannot be
         ' written. In that case the time is converted to UTC and stamped "+000" instead.
@@ -813,7 +813,7 @@ Public Class DriverVXD
             ' example, 60 minutes gives "60", which is padded to "060".
             If (tickOffset.Ticks >= 0) Then
                 strTimezone = ("+"  _
-                            + (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                            + (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' The minus sign is removed before padding and written back in front, because
                 ' PadLeft would otherwise place the zeros ahead of the sign. Example: -60 becomes
@@ -837,7 +837,7 @@ Public Class DriverVXD
         ' ticks into microseconds. For example, 5,000,000 ticks (half a second) gives 500000.
         Dim microsec As Long = ((([date].Ticks - dateWithNoTicks.Ticks)  _
                     * 1000)  _
-                    \ 10000)
+                    \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' This keeps the microsecond field to six characters so the result stays 25 characters
         ' long.
