@@ -1037,13 +1037,13 @@ Public Class DriverVXD
         Public Sub CopyTo(array As Array, index As Integer) Implements System.Collections.ICollection.CopyTo
             Me.ObjectCollection.CopyTo(array, index)
             Dim element As ManagementObject
-            Dim tmp As Integer = index
+            Dim i As Integer = index
             ' The base copy places raw ManagementObject items in the array. The loop replaces them
             ' in place with typed wrappers.
-            Do While (tmp < (index + Me.Count))
-                element = CType(array.GetValue(tmp),ManagementObject)
-                array.SetValue(New DriverVXD(element), tmp)
-                tmp = (tmp + 1)
+            Do While (i < (index + Me.Count))
+                element = CType(array.GetValue(i),ManagementObject)
+                array.SetValue(New DriverVXD(element), i)
+                i = (i + 1)
             Loop
         End Sub
         
