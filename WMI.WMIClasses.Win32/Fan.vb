@@ -1216,7 +1216,7 @@ Public Class Fan
         Dim hour As Integer = initializer.Hour
         Dim minute As Integer = initializer.Minute
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim dtmRet As Date = Date.MinValue
         Dim tempDate As Date = Date.MinValue
@@ -1261,7 +1261,7 @@ Public Class Fan
             If ("******" <> strVal) Then
                 ' One tick is 100 ns, so microseconds times 10 gives ticks. For example,
                 ' "000123" is 123 µs, which adds 1230 ticks.
-                microsec = (Long.Parse(strVal)  _
+                ticks = (Long.Parse(strVal)  _
                             * 10)
             End If
             ' Int32.Parse accepts a leading minus sign, so a field such as "-1" parses. This
@@ -1275,7 +1275,7 @@ Public Class Fan
                             OrElse (minute < 0))  _
                             OrElse (minute < 0))  _
                             OrElse (second < 0))  _
-                            OrElse (microsec < 0)) Then
+                            OrElse (ticks < 0)) Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -1285,7 +1285,7 @@ Public Class Fan
         End Try
         tempDate = New Date(year, month, day, hour, minute, second, 0)
         dtmRet = tempDate
-        dtmRet = dtmRet.AddTicks(microsec)
+        dtmRet = dtmRet.AddTicks(ticks)
         ' The machine's offset is taken at the parsed instant, not at the current time, so
         ' daylight saving rules for that date apply.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
@@ -1325,13 +1325,13 @@ Public Class Fan
         ' date. The output reverses ToDateTime: yyyymmddHHMMSS, a dot, six microsecond digits,
         ' then a signed three-digit offset.
         Dim initializer As String = String.Empty
-        Dim utf As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim dmtfDateTime As String = String.Empty
         Dim utcString As String = String.Empty
         Dim tempDate As Date = Date.MinValue
         Dim microsec As Long = 0
         Dim strMicrosec As String
-        Dim UTCOffset As Long = CType((utf.Ticks / 600000000),Long)
+        Dim UTCOffset As Long = CType((tickOffset.Ticks / 600000000),Long)
         Dim UTCOffsetAbs As Long = Math.Abs(UTCOffset)
         ' The offset field holds only three digits. If the offset exceeds 999 minutes, the
         ' value is converted to UTC and written with "+000" so that it still fits.
@@ -1339,11 +1339,11 @@ Public Class Fan
             [date] = [date].ToUniversalTime
             utcString = "+000"
         Else
-            If (utf.Ticks >= 0) Then
+            If (tickOffset.Ticks >= 0) Then
                 ' Whole-minute offsets divide exactly. For example, 60 minutes becomes "60",
                 ' which is padded to "+060".
                 utcString = ("+"  _
-                            + CType((utf.Ticks / 600000000),String).PadLeft(3, "0"c))
+                            + CType((tickOffset.Ticks / 600000000),String).PadLeft(3, "0"c))
             Else
                 ' The minus sign is stripped before padding and then written back at the
                 ' front. For example, -60 becomes "-060", not "0-60".
