@@ -1219,7 +1219,6 @@ Public Class Fan
         Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim dtmRet As Date = Date.MinValue
-        Dim tempDate As Date = Date.MinValue
         Dim strVal As String = String.Empty
         If (tempString Is Nothing) Then
             Throw New ArgumentOutOfRangeException
@@ -1283,8 +1282,7 @@ Public Class Fan
             ' ArgumentOutOfRangeException, so callers only ever need to catch that one type.
             Throw New ArgumentOutOfRangeException
         End Try
-        tempDate = New Date(year, month, day, hour, minute, second, 0)
-        dtmRet = tempDate
+        dtmRet = New Date(year, month, day, hour, minute, second, 0)
         dtmRet = dtmRet.AddTicks(ticks)
         ' The machine's offset is taken at the parsed instant, not at the current time, so
         ' daylight saving rules for that date apply.
@@ -1324,7 +1322,6 @@ Public Class Fan
         ' Builds the 25-character DMTF form of a Date using the machine's UTC offset at that
         ' date. The output reverses ToDateTime: yyyymmddHHMMSS, a dot, six microsecond digits,
         ' then a signed three-digit offset.
-        Dim initializer As String = String.Empty
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim dmtfDateTime As String = String.Empty
         Dim utcString As String = String.Empty
@@ -1361,8 +1358,7 @@ Public Class Fan
         dmtfDateTime = (dmtfDateTime + ".")
         ' Truncates to the whole second, so the tick difference below is only the fraction of
         ' a second.
-        Dim dtTemp As Date = New Date([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        tempDate = dtTemp
+        tempDate = New Date([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The sub-second ticks times 1000 / 10000 equals ticks / 10, which is microseconds.
         ' For example, 1,234,560 ticks gives 123456.
         microsec = CType((((([date].Ticks - tempDate.Ticks)  _
