@@ -1361,9 +1361,9 @@ Public Class Fan
         tempDate = New Date([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The sub-second ticks times 1000 / 10000 equals ticks / 10, which is microseconds.
         ' For example, 1,234,560 ticks gives 123456.
-        microsec = CType((((([date].Ticks - tempDate.Ticks)  _
+        microsec = (((([date].Ticks - tempDate.Ticks)  _
                     * 1000)  _
-                    \ 10000)),Long)
+                    \ 10000))
         strMicrosec = microsec.ToString
         ' Only the first six characters are kept, so the field never makes the result longer
         ' than 25 characters.
@@ -1547,7 +1547,7 @@ Public Class Fan
         If (isEmbedded = false) Then
             Dim inParams As ManagementBaseObject = Nothing
             inParams = PrivateLateBoundObject.GetMethodParameters("SetPowerState")
-            inParams("PowerState") = CType(PowerState,UInt16)
+            inParams("PowerState") = PowerState
             ' The Time argument is sent as DMTF text using the machine's local offset at that
             ' date.
             inParams("Time") = ToDmtfDateTime(Time)
@@ -1564,7 +1564,7 @@ Public Class Fan
             inParams = PrivateLateBoundObject.GetMethodParameters("SetSpeed")
             ' DesiredSpeed is passed as UInt64, which matches the uint64 type of the WMI
             ' parameter.
-            inParams("DesiredSpeed") = CType(DesiredSpeed,UInt64)
+            inParams("DesiredSpeed") = DesiredSpeed
             Dim outParams As ManagementBaseObject = PrivateLateBoundObject.InvokeMethod("SetSpeed", inParams, Nothing)
             Return System.Convert.ToUInt32(outParams.Properties("ReturnValue").Value)
         Else
