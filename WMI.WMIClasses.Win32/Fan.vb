@@ -1291,7 +1291,7 @@ Public Class Fan
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks is one minute (10,000,000 ticks per second times 60). The division
         ' is done in Double and rounded when converted to Long.
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         ' An offset of "***" means no zone was given. In that case the value is returned as it
         ' stands, with no shift to local time.
         strVal = tempString.Substring(22, 3)
@@ -1328,7 +1328,7 @@ Public Class Fan
         Dim tempDate As Date = Date.MinValue
         Dim microsec As Long = 0
         Dim strMicrosec As String
-        Dim UTCOffset As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim UTCOffset As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         Dim UTCOffsetAbs As Long = Math.Abs(UTCOffset)
         ' The offset field holds only three digits. If the offset exceeds 999 minutes, the
         ' value is converted to UTC and written with "+000" so that it still fits.
@@ -1340,7 +1340,7 @@ Public Class Fan
                 ' Whole-minute offsets divide exactly. For example, 60 minutes becomes "60",
                 ' which is padded to "+060".
                 utcString = ("+"  _
-                            + CType((tickOffset.Ticks / 600000000),String).PadLeft(3, "0"c))
+                            + CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),String).PadLeft(3, "0"c))
             Else
                 ' The minus sign is stripped before padding and then written back at the
                 ' front. For example, -60 becomes "-060", not "0-60".
@@ -1363,7 +1363,7 @@ Public Class Fan
         ' For example, 1,234,560 ticks gives 123456.
         microsec = (((([date].Ticks - tempDate.Ticks)  _
                     * 1000)  _
-                    \ 10000))
+                    \ TimeSpan.TicksPerMillisecond))
         strMicrosec = microsec.ToString
         ' Only the first six characters are kept, so the field never makes the result longer
         ' than 25 characters.
