@@ -1140,7 +1140,7 @@ Public Class FloppyDrive
         ' instant, so daylight saving applies per date.
         Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute),Long)
-        Dim OffsetToBeAdjusted As String
+        Dim strOffset As String
         ' Three digits cannot hold an offset beyond ±999 minutes. In that case the date is
         ' converted to UTC with ToUniversalTime, which treats an Unspecified kind as local,
         ' and the offset is written as "+000".
@@ -1153,10 +1153,10 @@ Public Class FloppyDrive
                 ' keeps the string at 25 characters so ToDateTime can read it back.
                 utcString = String.Concat("+",(tickOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
-                OffsetToBeAdjusted = OffsetMins.ToString
+                strOffset = OffsetMins.ToString
                 ' OffsetMins.ToString starts with "-", so Substring(1) strips the sign before
                 ' padding. For example, -300 becomes "-300" and -30 becomes "-030".
-                utcString = String.Concat("-",OffsetToBeAdjusted.Substring(1, (OffsetToBeAdjusted.Length - 1)).PadLeft(3, "0"c))
+                utcString = String.Concat("-",strOffset.Substring(1, (strOffset.Length - 1)).PadLeft(3, "0"c))
             End If
         End If
         ' Each date field is zero-padded to its fixed width. Year is padded to 4 digits and
