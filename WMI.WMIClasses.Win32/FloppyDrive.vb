@@ -1172,8 +1172,8 @@ Public Class FloppyDrive
         ' is ticks / 10. For example, 2,500,000 ticks gives 250000. With hour 10, minute 30
         ' and second 15 the time part reads "103015.250000". The integer division truncates
         ' any remainder below a microsecond.
-        Dim microsec As Long = CType((([date].Ticks - New Date([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0).Ticks) _
-                        * 1000 \ System.TimeSpan.TicksPerMillisecond),Long)
+        Dim microsec As Long = (([date].Ticks - New Date([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0).Ticks) _
+                        * 1000 \ System.TimeSpan.TicksPerMillisecond)
         Dim tempString As String = microsec.ToString
         ' Keeps the fraction at most six digits so the whole string stays 25 characters long.
         If (tempString.Length > 6) Then
