@@ -304,7 +304,7 @@ Public Class Group
             ' A missing value reads as False. IsLocalAccountNull tells a missing value apart
             ' from a real False.
             If (curObj("LocalAccount") Is Nothing) Then
-                Return CType(System.Convert.ToBoolean(0),Boolean)
+                Return System.Convert.ToBoolean(0)
             Else
                 Return CType(curObj("LocalAccount"),Boolean)
             End If
@@ -494,7 +494,7 @@ Public Class Group
             ' the dot and is not checked.
             tempString = dmtf.Substring(15, 6)
             If (String.CompareOrdinal("******", tempString) <> 0) Then
-                ticks = CType((System.Int64.Parse(tempString)*10),Long)
+                ticks = (System.Int64.Parse(tempString)*10)
             End If
             If ((((((((year < 0)  _
                         OrElse (month < 0))  _
@@ -577,9 +577,9 @@ Public Class Group
         ' The part below one second is in ticks. Multiplying by 1000 and dividing by 10000 is
         ' the same as dividing by 10, which gives microseconds: 1,234,560 ticks become 123456.
         ' The integer division truncates any remainder below a microsecond.
-        Dim microsec As Long = CType((((([date].Ticks - datetimeTicks.Ticks)  _
+        Dim microsec As Long = (((([date].Ticks - datetimeTicks.Ticks)  _
                     * CType(1000,Long))  _
-                    \ 10000)),Long)
+                    \ 10000))
         Dim strMicrosec As String = microsec.ToString
         ' Caps the microsecond field at six characters so the result keeps its fixed
         ' 25-character layout.
