@@ -512,8 +512,7 @@ Public Class Group
         ' Components out of range, such as month 13, are rejected here by the DateTime
         ' constructor. This is outside the Try, so the constructor's own
         ' ArgumentOutOfRangeException is the one the caller sees.
-        Dim initializer7 As DateTime = New System.DateTime(year, month, day, hour, minute, second, 0)
-        parsedDate = initializer7
+        parsedDate = New System.DateTime(year, month, day, hour, minute, second, 0)
         parsedDate = parsedDate.AddTicks(ticks)
         ' The local offset is taken for the parsed date itself, so the daylight saving rule in
         ' force on that date applies, not the one in force today.
