@@ -521,7 +521,7 @@ Public Class Group
         Dim OffsetToBeAdjusted As Long = CType(0,Long)
         ' 600,000,000 ticks make one minute. For example, an offset of +5:30 (198,000,000,000
         ' ticks) gives 330.
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         ' Only the three offset digits are tested for "***". When they are unspecified, the
         ' time is returned as written, with no zone adjustment.
         tempString = dmtf.Substring(22, 3)
@@ -545,7 +545,7 @@ Public Class Group
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = System.String.Empty
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long)
         Dim utcOffsetVal As String 
         ' The offset field holds only three digits, so an offset beyond 999 minutes cannot be
         ' written. In that case the time is converted to UTC and written with +000 instead.
@@ -557,7 +557,7 @@ Public Class Group
             ' example, 60 becomes "+060".
             If (tickOffset.Ticks >= 0) Then
                 utcString = ("+"  _
-                            & (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"C))
+                            & (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"C))
             Else
                 ' The text of a negative count starts with "-", which is cut off before
                 ' padding and then added back. For example, -90 becomes "-090".
@@ -578,7 +578,7 @@ Public Class Group
         ' The integer division truncates any remainder below a microsecond.
         Dim microsec As Long = (((([date].Ticks - datetimeTicks.Ticks)  _
                     * CType(1000,Long))  _
-                    \ 10000))
+                    \ TimeSpan.TicksPerMillisecond))
         Dim strMicrosec As String = microsec.ToString
         ' Caps the microsecond field at six characters so the result keeps its fixed
         ' 25-character layout.
