@@ -921,7 +921,7 @@ Public Class HeatPipe
         Dim hour As Integer = initializer.Hour
         Dim minute As Integer = initializer.Minute
         Dim second As Integer = initializer.Second
-        Dim millisec As Long = 0
+        Dim ticks As Long = 0
         Dim str As String = dmtfDate
         Dim returnValue As DateTime = System.DateTime.MinValue
         Dim tempString As String = String.Empty
@@ -971,7 +971,7 @@ Public Class HeatPipe
                         ' 0.123456 seconds. Character 14 is the dot and is never read.
                         tempString = str.Substring(15, 6)
                         If ("******" <> tempString) Then
-                            millisec = (Int64.Parse(tempString) * 10)
+                            ticks = (Int64.Parse(tempString) * 10)
                         End If
 
                         ' Int32.Parse accepts a sign, so a two-character field such as -1 parses
@@ -983,7 +983,7 @@ Public Class HeatPipe
                                     OrElse (minute < 0)) _
                                     OrElse (minute < 0)) _
                                     OrElse (second < 0)) _
-                                    OrElse (millisec < 0)) Then
+                                    OrElse (ticks < 0)) Then
                             Throw New ArgumentOutOfRangeException()
                         End If
 
@@ -998,7 +998,7 @@ Public Class HeatPipe
                     ' therefore surfaces from the DateTime constructor itself, which also throws
                     ' ArgumentOutOfRangeException.
                     returnValue = New DateTime(year, month, day, hour, minute, second, 0)
-                    returnValue = returnValue.AddTicks(millisec)
+                    returnValue = returnValue.AddTicks(ticks)
 
                     ' The local offset is looked up for the parsed wall-clock value before any
                     ' shift is applied.
@@ -1006,7 +1006,7 @@ Public Class HeatPipe
                     Dim UTCOffset As Integer = 0
                     Dim OffsetToBeAdjusted As Long = 0
                     ' 600000000 ticks make one minute, so an offset of one hour gives 60.
-                    Dim tickOffsetAsLong As Long = CType((tickOffset.Ticks / 600000000), Long)
+                    Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000), Long)
 
                     ' Characters 21 to 24 are the sign and the minutes of the UTC offset. When the
                     ' three digits are asterisks, no shift happens and the value is taken as
@@ -1023,7 +1023,7 @@ Public Class HeatPipe
                         ' Shifting by the local offset minus the source offset moves the value
                         ' into local time. With a source offset of -300 and a local offset of +60,
                         ' 360 minutes are added.
-                        OffsetToBeAdjusted = (tickOffsetAsLong - UTCOffset)
+                        OffsetToBeAdjusted = (OffsetMins - UTCOffset)
                         returnValue = returnValue.AddMinutes(OffsetToBeAdjusted)
                     End If
 
