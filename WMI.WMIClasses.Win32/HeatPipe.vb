@@ -922,46 +922,46 @@ Public Class HeatPipe
         Dim minute As Integer = initializer.Minute
         Dim second As Integer = initializer.Second
         Dim ticks As Long = 0
-        Dim str As String = dmtfDate
+        Dim dmtf As String = dmtfDate
         Dim returnValue As DateTime = System.DateTime.MinValue
         Dim tempString As String = String.Empty
 
-        If (str Is Nothing) Then
+        If (dmtf Is Nothing) Then
             Throw New ArgumentOutOfRangeException()
         Else
-            If (str.Length = 0) Then
+            If (dmtf.Length = 0) Then
                 Throw New ArgumentOutOfRangeException()
             Else
-                If (str.Length <> 25) Then
+                If (dmtf.Length <> 25) Then
                     Throw New ArgumentOutOfRangeException()
                 Else
                     Try
-                        tempString = str.Substring(0, 4)
+                        tempString = dmtf.Substring(0, 4)
                         If ("****" <> tempString) Then
                             year = Int32.Parse(tempString)
                         End If
 
-                        tempString = str.Substring(4, 2)
+                        tempString = dmtf.Substring(4, 2)
                         If ("**" <> tempString) Then
                             month = Int32.Parse(tempString)
                         End If
 
-                        tempString = str.Substring(6, 2)
+                        tempString = dmtf.Substring(6, 2)
                         If ("**" <> tempString) Then
                             day = Int32.Parse(tempString)
                         End If
 
-                        tempString = str.Substring(8, 2)
+                        tempString = dmtf.Substring(8, 2)
                         If ("**" <> tempString) Then
                             hour = Int32.Parse(tempString)
                         End If
 
-                        tempString = str.Substring(10, 2)
+                        tempString = dmtf.Substring(10, 2)
                         If ("**" <> tempString) Then
                             minute = Int32.Parse(tempString)
                         End If
 
-                        tempString = str.Substring(12, 2)
+                        tempString = dmtf.Substring(12, 2)
                         If ("**" <> tempString) Then
                             second = Int32.Parse(tempString)
                         End If
@@ -969,7 +969,7 @@ Public Class HeatPipe
                         ' Characters 15 to 20 are microseconds, and multiplying by ten gives
                         ' 100-nanosecond ticks. For example, 123456 becomes 1234560 ticks, or
                         ' 0.123456 seconds. Character 14 is the dot and is never read.
-                        tempString = str.Substring(15, 6)
+                        tempString = dmtf.Substring(15, 6)
                         If ("******" <> tempString) Then
                             ticks = (Int64.Parse(tempString) * 10)
                         End If
@@ -1011,9 +1011,9 @@ Public Class HeatPipe
                     ' Characters 21 to 24 are the sign and the minutes of the UTC offset. When the
                     ' three digits are asterisks, no shift happens and the value is taken as
                     ' already local.
-                    tempString = str.Substring(22, 3)
+                    tempString = dmtf.Substring(22, 3)
                     If ("***" <> tempString) Then
-                        tempString = str.Substring(21, 4)
+                        tempString = dmtf.Substring(21, 4)
                         Try
                             UTCOffset = Int32.Parse(tempString)
                         Catch e As Exception
