@@ -1074,7 +1074,7 @@ Public Class HeatPipe
         Dim tempDate As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Multiplying by 1000 and then dividing by 10000 is the same as dividing ticks by ten,
         ' which gives microseconds. Half a second is 5000000 ticks and gives 500000.
-        Dim microsec As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) \ 10000), Long)
+        Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ 10000)
         Dim strMicrosec As String = microsec.ToString
         ' The fraction field is six characters wide. This cap and the padding keep the whole
         ' string at the 25 characters that ToDateTime requires.
