@@ -1006,7 +1006,7 @@ Public Class HeatPipe
                     Dim UTCOffset As Integer = 0
                     Dim OffsetToBeAdjusted As Long = 0
                     ' 600000000 ticks make one minute, so an offset of one hour gives 60.
-                    Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000), Long)
+                    Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute), Long)
 
                     ' Characters 21 to 24 are the sign and the minutes of the UTC offset. When the
                     ' three digits are asterisks, no shift happens and the value is taken as
@@ -1042,7 +1042,7 @@ Public Class HeatPipe
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = String.Empty
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000), Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / TimeSpan.TicksPerMinute), Long)
 
         ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the value
         ' is converted to UTC and stamped +000 instead.
@@ -1052,7 +1052,7 @@ Public Class HeatPipe
         Else
             If (tickOffset.Ticks >= 0) Then
                 ' A positive offset is zero-padded to three digits, so 60 minutes becomes +060.
-                utcString = String.Concat("+", CType((tickOffset.Ticks / 600000000), Long).ToString.PadLeft(3, "0"c))
+                utcString = String.Concat("+", CType((tickOffset.Ticks / TimeSpan.TicksPerMinute), Long).ToString.PadLeft(3, "0"c))
             Else
                 ' The string form of a negative number starts with a minus sign. It is dropped
                 ' before padding and written back in front, so -60 becomes -060 rather than 0-60.
@@ -1074,7 +1074,7 @@ Public Class HeatPipe
         Dim tempDate As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Multiplying by 1000 and then dividing by 10000 is the same as dividing ticks by ten,
         ' which gives microseconds. Half a second is 5000000 ticks and gives 500000.
-        Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ 10000)
+        Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' The fraction field is six characters wide. This cap and the padding keep the whole
         ' string at the 25 characters that ToDateTime requires.
