@@ -511,8 +511,7 @@ Public Class ImplementedCategory
         ' Creates the record only in memory. Nothing is written to WMI until CommitObject calls
         ' Put. The new object passes through the ManagementObject constructor, so it is
         ' class-checked like any other.
-        Dim newImplementedCategory As ImplementedCategory = New ImplementedCategory(New ManagementClass(mgmtScope, mgmtPath, Nothing).CreateInstance)
-        Return newImplementedCategory
+        Return New ImplementedCategory(New ManagementClass(mgmtScope, mgmtPath, Nothing).CreateInstance)
     End Function
     
     '/// <summary>
