@@ -482,7 +482,7 @@ Public Class IP4PersistedRouteTable
         Dim minute As Integer = initializer.Minute
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim total As Long = -1
         Dim strDate As String = "*"
         Dim utcOffset As System.TimeSpan = System.TimeSpan.MinValue
@@ -535,7 +535,7 @@ Public Class IP4PersistedRouteTable
             If (String.CompareOrdinal("******", tempString) <> 0) Then
                 ' One tick is 100 nanoseconds, so microseconds are multiplied by 10 to get
                 ' ticks. For example, "000123" gives 1230 ticks.
-                microsec = (CType(Long.Parse(tempString),Double) * 10)
+                ticks = (CType(Long.Parse(tempString),Double) * 10)
             End If
             If ((year < 0)  _
                         OrElse ((month < 0)  _
@@ -544,7 +544,7 @@ Public Class IP4PersistedRouteTable
                         OrElse ((minute < 0)  _
                         OrElse ((minute < 0)  _
                         OrElse ((second < 0)  _
-                        OrElse (microsec < 0)))))))) Then
+                        OrElse (ticks < 0)))))))) Then
                 Throw New System.ArgumentOutOfRangeException
             End If
         Catch e As System.Exception
@@ -554,7 +554,7 @@ Public Class IP4PersistedRouteTable
         ' Milliseconds are passed as 0 because the sub-second part is added next as ticks,
         ' which keeps full microsecond precision.
         valueDate = New System.DateTime(year, month, day, hour, minute, second, 0)
-        valueDate = valueDate.AddTicks(microsec)
+        valueDate = valueDate.AddTicks(ticks)
         ' The offset is taken for the parsed date itself, so a daylight-saving offset applies
         ' only to dates that fall inside it.
         utcOffset = System.TimeZone.CurrentTimeZone.GetUtcOffset(valueDate)
