@@ -561,7 +561,7 @@ Public Class IP4PersistedRouteTable
         offset = 0
         ' GetUtcOffset returns ticks and 600000000 ticks make one minute, so this is the local
         ' offset in minutes. For example, an offset of +5:30 gives 330.
-        total = (utcOffset.Ticks / 600000000)
+        total = (utcOffset.Ticks / System.TimeSpan.TicksPerMinute)
         tempString = strDate.Substring(22, 3)
         ' If positions 22 to 24 are asterisks, the offset is unspecified and the value is
         ' returned as parsed, with no zone shift.
@@ -595,7 +595,7 @@ Public Class IP4PersistedRouteTable
         Dim dmtfDateTime As String = String.Empty
         Dim utcString As String = String.Empty
         Dim utcOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim offset As Long = (utcOffset.Ticks / 600000000)
+        Dim offset As Long = (utcOffset.Ticks / System.TimeSpan.TicksPerMinute)
         Dim valueDate As System.DateTime
         ' The offset field holds only three digits. When the offset in minutes exceeds 999,
         ' the date is converted to UTC and written with "+000" instead.
@@ -603,7 +603,7 @@ Public Class IP4PersistedRouteTable
             [date] = [date].ToUniversalTime
             utcString = "+000"
         ElseIf (utcOffset.Ticks >= 0) Then
-            utcString = String.Concat("+",(utcOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+            utcString = String.Concat("+",(utcOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
         Else
             ' The offset string carries its own minus sign, so the sign is stripped before
             ' padding. For example, -60 becomes "-060" and -300 becomes "-300".
@@ -624,7 +624,7 @@ Public Class IP4PersistedRouteTable
         ' The ticks left over after whole seconds are divided by 10 to get microseconds. For
         ' example, 1230 leftover ticks give 123, written as "000123".
         Dim microsec As Long = ((([date].Ticks - valueDate.Ticks) * 1000)  _
-                    \ 10000)
+                    \ System.TimeSpan.TicksPerMillisecond)
         Dim tempString As String = microsec.ToString
         ' At most six digits are kept, because the microsecond field has a fixed width in the
         ' 25-character format.
