@@ -841,11 +841,11 @@ Public Class IP4RouteTable
         result = New DateTime(year, month, day, hour, minute, second, 0)
         result = result.AddTicks(ticks)
         ' Taken at the parsed moment, so the local daylight-saving rule for that date applies.
-        Dim tmp As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(result)
-        Dim tickOffset As Integer = 0
-        Dim UTCOffset As Int64 = 0
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(result)
+        Dim UTCOffset As Integer = 0
+        Dim OffsetToBeAdjusted As Int64 = 0
         ' Whole-minute offsets divide exactly. For example, +2 hours gives 120.
-        Dim OffsetToBeAdjusted As Int64 = (tmp.Ticks / TimeSpan.TicksPerMinute)
+        Dim OffsetMins As Int64 = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         ' If the three offset digits are asterisks, the result is returned unchanged and treated
         ' as local time.
         tempString = dmtf.Substring(22, 3)
@@ -853,14 +853,14 @@ Public Class IP4RouteTable
             ' Includes the sign character, so Int32.Parse receives text like "+060" or "-300".
             tempString = dmtf.Substring(21, 4)
             Try
-                tickOffset = Int32.Parse(tempString)
+                UTCOffset = Int32.Parse(tempString)
             Catch e As Exception
                 Throw New ArgumentOutOfRangeException()
             End Try
             ' Moves from the string's zone to local time. With a string offset of -300 and a local
             ' offset of +60, 360 minutes are added.
-            UTCOffset = (OffsetToBeAdjusted - tickOffset)
-            result = result.AddMinutes(CType(UTCOffset, Double))
+            OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+            result = result.AddMinutes(CType(OffsetToBeAdjusted, Double))
         End If
         Return result
     End Function
@@ -871,8 +871,8 @@ Public Class IP4RouteTable
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim dmtfDateTime As String = String.Empty
-        Dim tmp As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim utcOffset As Int64 = (tmp.Ticks / TimeSpan.TicksPerMinute)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim utcOffset As Int64 = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         Dim strUtcOffset As String = String.Empty
         ' The offset field holds only three digits. Beyond 999 minutes the date is converted to
         ' UTC and "+000" is written instead.
@@ -880,8 +880,8 @@ Public Class IP4RouteTable
             [date] = [date].ToUniversalTime
             strUtcOffset = "+000"
         Else
-            If (tmp.Ticks >= 0) Then
-                strUtcOffset = String.Concat("+", (tmp.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, CType("0", Char)))
+            If (tickOffset.Ticks >= 0) Then
+                strUtcOffset = String.Concat("+", (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, CType("0", Char)))
             Else
                 ' Drops the minus sign and pads the rest: -60 becomes "-060".
                 Dim strTemp As String = utcOffset.ToString
@@ -897,15 +897,15 @@ Public Class IP4RouteTable
         dmtfDateTime = (dmtfDateTime & ".")
         ' Sub-second ticks * 1000 / 10000 gives microseconds: 2500 ticks becomes 250, written as
         ' "000250".
-        Dim tempMil As UInt32 = (([date].Ticks - New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0).Ticks) _
+        Dim microsec As UInt32 = (([date].Ticks - New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0).Ticks) _
                     * CType(1000, Int64)) _
                     \ TimeSpan.TicksPerMillisecond
-        Dim strMil As String = tempMil.ToString
+        Dim strMicrosec As String = microsec.ToString
         ' Keeps the microsecond field at six digits, so the total length stays 25.
-        If (strMil.Length > 6) Then
-            strMil = strMil.Substring(0, 6)
+        If (strMicrosec.Length > 6) Then
+            strMicrosec = strMicrosec.Substring(0, 6)
         End If
-        dmtfDateTime = (dmtfDateTime & strMil.PadLeft(6, CType("0", Char)))
+        dmtfDateTime = (dmtfDateTime & strMicrosec.PadLeft(6, CType("0", Char)))
         ' 14 date-time digits + '.' + 6 microsecond digits + 4 offset characters = 25, the length
         ' ToDateTime requires.
         dmtfDateTime = (dmtfDateTime & strUtcOffset)
