@@ -372,7 +372,7 @@ Public Class IP4RouteTable
             ' Returns 0 when the value is missing; check IsInterfaceIndexNull to tell the two
             ' apart.
             If curObj("InterfaceIndex") Is Nothing Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(curObj("InterfaceIndex"), Integer)
             End If
@@ -433,7 +433,7 @@ Public Class IP4RouteTable
             ' A missing value reads as 0, not the -1 the description uses for an unused metric.
             ' Use IsMetric1Null to tell a missing value from a real 0.
             If curObj("Metric1") Is Nothing Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(curObj("Metric1"), Integer)
             End If
@@ -470,7 +470,7 @@ Public Class IP4RouteTable
     Public Property Metric2() As Integer
         Get
             If curObj("Metric2") Is Nothing Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(curObj("Metric2"), Integer)
             End If
@@ -507,7 +507,7 @@ Public Class IP4RouteTable
     Public Property Metric3() As Integer
         Get
             If curObj("Metric3") Is Nothing Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(curObj("Metric3"), Integer)
             End If
@@ -544,7 +544,7 @@ Public Class IP4RouteTable
     Public Property Metric4() As Integer
         Get
             If curObj("Metric4") Is Nothing Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(curObj("Metric4"), Integer)
             End If
@@ -581,7 +581,7 @@ Public Class IP4RouteTable
     Public Property Metric5() As Integer
         Get
             If curObj("Metric5") Is Nothing Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(curObj("Metric5"), Integer)
             End If
@@ -821,7 +821,7 @@ Public Class IP4RouteTable
             tempString = dmtf.Substring(15, 6)
             If ("******" <> tempString) Then
                 ' Microseconds become ticks: "000250" gives 250 * 10 = 2500 ticks.
-                ticks = (CType(Long.Parse(tempString), Long) * 10)
+                ticks = (Long.Parse(tempString) * 10)
             End If
             If (((((((year < 0) _
                         OrElse (month < 0)) _
