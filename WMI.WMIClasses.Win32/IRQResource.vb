@@ -734,7 +734,7 @@ Public Class IRQResource
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
         Dim OffsetToBeAdjusted As Int64 = 0
         ' One minute is 600,000,000 ticks, so a local offset of two hours gives 120.
-        Dim OffsetMins As Int64 = (tickOffset.Ticks / 600000000)
+        Dim OffsetMins As Int64 = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         tempString = dmtf.Substring(22, 3)
         ' Only the three offset digits are tested for asterisks. When they are present, the sign
         ' at index 21 is parsed together with them, so "+060" gives 60 and "-300" gives -300.
@@ -763,7 +763,7 @@ Public Class IRQResource
         ' Uses the local zone's offset at the given date, so daylight saving is applied only when
         ' it is in effect on that date.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Int64 = (tickOffset.Ticks / 600000000)
+        Dim OffsetMins As Int64 = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         ' The DMTF offset field holds only three digits. An offset beyond 999 minutes cannot be
         ' written, so the time is converted to UTC and tagged +000 instead.
         If (Math.Abs(OffsetMins) > 999) Then
@@ -772,7 +772,7 @@ Public Class IRQResource
         Else
             If (tickOffset.Ticks >= 0) Then
                 utcString = String.Concat("+",  _
-                        (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                        (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' OffsetMins.ToString begins with "-", which is stripped before padding and then
                 ' added back. For example, -60 becomes "-060" and -300 stays "-300".
@@ -791,7 +791,7 @@ Public Class IRQResource
                 ([date].Second.ToString.PadLeft(2, "0"c) & "."))))))
         ' The ticks past the whole second, times 1000 and divided by 10000, equal ticks divided by
         ' 10, which is microseconds. For example, 1,234,560 ticks give 123456.
-        Dim microsec As Int64 = (((([date].Ticks - (New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks)*1000)\10000) Mod 1000000)
+        Dim microsec As Int64 = (((([date].Ticks - (New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks)*1000)\TimeSpan.TicksPerMillisecond) Mod 1000000)
         tempString = microsec.ToString
         ' Caps the field at six characters so the total length stays at 25.
         If (tempString.Length > 6) Then
