@@ -1196,7 +1196,7 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
         ' The local offset is taken at the parsed date, not at the present moment, so daylight
         ' saving is judged for that date.
         Dim ts As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(datetime2)
-        Dim sign As Integer = 0
+        Dim dmtfOffset As Integer = 0
         Dim offset As Long = 0
         Dim UTCOffset As Long = 0
         ' Integer division truncates to whole minutes. A +5:30 zone becomes 330, in the same unit
@@ -1211,14 +1211,14 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
             ' "-300" parses to -300. Integer.Parse accepts either leading sign.
             tempString = dmtf.Substring(21, 4)
             Try
-                sign = Integer.Parse(tempString)
+                dmtfOffset = Integer.Parse(tempString)
             Catch generatedExceptionName As System.Exception
                 Throw New System.ArgumentOutOfRangeException
             End Try
             ' Converts from the string's zone to the local zone: local minus source. For example,
             ' "+060" read where the local offset is +120 gives 120 - 60 = 60 minutes added. "-300"
             ' read at +60 gives 60 - (-300) = 360 minutes added.
-            offset = (UTCOffset - sign)
+            offset = (UTCOffset - dmtfOffset)
             datetime2 = datetime2.AddMinutes(CType(offset, Double))
         End If
         Return datetime2
@@ -1229,8 +1229,8 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
     ''' offset of the local zone at that date.
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
-        Dim initializer As String = String.Empty
-        initializer = String.Empty
+        Dim utcString As String = String.Empty
+        utcString = String.Empty
         Dim ts As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim tickOffset As Long = ts.Ticks
         Dim UTCOffset As Long = 0
@@ -1240,17 +1240,17 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
         ' so the time is converted to UTC and tagged "+000" instead.
         If System.Math.Abs(UTCOffset) > 999 Then
             [date] = [date].ToUniversalTime
-            initializer = "+000"
+            utcString = "+000"
         Else
             If tickOffset >= 0 Then
                 ' Positive offsets are zero-padded to three digits: 60 becomes "+060", 0 becomes
                 ' "+000".
-                initializer = "+" + (ts.Ticks \ TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c)
+                utcString = "+" + (ts.Ticks \ TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c)
             Else
                 ' For a negative offset the leading minus from ToString is dropped before padding,
                 ' so -60 becomes "060" and then "-060".
                 Dim strTemp As String = UTCOffset.ToString
-                initializer = "-" + strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c)
+                utcString = "-" + strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c)
             End If
         End If
         Dim dmtfDateTime As String = [date].Year.ToString.PadLeft(4, "0"c)
@@ -1262,12 +1262,12 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
         dmtfDateTime = (dmtfDateTime + ".")
         ' Truncating to whole seconds leaves only the sub-second part in the tick difference
         ' below.
-        Dim i As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
+        Dim truncatedDate As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         Dim microsec As Long = 0
         ' Multiplying ticks by 1000 and dividing by TicksPerMillisecond (10000) is ticks / 10,
         ' that is, microseconds. The integer division drops the rest, so a remainder of
         ' 1,234,567 ticks gives 123456.
-        microsec = CLng((([date].Ticks - i.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
+        microsec = CLng((([date].Ticks - truncatedDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
         Dim insertString As String = microsec.ToString
         If insertString.Length > 6 Then
             insertString = insertString.Substring(0, 6)
@@ -1275,7 +1275,7 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
         ' Zero-padding keeps the microsecond field exactly six wide, so the fixed positions that
         ' ToDateTime relies on stay valid.
         dmtfDateTime = (dmtfDateTime + insertString.PadLeft(6, "0"c))
-        dmtfDateTime = (dmtfDateTime + initializer)
+        dmtfDateTime = (dmtfDateTime + utcString)
         Return dmtfDateTime
     End Function
 
