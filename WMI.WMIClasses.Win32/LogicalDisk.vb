@@ -1499,10 +1499,10 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
             mgmtScope = statMgmtScope
         End If
         Dim mgmtPath As New ManagementPath(CreatedClassName)
-        Dim pathObj As New ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim tmpMgmtClass As New ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' The new instance exists only locally until Put is called, through a setter with
         ' AutoCommit on or through CommitObject.
-        Return New LogicalDisk(pathObj.CreateInstance())
+        Return New LogicalDisk(tmpMgmtClass.CreateInstance())
     End Function
 
     <Browsable(True)> _
