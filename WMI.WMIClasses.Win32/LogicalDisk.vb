@@ -1537,8 +1537,8 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
     End Function
 
     Public Shared Function ExcludeFromAutochk(ByVal LogicalDisk() As String) As UInt32
-        Dim inoutclass As Boolean = True
-        If inoutclass = True Then
+        Dim IsMethodStatic As Boolean = True
+        If IsMethodStatic = True Then
             Dim mgmtClass As ManagementClass
             Dim inParams As ManagementBaseObject = Nothing
 
@@ -1575,8 +1575,8 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
     End Function
 
     Public Shared Function ScheduleAutoChk(ByVal LogicalDisk() As String) As UInt32
-        Dim inoutclass As Boolean = True
-        If inoutclass = True Then
+        Dim IsMethodStatic As Boolean = True
+        If IsMethodStatic = True Then
             Dim mgmtClass As ManagementClass
             Dim inParams As ManagementBaseObject = Nothing
 
