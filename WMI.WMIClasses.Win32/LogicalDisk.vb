@@ -1267,7 +1267,7 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
         ' Multiplying ticks by 1000 and dividing by TicksPerMillisecond (10000) is ticks / 10,
         ' that is, microseconds. The integer division drops the rest, so a remainder of
         ' 1,234,567 ticks gives 123456.
-        microsec = CLng((([date].Ticks - truncatedDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
+        microsec = (([date].Ticks - truncatedDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond
         Dim insertString As String = microsec.ToString
         If insertString.Length > 6 Then
             insertString = insertString.Substring(0, 6)
@@ -1606,7 +1606,7 @@ ChrW(10) & "24	This device is not present, is not working properly, or does not 
 
             inParams = PrivateLateBoundObject.GetMethodParameters("SetPowerState")
 
-            inParams("PowerState") = System.Convert.ToUInt16(PowerState)
+            inParams("PowerState") = PowerState
             ' WMI expects datetimes as DMTF strings, so Time is formatted with ToDmtfDateTime
             ' using the local zone offset at that date.
             inParams("Time") = ToDmtfDateTime(Time)
