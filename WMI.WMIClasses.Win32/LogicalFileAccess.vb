@@ -351,7 +351,7 @@ Public Class LogicalFileAccess
             ' The property holds a path as text. A new ManagementPath is built on every read,
             ' so changing the returned path does not change the object.
             If curObj("SecuritySetting") Is Nothing = False Then
-                Return New System.Management.ManagementPath(CType(curObj("SecuritySetting").ToString(), String))
+                Return New System.Management.ManagementPath(curObj("SecuritySetting").ToString())
             Else
                 Return Nothing
             End If
@@ -366,7 +366,7 @@ Public Class LogicalFileAccess
             If curObj("Trustee") Is Nothing = False Then
                 ' As with SecuritySetting, each read returns a new path built from the stored
                 ' text.
-                Return New System.Management.ManagementPath(CType(curObj("Trustee").ToString(), String))
+                Return New System.Management.ManagementPath(curObj("Trustee").ToString())
             Else
                 Return Nothing
             End If
