@@ -403,9 +403,9 @@ Public Class LogicalFileAuditing
         ' accepts instances of classes derived from Win32_LogicalFileAuditing.
         Dim ancestorArray As Array = CType(theObj("__DERIVATION"),Array)
         If (Not (ancestorArray) Is Nothing) Then
-            Dim f As Integer = 0
-            For f = 0 To (ancestorArray.Length - 1)
-                If (String.Compare(CType(ancestorArray.GetValue(f),String), Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0) Then
+            Dim i As Integer = 0
+            For i = 0 To (ancestorArray.Length - 1)
+                If (String.Compare(CType(ancestorArray.GetValue(i),String), Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0) Then
                     Return true
                 End If
             Next
