@@ -248,9 +248,7 @@ Public Class LogicalFileOwner
             If (curObj("Owner") Is Nothing) Then
                 Return Nothing
             Else
-                Dim strNewManPath As String = curObj("Owner").ToString
-                Dim newManPath As ManagementPath = New ManagementPath(strNewManPath)
-                Return newManPath
+                Return New ManagementPath(curObj("Owner").ToString)
             End If
         End Get
     End Property
@@ -263,9 +261,7 @@ Public Class LogicalFileOwner
             If (curObj("SecuritySetting") Is Nothing) Then
                 Return Nothing
             Else
-                Dim strNewManPath As String = curObj("SecuritySetting").ToString
-                Dim newManPath As ManagementPath = New ManagementPath(strNewManPath)
-                Return newManPath
+                Return New ManagementPath(curObj("SecuritySetting").ToString)
             End If
         End Get
     End Property
