@@ -622,10 +622,8 @@ Public Class LogicalFileSecuritySetting
 
         <Browsable(True)> Public ReadOnly Property DERIVATION() As String()
             Get
-                Dim arrReturn() As String
                 ' __DERIVATION lists the superclasses of the object's class.
-                arrReturn = CType(PrivateLateBoundObject("__DERIVATION"), String())
-                DERIVATION = arrReturn
+                DERIVATION = CType(PrivateLateBoundObject("__DERIVATION"), String())
             End Get
         End Property
 
