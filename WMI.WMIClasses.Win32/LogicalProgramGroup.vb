@@ -381,7 +381,7 @@ Public Class LogicalProgramGroup
         Dim minute As Integer = initializer.Minute
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim millisec As Long = 0
+        Dim ticks As Long = 0
         Dim strDmtf As String = dmtfDate
         Dim resultDate As System.DateTime = System.DateTime.MinValue
         Dim tempString As String = String.Empty
@@ -426,14 +426,14 @@ Public Class LogicalProgramGroup
             tempString = strDmtf.Substring(15, 6)
             If (Not ("******" = tempString)) Then
                 ' The six-digit field is in microseconds and one microsecond is 10 ticks, so this
-                ' value is in ticks despite its name. For example, "500000" gives 5,000,000 ticks,
+                ' value is in ticks. For example, "500000" gives 5,000,000 ticks,
                 ' which is 0.5 s when added below.
-                millisec = (Long.Parse(tempString) * 10)
+                ticks = (Long.Parse(tempString) * 10)
             End If
             ' Integer.Parse accepts a leading sign, so a field such as "-1" parses without error
             ' and has to be rejected here.
             If (((((((year < 0) OrElse (month < 0)) OrElse (day < 0)) OrElse (hour < 0)) OrElse (minute < 0)) _
-                        OrElse (minute < 0)) OrElse (second < 0)) OrElse (millisec < 0) Then
+                        OrElse (minute < 0)) OrElse (second < 0)) OrElse (ticks < 0) Then
                 Throw New System.ArgumentOutOfRangeException
             End If
         Catch e As System.Exception
@@ -442,7 +442,7 @@ Public Class LogicalProgramGroup
         ' This runs outside the Try, so an impossible date such as month 13 or day 31 in a 30-day
         ' month throws directly from the DateTime constructor.
         resultDate = New System.DateTime(year, month, day, hour, minute, second, 0)
-        resultDate = resultDate.AddTicks(millisec)
+        resultDate = resultDate.AddTicks(ticks)
         ' The local offset is taken at the parsed moment, so daylight saving applies for that
         ' date.
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(resultDate)
