@@ -450,7 +450,7 @@ Public Class LogicalProgramGroup
         Dim OffsetToBeAdjusted As Long = 0
         ' There are 600,000,000 ticks in a minute (10,000,000 per second times 60). A zone at
         ' UTC-5 gives -300.
-        Dim OffsetMins As Long = (tempTimeSpan.Ticks / 600000000)
+        Dim OffsetMins As Long = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
         ' Only the three digits are checked for "***". If they are asterisks, no zone adjustment
         ' is made and the fields are returned as they were written.
         tempString = strDmtf.Substring(22, 3)
@@ -478,7 +478,7 @@ Public Class LogicalProgramGroup
         ' The date is treated as local time, and its offset is taken for that date so daylight
         ' saving applies.
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = (tempTimeSpan.Ticks / 600000000)
+        Dim OffsetMins As Long = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
         Dim utcStringVal As String
         ' The offset field holds only three digits, so an offset beyond ±999 minutes cannot be
         ' written. In that case the date is converted to UTC and written with "+000".
@@ -489,7 +489,7 @@ Public Class LogicalProgramGroup
             If (tempTimeSpan.Ticks >= 0) Then
                 ' A zero or positive offset is written zero-padded, for example +60 becomes
                 ' "+060".
-                utcStringVal = ("+" & (tempTimeSpan.Ticks / 600000000).ToString.PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
+                utcStringVal = ("+" & (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
             Else
                 ' The minus sign is removed from the number before padding and then put back in
                 ' front, so -60 becomes "-060" and -300 becomes "-300".
@@ -518,7 +518,7 @@ Public Class LogicalProgramGroup
         ' ticks gives 500000.
         Dim microsec As Long = ((([date].Ticks - dtMicro.Ticks) _
                     * 1000) _
-                    \ 10000)
+                    \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' The field must stay exactly six characters to keep the 25-character layout that
         ' ToDateTime requires.
