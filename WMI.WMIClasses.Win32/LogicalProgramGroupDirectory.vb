@@ -268,11 +268,11 @@ Public Class LogicalProgramGroupDirectory
 					AndAlso (String.Compare(CType(theObj("__CLASS"),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0)) Then
 			Return true
 		Else
-			Dim compTN As Array = CType(theObj("__DERIVATION"),Array)
-			If Not (compTN) Is Nothing Then
+			Dim parentClasses As Array = CType(theObj("__DERIVATION"),Array)
+			If Not (parentClasses) Is Nothing Then
 				Dim i As Integer
-				For i = 0 To compTN.Length - 1
-					If (String.Compare(CType(compTN.GetValue(i),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+				For i = 0 To parentClasses.Length - 1
+					If (String.Compare(CType(parentClasses.GetValue(i),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
 						Return true
 					End If
 				Next i
