@@ -950,7 +950,7 @@ Public Class FloppyDrive
     
     ' Private Helper function compares the objects class to the classname of this object
     Private Function CheckIfProperClass(ByVal theObj As System.Management.ManagementBaseObject) As Boolean
-        Dim knownClass As Array
+        Dim parentClasses As Array
         Dim i As Integer
         If ((Not (theObj) Is Nothing)  _
                     AndAlso (String.Compare(CType(theObj("__CLASS"),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0)) Then
@@ -959,10 +959,10 @@ Public Class FloppyDrive
             ' __DERIVATION lists the ancestor classes of the object. An instance of a class
             ' derived from Win32_FloppyDrive is therefore accepted even though its __CLASS
             ' differs.
-            knownClass = CType(theObj("__DERIVATION"),Array)
-            If (Not (knownClass) Is Nothing)  Then
-                For i = 0 To knownClass.Length - 1
-                    If (String.Compare(CType(knownClass.GetValue(i),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+            parentClasses = CType(theObj("__DERIVATION"),Array)
+            If (Not (parentClasses) Is Nothing)  Then
+                For i = 0 To parentClasses.Length - 1
+                    If (String.Compare(CType(parentClasses.GetValue(i),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
                         Return true
                     End If
                 Next 
