@@ -355,7 +355,7 @@ Public Class LogicalProgramGroupItem
     ''' </summary>
     Public Shared Function ToDateTime(ByVal dmtfDate As String) As DateTime
         Dim datetimeRet As DateTime = DateTime.MinValue
-        Dim almostThere As DateTime = DateTime.MinValue
+        Dim dateResult As DateTime = DateTime.MinValue
         ' These defaults (year 1, month 1, day 1, 00:00:00) stand in for any field given as
         ' asterisks.
         Dim yr As Int32 = datetimeRet.Year
@@ -364,54 +364,54 @@ Public Class LogicalProgramGroupItem
         Dim hour As Int32 = datetimeRet.Hour
         Dim minute As Int32 = datetimeRet.Minute
         Dim sec As Int32 = datetimeRet.Second
-        Dim udtVal As Int64 = 0
-        Dim tokens As String = dmtfDate
+        Dim ticks As Int64 = 0
+        Dim dmtf As String = dmtfDate
         Dim utcOffset As TimeSpan
         Dim MinuteOffset As Int64
-        Dim movetoyield As Int32 = 0
-        Dim minuteOffsetKK As Int64
+        Dim dmtfOffset As Int32 = 0
+        Dim OffsetToBeAdjusted As Int64
         Dim tempDmtfDate As String = String.Empty
 
         '	throw an Exception if the dmtfDate string is not in the correct format
-        If tokens Is Nothing Then
+        If dmtf Is Nothing Then
             Throw New ArgumentOutOfRangeException()
-        ElseIf tokens.Length = 0 Then
+        ElseIf dmtf.Length = 0 Then
             Throw New ArgumentOutOfRangeException
-        ElseIf tokens.Length <> 25 Then
+        ElseIf dmtf.Length <> 25 Then
             Throw New ArgumentOutOfRangeException
         Else
             Try
-                tempDmtfDate = tokens.Substring(0, 4)
+                tempDmtfDate = dmtf.Substring(0, 4)
                 If "****" <> tempDmtfDate Then
                     yr = Int32.Parse(tempDmtfDate)
                 End If
-                tempDmtfDate = tokens.Substring(4, 2)
+                tempDmtfDate = dmtf.Substring(4, 2)
                 If "**" <> tempDmtfDate Then
                     mon = Int32.Parse(tempDmtfDate)
                 End If
-                tempDmtfDate = tokens.Substring(6, 2)
+                tempDmtfDate = dmtf.Substring(6, 2)
                 If "**" <> tempDmtfDate Then
                     dayVal = Int32.Parse(tempDmtfDate)
                 End If
-                tempDmtfDate = tokens.Substring(8, 2)
+                tempDmtfDate = dmtf.Substring(8, 2)
                 If "**" <> tempDmtfDate Then
                     hour = Int32.Parse(tempDmtfDate)
                 End If
-                tempDmtfDate = tokens.Substring(10, 2)
+                tempDmtfDate = dmtf.Substring(10, 2)
                 If "**" <> tempDmtfDate Then
                     minute = Int32.Parse(tempDmtfDate)
                 End If
-                tempDmtfDate = tokens.Substring(12, 2)
+                tempDmtfDate = dmtf.Substring(12, 2)
                 If "**" <> tempDmtfDate Then
                     sec = Int32.Parse(tempDmtfDate)
                 End If
-                tempDmtfDate = tokens.Substring(15, 6)
+                tempDmtfDate = dmtf.Substring(15, 6)
                 If "******" <> tempDmtfDate Then
                     ' The six digits are microseconds; one microsecond is 10 ticks, so "000250"
                     ' adds 2500 ticks.
-                    udtVal = CType(Int64.Parse(tempDmtfDate) * 10, Int64)
+                    ticks = CType(Int64.Parse(tempDmtfDate) * 10, Int64)
                 End If
-                If (yr < 0) OrElse (mon < 0) OrElse (dayVal < 0) OrElse (hour < 0) OrElse (minute < 0) OrElse (minute < 0) OrElse (sec < 0) OrElse (udtVal < 0) Then
+                If (yr < 0) OrElse (mon < 0) OrElse (dayVal < 0) OrElse (hour < 0) OrElse (minute < 0) OrElse (minute < 0) OrElse (sec < 0) OrElse (ticks < 0) Then
                     Throw New ArgumentOutOfRangeException()
                 End If
             Catch e As Exception
@@ -420,32 +420,32 @@ Public Class LogicalProgramGroupItem
             ' The DateTime constructor also throws ArgumentOutOfRangeException for values such as
             ' month 13, even though this call sits outside the Try.
             datetimeRet = New DateTime(yr, mon, dayVal, hour, minute, sec, 0)
-            almostThere = datetimeRet
-            almostThere = almostThere.AddTicks(udtVal)
+            dateResult = datetimeRet
+            dateResult = dateResult.AddTicks(ticks)
             ' The offset is the local zone's offset at the parsed moment, so daylight saving at
             ' that date is taken into account.
-            utcOffset = System.TimeZone.CurrentTimeZone.GetUtcOffset(almostThere)
-            minuteOffsetKK = 0
-            movetoyield = 0
+            utcOffset = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateResult)
+            OffsetToBeAdjusted = 0
+            dmtfOffset = 0
             ' 600000000 ticks is one minute (10,000,000 ticks per second times 60).
             MinuteOffset = CType(utcOffset.Ticks / 600000000, Int64)
-            tempDmtfDate = tokens.Substring(22, 3)
+            tempDmtfDate = dmtf.Substring(22, 3)
             ' Only the three offset digits are tested for asterisks. When they hold digits, the
             ' four characters from index 21 are parsed together with their sign, e.g. "-300" gives
             ' -300.
             If "***" <> tempDmtfDate Then
-                tempDmtfDate = tokens.Substring(21, 4)
+                tempDmtfDate = dmtf.Substring(21, 4)
                 Try
-                    movetoyield = Int32.Parse(tempDmtfDate)
+                    dmtfOffset = Int32.Parse(tempDmtfDate)
                 Catch e As Exception
                     Throw New ArgumentOutOfRangeException()
                 End Try
                 ' This shifts from the string's zone to the local one. With a local offset of +60
                 ' and a string offset of -300, the result moves forward by 360 minutes.
-                minuteOffsetKK = MinuteOffset - movetoyield
-                almostThere = almostThere.AddMinutes(CType(minuteOffsetKK, Double))
+                OffsetToBeAdjusted = MinuteOffset - dmtfOffset
+                dateResult = dateResult.AddMinutes(CType(OffsetToBeAdjusted, Double))
             End If
-            Return almostThere
+            Return dateResult
         End If
     End Function
 	
