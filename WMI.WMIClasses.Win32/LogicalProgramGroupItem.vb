@@ -299,12 +299,12 @@ Public Class LogicalProgramGroupItem
         If (Not (theObj) Is Nothing) AndAlso (String.Compare(CType(theObj("__CLASS"), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
             Return True
         Else
-            Dim ar As System.Array = CType(theObj("__DERIVATION"), System.Array)
-            If (Not (ar) Is Nothing) Then
+            Dim parentClasses As System.Array = CType(theObj("__DERIVATION"), System.Array)
+            If (Not (parentClasses) Is Nothing) Then
                 Dim count As Integer = 0
                 count = 0
-                Do While (count < ar.Length)
-                    If (String.Compare(CType(ar.GetValue(count), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+                Do While (count < parentClasses.Length)
+                    If (String.Compare(CType(parentClasses.GetValue(count), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
                         Return True
                     End If
                     count = (count + 1)
