@@ -409,7 +409,7 @@ Public Class LogicalProgramGroupItem
                 If "******" <> tempDmtfDate Then
                     ' The six digits are microseconds; one microsecond is 10 ticks, so "000250"
                     ' adds 2500 ticks.
-                    ticks = CType(Int64.Parse(tempDmtfDate) * 10, Int64)
+                    ticks = Int64.Parse(tempDmtfDate) * 10
                 End If
                 If (yr < 0) OrElse (mon < 0) OrElse (dayVal < 0) OrElse (hour < 0) OrElse (minute < 0) OrElse (minute < 0) OrElse (sec < 0) OrElse (ticks < 0) Then
                     Throw New ArgumentOutOfRangeException()
@@ -492,7 +492,7 @@ Public Class LogicalProgramGroupItem
         tempDateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks are scaled to microseconds, i.e. divided by 10: 5,000,000 leftover ticks become
         ' 500000.
-        tempUs = CType((([date].Ticks - tempDateTime.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond), Long)
+        tempUs = ([date].Ticks - tempDateTime.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond
         usString = tempUs.ToString()
         ' Trimming keeps the microsecond field at six characters, so the total length stays 25.
         If usString.Length > 6 Then
