@@ -428,7 +428,7 @@ Public Class LogicalProgramGroupItem
             OffsetToBeAdjusted = 0
             dmtfOffset = 0
             ' 600000000 ticks is one minute (10,000,000 ticks per second times 60).
-            MinuteOffset = CType(utcOffset.Ticks / 600000000, Int64)
+            MinuteOffset = CType(utcOffset.Ticks / TimeSpan.TicksPerMinute, Int64)
             tempDmtfDate = dmtf.Substring(22, 3)
             ' Only the three offset digits are tested for asterisks. When they hold digits, the
             ' four characters from index 21 are parsed together with their sign, e.g. "-300" gives
@@ -462,7 +462,7 @@ Public Class LogicalProgramGroupItem
         Dim usString As String
         ' declare temp timespan variable
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim minutes As Long = CType(tempTimeSpan.Ticks / 600000000, Long)
+        Dim minutes As Long = CType(tempTimeSpan.Ticks / TimeSpan.TicksPerMinute, Long)
         ' An offset over 999 minutes does not fit in three digits, so the value is converted to
         ' UTC and written with "+000".
         If Math.Abs(minutes) > 999 Then
@@ -470,7 +470,7 @@ Public Class LogicalProgramGroupItem
             utcString = "+000"
         Else
             If tempTimeSpan.Ticks >= 0 Then
-                utcString = "+" + (tempTimeSpan.Ticks / 600000000).ToString().PadLeft(3, "0")
+                utcString = "+" + (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute).ToString().PadLeft(3, "0")
             Else
                 ' The minus sign is stripped from the number before padding, so -60 becomes "-060"
                 ' and -300 becomes "-300".
