@@ -385,13 +385,13 @@ Public Class LogicalShareAuditing
         If theObj IsNot Nothing AndAlso String.Compare(CType(theObj("__CLASS"), String), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0 Then
             Return True
         Else
-            Dim as1 As Array = CType(theObj("__DERIVATION"),Array)
-            If as1 IsNot Nothing Then
+            Dim parentClasses As Array = CType(theObj("__DERIVATION"),Array)
+            If parentClasses IsNot Nothing Then
                 Dim iCounter As Integer = 0
                 ' Any ancestor in __DERIVATION that matches counts, so instances of classes
                 ' derived from Win32_LogicalShareAuditing pass the check as well as exact matches.
-                For iCounter = 0 To as1.Length - 1
-                    If String.Compare(CType(as1.GetValue(iCounter), String), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0 Then
+                For iCounter = 0 To parentClasses.Length - 1
+                    If String.Compare(CType(parentClasses.GetValue(iCounter), String), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0 Then
                         Return True
                     End If
                 Next
