@@ -254,7 +254,7 @@ Public Class LogicalShareAuditing
             ' A WMI null and a stored 0 both come back as 0 here. Check IsAuditedAccessMaskNull to
             ' tell them apart.
             If curObj("AuditedAccessMask") Is Nothing Then
-                Return CType(System.Convert.ToUInt32(0), UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return DirectCast(curObj("AuditedAccessMask"), UInteger)
             End If
@@ -300,7 +300,7 @@ Public Class LogicalShareAuditing
             ' As with AuditedAccessMask, null reads as 0. Use IsInheritanceNull to tell a null
             ' from a real 0.
             If curObj("Inheritance") Is Nothing Then
-                Return CType(System.Convert.ToUInt32(0), UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return DirectCast(curObj("Inheritance"), UInteger)
             End If
