@@ -645,7 +645,7 @@ Public Class LogicalShareSecuritySetting
                         ' Privileges are switched on only for this call. The scope's
                         ' current setting is saved here and written back after the out
                         ' parameters have been read.
-                        Dim priv_privileges As Boolean = PrivateLateBoundObject.Scope.Options.EnablePrivileges
+                        Dim curEnablePrivileges As Boolean = PrivateLateBoundObject.Scope.Options.EnablePrivileges
                         PrivateLateBoundObject.Scope.Options.EnablePrivileges = true
 
                         ' GetSecurityDescriptor takes no input parameters, so inParams
@@ -657,7 +657,7 @@ Public Class LogicalShareSecuritySetting
                         Descriptor = CType(outParams.Properties("Descriptor").Value,Management.ManagementBaseObject)
 
                         ' Restore privileges
-                        PrivateLateBoundObject.Scope.Options.EnablePrivileges = priv_privileges
+                        PrivateLateBoundObject.Scope.Options.EnablePrivileges = curEnablePrivileges
 
                         ' This is the status code reported by the WMI method itself. A
                         ' nonzero value is returned to the caller and is not turned into
@@ -677,7 +677,7 @@ Public Class LogicalShareSecuritySetting
                 If (isEmbedded = False) Then
                         Dim inParams As Management.ManagementBaseObject = Nothing
 
-                        Dim priv_privileges As Boolean = PrivateLateBoundObject.Scope.Options.EnablePrivileges
+                        Dim curEnablePrivileges As Boolean = PrivateLateBoundObject.Scope.Options.EnablePrivileges
                         PrivateLateBoundObject.Scope.Options.EnablePrivileges = true
 
                         ' The parameter object comes from the class's method definition,
@@ -690,7 +690,7 @@ Public Class LogicalShareSecuritySetting
 
 
                         ' Restore privileges
-                        PrivateLateBoundObject.Scope.Options.EnablePrivileges = priv_privileges
+                        PrivateLateBoundObject.Scope.Options.EnablePrivileges = curEnablePrivileges
 
                         SetSecurityDescriptor = System.Convert.ToUInt32(outParams.Properties("ReturnValue").Value)
                 Else
