@@ -419,10 +419,10 @@ Public Class LogicalShareSecuritySetting
                                 mgmtScope = statMgmtScope
                         End If
                 End If
-                Dim ManagementPath As New Management.ManagementPath()
-                ManagementPath.ClassName = "Win32_LogicalShareSecuritySetting"
-                ManagementPath.NamespacePath = "root\CimV2"
-                Dim ClassObj As New Management.ManagementClass(mgmtScope, ManagementPath, Nothing)
+                Dim pathObj As New Management.ManagementPath()
+                pathObj.ClassName = "Win32_LogicalShareSecuritySetting"
+                pathObj.NamespacePath = "root\CimV2"
+                Dim ClassObj As New Management.ManagementClass(mgmtScope, pathObj, Nothing)
 
                 If (enumOptions Is Nothing) Then
                         enumOptions = New Management.EnumerationOptions()
