@@ -371,7 +371,7 @@ Public Class LogonSession
 	End Function
 	
 	Public Shared Function ToDateTime(ByVal dmtfDate As String) As DateTime
-		Dim [cDate] As String = dmtfDate
+		Dim dmtf As String = dmtfDate
 		Dim initializer As DateTime = New DateTime
 		Dim year As Integer = initializer.Year
 		Dim month As Integer = New DateTime().Month
@@ -379,59 +379,59 @@ Public Class LogonSession
 		Dim hour As Integer = New DateTime().Hour
 		Dim minute As Integer = New DateTime().Minute
 		Dim second As Integer = New DateTime().Second
-		Dim millisec As Long = 0
+		Dim ticks As Long = 0
 		Dim tempString As String = String.Empty
 		Dim dtRet As DateTime = DateTime.MinValue
 
-		If ([cDate] Is Nothing) Then 
+		If (dmtf Is Nothing) Then 
 			Throw New ArgumentOutOfRangeException()
 		End If
 
-		If [cDate].Length = 0 Then
+		If dmtf.Length = 0 Then
 			Throw New ArgumentOutOfRangeException()
 		End If
 		' Parsing expects the fixed layout yyyymmddHHMMSS.mmmmmmsUUU, exactly 25 characters;
 		' anything shorter or longer is refused here.
-		If [cDate].Length <> 25 Then
+		If dmtf.Length <> 25 Then
 			Throw New ArgumentOutOfRangeException()
 		End If
 
 		Try 
-			tempString = [cDate].Substring(0, 4)
+			tempString = dmtf.Substring(0, 4)
 			' A field made of asterisks counts as unspecified and keeps its default from New
 			' DateTime(): year 1, month 1, day 1 and 0:00:00.
 			If (String.CompareOrdinal("****", tempString) <> 0) Then
 				year = Int32.Parse(tempString)
 			End If
-			tempString = [cDate].Substring(4, 2)
+			tempString = dmtf.Substring(4, 2)
 			If (String.CompareOrdinal("**", tempString) <> 0) Then
 				month = Int32.Parse(tempString)
 			End If
-			tempString = [cDate].Substring(6, 2)
+			tempString = dmtf.Substring(6, 2)
 			If (String.CompareOrdinal("**", tempString) <> 0) Then
 				day = Int32.Parse(tempString)
 			End If
-			tempString = [cDate].Substring(8, 2)
+			tempString = dmtf.Substring(8, 2)
 			If (String.CompareOrdinal("**", tempString) <> 0) Then
 				hour = Int32.Parse(tempString)
 			End If
-			tempString = [cDate].Substring(10, 2)
+			tempString = dmtf.Substring(10, 2)
 			If (String.CompareOrdinal("**", tempString) <> 0) Then
 				minute = Int32.Parse(tempString)
 			End If
-			tempString = [cDate].Substring(12, 2)
+			tempString = dmtf.Substring(12, 2)
 			If (String.CompareOrdinal("**", tempString) <> 0) Then
 				second = Int32.Parse(tempString)
 			End If
-			tempString = [cDate].Substring(15, 6)
+			tempString = dmtf.Substring(15, 6)
 			If (String.CompareOrdinal("******", tempString) <> 0) Then
 				' The six digits after the dot are microseconds, and TicksPerMillisecond /
 				' 1000 is 10 ticks per microsecond, so "000250" becomes 2500 ticks, a quarter
 				' of a millisecond.
-				millisec = Int64.Parse(tempString) * (TimeSpan.TicksPerMillisecond / 1000)
+				ticks = Int64.Parse(tempString) * (TimeSpan.TicksPerMillisecond / 1000)
 			End If
 
-			If (year < 0 OrElse month < 0 OrElse day < 0  OrElse hour < 0 OrElse minute < 0 OrElse minute < 0  OrElse second < 0 OrElse millisec < 0) Then
+			If (year < 0 OrElse month < 0 OrElse day < 0  OrElse hour < 0 OrElse minute < 0 OrElse minute < 0  OrElse second < 0 OrElse ticks < 0) Then
 				Throw New ArgumentOutOfRangeException()
 			End If
 		Catch e as Exception
@@ -445,7 +445,7 @@ Public Class LogonSession
 		' sits outside the Try and throws its own exception.
 		dtRet = New DateTime(year, month, day, hour, minute, second, 0)
 		' let .NET handle the ulong migration to DateTime tick format
-		dtRet = dtRet.AddTicks(millisec)
+		dtRet = dtRet.AddTicks(ticks)
 
 		' now we have to process the UTC offset - WMI allows for sub-minute variations
 		' so we add in the difference as minutes such that ToUniversalTime will still function
@@ -456,11 +456,11 @@ Public Class LogonSession
 		Dim minOffsetVariance As Long = 0
 		' Ticks per second are 10,000,000, so an offset of +5:30 becomes 330 minutes.
 		Dim minOffset As Long = tsTimeOffset.Ticks / 10000000 / 60 ' convert to minutes
-		tempString = [cDate].Substring(22, 3)
+		tempString = dmtf.Substring(22, 3)
 		' Only positions 22 to 24 are checked for asterisks, but positions 21 to 24 are parsed
 		' so the sign comes along, giving "-300" as -300 minutes.
 		If (String.CompareOrdinal(tempString, "***") <> 0) Then
-			tempString = [cDate].Substring(21, 4)
+			tempString = dmtf.Substring(21, 4)
 			Try 
 				minOffsetAdjust = Int32.Parse(tempString)
 			Catch e as Exception
