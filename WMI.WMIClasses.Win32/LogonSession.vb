@@ -508,7 +508,7 @@ Public Class LogonSession
 		Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' The remainder below one second is turned from ticks into microseconds, ten ticks
 		' each, so 1,234,567 ticks give "123456".
-		Dim microsec As Long = (CType(((([date].Ticks - dtTemp.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond), Int64))
+		Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
 		Dim strMicrosec As String = microsec.ToString()
 		If (strMicrosec.Length > 6) Then
 			strMicrosec = strMicrosec.Substring(0, 6)
