@@ -455,7 +455,7 @@ Public Class LogonSession
 		Dim minOffsetAdjust As Integer = 0
 		Dim minOffsetVariance As Long = 0
 		' Ticks per second are 10,000,000, so an offset of +5:30 becomes 330 minutes.
-		Dim minOffset As Long = tsTimeOffset.Ticks / 10000000 / 60 ' convert to minutes
+		Dim minOffset As Long = tsTimeOffset.Ticks / TimeSpan.TicksPerSecond / 60 ' convert to minutes
 		tempString = dmtf.Substring(22, 3)
 		' Only positions 22 to 24 are checked for asterisks, but positions 21 to 24 are parsed
 		' so the sign comes along, giving "-300" as -300 minutes.
@@ -479,7 +479,7 @@ Public Class LogonSession
 	Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 		Dim utcString As String = string.Empty
 		Dim tsOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		Dim minOffset As Long = tsOffset.Ticks / 10000000 / 60 ' convert tz Offset to minutes
+		Dim minOffset As Long = tsOffset.Ticks / TimeSpan.TicksPerSecond / 60 ' convert tz Offset to minutes
 		Dim strOffset As String
 		' The string has room for only three offset digits, so offsets beyond 999 minutes are
 		' written as UTC with "+000" instead.
@@ -488,7 +488,7 @@ Public Class LogonSession
 			utcString = "+000"
 		Else 
 			If (tsOffset.Ticks >= 0) Then
-				utcString = String.Concat("+", (tsOffset.Ticks / 10000000 / 60).ToString().PadLeft(3, "0"))
+				utcString = String.Concat("+", (tsOffset.Ticks / TimeSpan.TicksPerSecond / 60).ToString().PadLeft(3, "0"))
 			Else
 				' The minus sign is dropped here and written back on the next line, so an
 				' offset of -60 becomes "-060" and -300 becomes "-300".
