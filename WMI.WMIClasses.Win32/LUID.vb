@@ -445,7 +445,7 @@ Public Class LUID
     '*** static scope; the new instance is returned wrapped in a LUID object ****************
     <Browsable(true)>  _
     Public Shared Function CreateInstance() As LUID
-        Dim tmpScopePath As ManagementPath = Nothing
+        Dim tmpClassPath As ManagementPath = Nothing
         Dim tmpScope As ManagementScope = Nothing
         If (statMgmtScope Is Nothing) Then
             tmpScope = New ManagementScope
@@ -453,8 +453,8 @@ Public Class LUID
         Else
             tmpScope = LUID.statMgmtScope
         End If
-        tmpScopePath = New ManagementPath(LUID.CreatedClassName)
-        Dim tmpClass As ManagementClass = New ManagementClass(tmpScope, tmpScopePath, CType(Nothing, ObjectGetOptions))
+        tmpClassPath = New ManagementPath(LUID.CreatedClassName)
+        Dim tmpClass As ManagementClass = New ManagementClass(tmpScope, tmpClassPath, CType(Nothing, ObjectGetOptions))
         ' The new instance lives only in memory. Nothing exists in WMI until CommitObject puts
         ' it.
         Dim tmpObj As ManagementObject = tmpClass.CreateInstance
