@@ -457,10 +457,9 @@ Public Class LUID
         Dim tmpClass As ManagementClass = New ManagementClass(tmpScope, tmpClassPath, CType(Nothing, ObjectGetOptions))
         ' The new instance lives only in memory. Nothing exists in WMI until CommitObject puts
         ' it.
-        Dim tmpObj As ManagementObject = tmpClass.CreateInstance
         ' The ManagementObject constructor runs the class check against the fresh instance's
         ' __CLASS.
-        Return New LUID(tmpObj)
+        Return New LUID(tmpClass.CreateInstance)
     End Function
     
     '*** Function for Deleting the Instance ****************************************
