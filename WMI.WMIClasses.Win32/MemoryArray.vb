@@ -1299,10 +1299,10 @@ Imports System.CodeDom
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim tempString As String = [String].Empty
-        Dim initializer As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         ' This is the offset in minutes, for example 60 for one hour ahead of UTC, which is
         ' written as "+060".
-        Dim utcOffset As Long = System.Math.Round((initializer.Ticks / TimeSpan.TicksPerMinute))
+        Dim utcOffset As Long = System.Math.Round((tickOffset.Ticks / TimeSpan.TicksPerMinute))
         Dim strUtcOffset As String
         ' The offset field holds only three digits. Past 999 minutes, the value is converted
         ' to UTC and written with "+000" so the string stays 25 characters long.
@@ -1312,8 +1312,8 @@ Imports System.CodeDom
         Else
             ' The tick count decides the sign, so a zero offset takes this branch and is
             ' written "+000".
-            If initializer.Ticks >= 0 Then
-                tempString = [String].Concat("+", (initializer.Ticks / TimeSpan.TicksPerMinute).ToString().PadLeft(3, "0"c))
+            If tickOffset.Ticks >= 0 Then
+                tempString = [String].Concat("+", (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString().PadLeft(3, "0"c))
             Else
                 strUtcOffset = utcOffset.ToString()
                 ' The minus sign is stripped from the text before padding and then put back in
@@ -1331,11 +1331,11 @@ Imports System.CodeDom
         dmtfDateTime += "."
         ' This is the same instant with the sub-second part dropped. Its tick difference from
         ' the input is the fraction of a second.
-        Dim initializer2 As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, _
+        Dim truncatedDate As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, _
          [date].Second, 0)
         ' Ticks times 1000 divided by ticks per millisecond equals ticks divided by ten, which
         ' is microseconds. For example, 1234567 ticks gives 123456, the rest being dropped.
-        Dim microsec As Long = ((([date].Ticks - initializer2.Ticks) * _
+        Dim microsec As Long = ((([date].Ticks - truncatedDate.Ticks) * _
          1000 \ TimeSpan.TicksPerMillisecond))
         Dim strMicrosec As String = microsec.ToString()
         ' Limits the fraction to six characters so the whole string stays at the 25 characters
