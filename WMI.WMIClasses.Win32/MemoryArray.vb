@@ -1255,9 +1255,8 @@ Imports System.CodeDom
         ' Ranges for month, day, hour, minute and second are enforced here by the DateTime
         ' constructor, which sits outside the Try. A month of 13 still surfaces as
         ' ArgumentOutOfRangeException, thrown by the constructor itself.
-        Dim dt As New DateTime(year, month, day, hour, minute, _
+        dateResult = New DateTime(year, month, day, hour, minute, _
          second, 0)
-        dateResult = dt
         ' The microseconds are added after construction because the constructor used here
         ' takes no sub-second part.
         dateResult = dateResult.AddTicks(ticks)
@@ -1265,7 +1264,6 @@ Imports System.CodeDom
         ' daylight-saving time therefore gets that period's offset, not the one in force when
         ' the code runs.
         Dim tickOffset As New TimeSpan(System.TimeZone.CurrentTimeZone.GetUtcOffset(dateResult).Ticks)
-        Dim UTCOffset As Long = 0
         Dim OffsetToBeAdjusted As Integer = 0
         ' This is the local offset in whole minutes, for example 330 for a zone five and a
         ' half hours ahead of UTC.
@@ -1548,8 +1546,7 @@ Imports System.CodeDom
         ' Only the class name is given here; the scope supplies the namespace.
         Dim mgmtPath As ManagementPath = New System.Management.ManagementPath(CreatedClassName)
         Dim clsObject As ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
-        Dim Obj As System.Management.ManagementObject = clsObject.CreateInstance()
-        Return New MemoryArray(Obj)
+        Return New MemoryArray(clsObject.CreateInstance())
     End Function
 
     <Browsable(True)> Public Sub Delete()
