@@ -572,11 +572,11 @@ Public Class Group
         tempString = System.String.Concat(tempString, System.Convert.ToString([date].Minute).PadLeft(2, "0"C))
         tempString = System.String.Concat(tempString, System.Convert.ToString([date].Second).PadLeft(2, "0"C))
         tempString = (tempString & ".")
-        Dim datetimeTicks As DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
+        Dim truncatedDate As DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The part below one second is in ticks. Multiplying by 1000 and dividing by 10000 is
         ' the same as dividing by 10, which gives microseconds: 1,234,560 ticks become 123456.
         ' The integer division truncates any remainder below a microsecond.
-        Dim microsec As Long = (((([date].Ticks - datetimeTicks.Ticks)  _
+        Dim microsec As Long = (((([date].Ticks - truncatedDate.Ticks)  _
                     * CType(1000,Long))  _
                     \ TimeSpan.TicksPerMillisecond))
         Dim strMicrosec As String = microsec.ToString
