@@ -512,11 +512,11 @@ Public Class LogicalProgramGroup
         tempString = (tempString & ".")
         ' This is the same moment truncated to the whole second. The tick difference is the
         ' sub-second part.
-        Dim dtMicro As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, _
+        Dim truncatedDate As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, _
         [date].Minute, [date].Second, 0)
         ' ticks * 1000 / 10000 equals ticks / 10, which is microseconds. For example, 5,000,000
         ' ticks gives 500000.
-        Dim microsec As Long = ((([date].Ticks - dtMicro.Ticks) _
+        Dim microsec As Long = ((([date].Ticks - truncatedDate.Ticks) _
                     * 1000) _
                     \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
