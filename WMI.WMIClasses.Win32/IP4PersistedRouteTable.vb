@@ -780,15 +780,15 @@ Public Class IP4PersistedRouteTable
     '''</summary>
     <Browsable(true)>  _
     Public Shared Function CreateInstance() As IP4PersistedRouteTable
-        Dim scope As System.Management.ManagementScope = Nothing
+        Dim mgmtScope As System.Management.ManagementScope = Nothing
         If (IP4PersistedRouteTable.statMgmtScope Is Nothing) Then
-            scope = New System.Management.ManagementScope
-            scope.Path.NamespacePath = IP4PersistedRouteTable.CreatedWmiNamespace
+            mgmtScope = New System.Management.ManagementScope
+            mgmtScope.Path.NamespacePath = IP4PersistedRouteTable.CreatedWmiNamespace
         Else
-            scope = IP4PersistedRouteTable.statMgmtScope
+            mgmtScope = IP4PersistedRouteTable.statMgmtScope
         End If
         Dim mPath As New System.Management.ManagementPath(IP4PersistedRouteTable.CreatedClassName)
-        Dim tmpMgmtClass As System.Management.ManagementClass = New System.Management.ManagementClass(scope, mPath, Nothing)
+        Dim tmpMgmtClass As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mPath, Nothing)
         ' The new instance exists only in memory until CommitObject writes it. It is a
         ' ManagementObject, so it is wrapped as non-embedded.
         Return New IP4PersistedRouteTable(tmpMgmtClass.CreateInstance)
