@@ -309,11 +309,11 @@ Public Class SecuritySettingOwner
         Else
             ' __DERIVATION lists the ancestor classes. A match anywhere in it means the object
             ' derives from this class and is accepted.
-            Dim MyArrayList As Array = CType(theObj("__DERIVATION"), Array)
-            If (Not MyArrayList Is Nothing) Then
+            Dim parentArray As Array = CType(theObj("__DERIVATION"), Array)
+            If (Not parentArray Is Nothing) Then
                 Dim count As Integer = 0
-                Do While count < MyArrayList.Length
-                    If (String.Compare(CStr(MyArrayList.GetValue(count)), ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
+                Do While count < parentArray.Length
+                    If (String.Compare(CStr(parentArray.GetValue(count)), ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
                         Return True
                     End If
                     count = (count + 1)
