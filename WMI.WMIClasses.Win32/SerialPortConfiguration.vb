@@ -286,7 +286,7 @@ Public Class SerialPortConfiguration
 			' tell them apart check IsAbortReadWriteOnErrorNull. Every Boolean and UInt32
 			' getter in this class follows this rule, with 0 standing in for UInt32.
 			If (Me.curObj("AbortReadWriteOnError") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("AbortReadWriteOnError"),Boolean)
 		End Get
@@ -314,7 +314,7 @@ Public Class SerialPortConfiguration
 			' IsBaudRateNull separates them. Properties left out of a selectedProperties query
 			' also read as null and so come back as 0.
 			If (Me.curObj("BaudRate") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("BaudRate"),UInt32)
 		End Get
@@ -340,7 +340,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property BinaryModeEnabled() As Boolean
 		Get
 			If (Me.curObj("BinaryModeEnabled") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("BinaryModeEnabled"),Boolean)
 		End Get
@@ -367,7 +367,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property BitsPerByte() As UInt32
 		Get
 			If (Me.curObj("BitsPerByte") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("BitsPerByte"),UInt32)
 		End Get
@@ -409,7 +409,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property ContinueXMitOnXOff() As Boolean
 		Get
 			If (Me.curObj("ContinueXMitOnXOff") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("ContinueXMitOnXOff"),Boolean)
 		End Get
@@ -436,7 +436,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property CTSOutflowControl() As Boolean
 		Get
 			If (Me.curObj("CTSOutflowControl") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("CTSOutflowControl"),Boolean)
 		End Get
@@ -471,7 +471,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property DiscardNULLBytes() As Boolean
 		Get
 			If (Me.curObj("DiscardNULLBytes") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("DiscardNULLBytes"),Boolean)
 		End Get
@@ -499,7 +499,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property DSROutflowControl() As Boolean
 		Get
 			If (Me.curObj("DSROutflowControl") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("DSROutflowControl"),Boolean)
 		End Get
@@ -526,7 +526,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property DSRSensitivity() As Boolean
 		Get
 			If (Me.curObj("DSRSensitivity") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("DSRSensitivity"),Boolean)
 		End Get
@@ -564,7 +564,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property EOFCharacter() As UInt32
 		Get
 			If (Me.curObj("EOFCharacter") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("EOFCharacter"),UInt32)
 		End Get
@@ -590,7 +590,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property ErrorReplaceCharacter() As UInt32
 		Get
 			If (Me.curObj("ErrorReplaceCharacter") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("ErrorReplaceCharacter"),UInt32)
 		End Get
@@ -616,7 +616,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property ErrorReplacementEnabled() As Boolean
 		Get
 			If (Me.curObj("ErrorReplacementEnabled") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("ErrorReplacementEnabled"),Boolean)
 		End Get
@@ -641,7 +641,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property EventCharacter() As UInt32
 		Get
 			If (Me.curObj("EventCharacter") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("EventCharacter"),UInt32)
 		End Get
@@ -666,7 +666,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property IsBusy() As Boolean
 		Get
 			If (Me.curObj("IsBusy") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("IsBusy"),Boolean)
 		End Get
@@ -718,7 +718,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property ParityCheckEnabled() As Boolean
 		Get
 			If (Me.curObj("ParityCheckEnabled") Is Nothing) Then
-				Return CType(System.Convert.ToBoolean(0),Boolean)
+				Return System.Convert.ToBoolean(0)
 			End If
 			Return CType(Me.curObj("ParityCheckEnabled"),Boolean)
 		End Get
@@ -782,7 +782,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property XOffCharacter() As UInt32
 		Get
 			If (Me.curObj("XOffCharacter") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("XOffCharacter"),UInt32)
 		End Get
@@ -807,7 +807,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property XOffXMitThreshold() As UInt32
 		Get
 			If (Me.curObj("XOffXMitThreshold") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("XOffXMitThreshold"),UInt32)
 		End Get
@@ -834,7 +834,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property XOnCharacter() As UInt32
 		Get
 			If (Me.curObj("XOnCharacter") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("XOnCharacter"),UInt32)
 		End Get
@@ -861,7 +861,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property XOnXMitThreshold() As UInt32
 		Get
 			If (Me.curObj("XOnXMitThreshold") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("XOnXMitThreshold"),UInt32)
 		End Get
@@ -889,7 +889,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property XOnXOffInFlowControl() As UInt32
 		Get
 			If (Me.curObj("XOnXOffInFlowControl") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("XOnXOffInFlowControl"),UInt32)
 		End Get
@@ -916,7 +916,7 @@ Public Class SerialPortConfiguration
 	Public ReadOnly Property XOnXOffOutFlowControl() As UInt32
 		Get
 			If (Me.curObj("XOnXOffOutFlowControl") Is Nothing) Then
-				Return CType(System.Convert.ToUInt32(0),UInt32)
+				Return System.Convert.ToUInt32(0)
 			End If
 			Return CType(Me.curObj("XOnXOffOutFlowControl"),UInt32)
 		End Get
