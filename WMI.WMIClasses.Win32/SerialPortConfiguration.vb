@@ -947,13 +947,13 @@ Public Class SerialPortConfiguration
 			' __CLASS test.
 			Dim parents As Array = CType(theObj("__DERIVATION"),Array)
 			If (Not (parents) Is Nothing) Then
-				Dim part As Integer = 0
-				part = 0
-				Do While (part < parents.Length)
-					If (String.Compare(CType(parents.GetValue(part),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+				Dim count As Integer = 0
+				count = 0
+				Do While (count < parents.Length)
+					If (String.Compare(CType(parents.GetValue(count),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
 						Return true
 					End If
-					part = (part + 1)
+					count = (count + 1)
 				Loop
 			End If
 		End If
