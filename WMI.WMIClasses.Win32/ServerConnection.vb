@@ -665,12 +665,12 @@ Public Class ServerConnection
         returnValue = returnValue.AddTicks(microsec)
         ' The local offset is taken for the parsed date itself, so a daylight-saving offset
         ' applies only to dates that fall inside it.
-        Dim tukOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
+        Dim utcOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
         Dim offset As Integer = 0
         Dim tickOffset As Long = 0
         ' Ticks per minute is 600,000,000 (60 s x 10,000,000 ticks), so this is the local UTC
         ' offset in whole minutes, e.g. +5:30 gives 330.
-        Dim offsetToBeAdjusted As Long = (tukOffset.Ticks / 600000000)
+        Dim offsetToBeAdjusted As Long = (utcOffset.Ticks / 600000000)
         ' An offset of "***" means the time carries no offset, and the value is returned as parsed
         ' with no shift.
         tempStr = tempString.Substring(22, 3)
@@ -697,16 +697,16 @@ Public Class ServerConnection
         Dim utcString As String = String.Empty
         ' The suffix is the local zone's offset at the given date, so the same DateTime can
         ' produce a different suffix in another zone or season.
-        Dim tukOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim offsetToBeAdjusted As Long = (tukOffset.Ticks / 600000000)
+        Dim utcOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim offsetToBeAdjusted As Long = (utcOffset.Ticks / 600000000)
         ' A suffix has room for only three digits of minutes. Beyond ±999 the date is converted to
         ' universal time and stamped "+000" instead.
         If (Math.Abs(offsetToBeAdjusted) > 999) Then
             [date] = [date].ToUniversalTime
             utcString = "+000"
         Else
-            If (tukOffset.Ticks >= 0) Then
-                utcString = ("+" + CType((tukOffset.Ticks / 600000000),String).PadLeft(3, "0"c))
+            If (utcOffset.Ticks >= 0) Then
+                utcString = ("+" + CType((utcOffset.Ticks / 600000000),String).PadLeft(3, "0"c))
             Else
                 ' The minus sign is dropped, the digits are padded to three and the sign is put
                 ' back, so -60 becomes "-060" and -300 becomes "-300".
