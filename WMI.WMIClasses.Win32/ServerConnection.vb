@@ -393,7 +393,7 @@ Public Class ServerConnection
                 ' if malformed. Null reads as DateTime.MinValue.
                 Return ToDateTime(CType(curObj("InstallDate"),String))
             Else
-                Return CType(System.DateTime.MinValue,DateTime)
+                Return System.DateTime.MinValue
             End If
         End Get
     End Property
@@ -725,8 +725,8 @@ Public Class ServerConnection
         Dim initializer As System.DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' (ticks x 1000) / 10000 is ticks / 10, which is the sub-second part in microseconds:
         ' 1,234,560 leftover ticks give 123456.
-        Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) * 1000) _
-                            \ 10000),Long)
+        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) _
+                            \ 10000)
         Dim strMicrosec As String = CType(microsec,String)
         ' Limits the microsecond field to six characters so the whole string keeps the
         ' 25-character CIM layout.
