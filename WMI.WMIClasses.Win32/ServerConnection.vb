@@ -670,7 +670,7 @@ Public Class ServerConnection
         Dim tickOffset As Long = 0
         ' Ticks per minute is 600,000,000 (60 s x 10,000,000 ticks), so this is the local UTC
         ' offset in whole minutes, e.g. +5:30 gives 330.
-        Dim offsetToBeAdjusted As Long = (utcOffset.Ticks / 600000000)
+        Dim offsetToBeAdjusted As Long = (utcOffset.Ticks / TimeSpan.TicksPerMinute)
         ' An offset of "***" means the time carries no offset, and the value is returned as parsed
         ' with no shift.
         tempStr = tempString.Substring(22, 3)
@@ -698,7 +698,7 @@ Public Class ServerConnection
         ' The suffix is the local zone's offset at the given date, so the same DateTime can
         ' produce a different suffix in another zone or season.
         Dim utcOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim offsetToBeAdjusted As Long = (utcOffset.Ticks / 600000000)
+        Dim offsetToBeAdjusted As Long = (utcOffset.Ticks / TimeSpan.TicksPerMinute)
         ' A suffix has room for only three digits of minutes. Beyond ±999 the date is converted to
         ' universal time and stamped "+000" instead.
         If (Math.Abs(offsetToBeAdjusted) > 999) Then
@@ -706,7 +706,7 @@ Public Class ServerConnection
             utcString = "+000"
         Else
             If (utcOffset.Ticks >= 0) Then
-                utcString = ("+" + CType((utcOffset.Ticks / 600000000),String).PadLeft(3, "0"c))
+                utcString = ("+" + CType((utcOffset.Ticks / TimeSpan.TicksPerMinute),String).PadLeft(3, "0"c))
             Else
                 ' The minus sign is dropped, the digits are padded to three and the sign is put
                 ' back, so -60 becomes "-060" and -300 becomes "-300".
@@ -726,7 +726,7 @@ Public Class ServerConnection
         ' (ticks x 1000) / 10000 is ticks / 10, which is the sub-second part in microseconds:
         ' 1,234,560 leftover ticks give 123456.
         Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) _
-                            \ 10000)
+                            \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = CType(microsec,String)
         ' Limits the microsecond field to six characters so the whole string keeps the
         ' 25-character CIM layout.
