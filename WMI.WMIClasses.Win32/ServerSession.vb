@@ -622,23 +622,23 @@ Public Class ServerSession
         ' This is the offset of the local zone for this particular value. The next line
         ' converts it to minutes using the same 600,000,000 ticks per minute.
         Dim UTCOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim tickOffset As Long = CType(Math.Round((UTCOffset.Ticks / 600000000)), Long)
-        Dim OffsetToBeAdjusted As String = String.Empty
+        Dim OffsetMins As Long = CType(Math.Round((UTCOffset.Ticks / 600000000)), Long)
+        Dim utcString As String = String.Empty
         ' The DMTF offset has only three digits, so an offset beyond 999 minutes cannot be
         ' written. The value is then written in UTC with an offset of +000.
-        If ((Math.Abs(tickOffset)) > 999) Then
+        If ((Math.Abs(OffsetMins)) > 999) Then
             [date] = [date].ToUniversalTime()
-            OffsetToBeAdjusted = "+000"
+            utcString = "+000"
         Else
             If (UTCOffset.Ticks >= 0) Then
                 ' Positive whole-minute offsets are padded to three digits, so 60 minutes
                 ' becomes "+060".
-                OffsetToBeAdjusted = String.Concat("+", (UTCOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                utcString = String.Concat("+", (UTCOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
             Else
                 ' The minus sign of the string form is dropped before padding and put back in
                 ' front. For example, -300 stays "-300" and -30 becomes "-030".
-                Dim strTemp As String = CType(tickOffset, String)
-                OffsetToBeAdjusted = String.Concat("-", strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c))
+                Dim strTemp As String = CType(OffsetMins, String)
+                utcString = String.Concat("-", strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c))
             End If
         End If
         dmtfDateTime = ([date].Year.ToString.PadLeft(4, "0"c) & [date].Month.ToString.PadLeft(2, "0"c))
@@ -661,7 +661,7 @@ Public Class ServerSession
         ' Six microsecond digits follow the dot, then the four-character offset, giving the
         ' 25-character layout that ToDateTime reads.
         dmtfDateTime = ([dmtfDateTime] & strMicrosec.PadLeft(6, "0"c))
-        dmtfDateTime = ([dmtfDateTime] & OffsetToBeAdjusted)
+        dmtfDateTime = ([dmtfDateTime] & utcString)
         [date] = OriginalDateTime
         Return dmtfDateTime
     End Function
