@@ -584,7 +584,7 @@ Public Class ServerSession
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks is one minute, so this is the local UTC offset in whole minutes.
         ' For example, two hours ahead gives 120.
-        Dim UTCOffset As Long = CType(Math.Round((tickOffset.Ticks / 600000000)), Long)
+        Dim UTCOffset As Long = CType(Math.Round((tickOffset.Ticks / TimeSpan.TicksPerMinute)), Long)
         ' Asterisks in the three offset digits mean no offset was given. The value is then
         ' returned as parsed, with no time zone shift.
         tempString = dmtf.Substring(22, 3)
@@ -622,7 +622,7 @@ Public Class ServerSession
         ' This is the offset of the local zone for this particular value. The next line
         ' converts it to minutes using the same 600,000,000 ticks per minute.
         Dim UTCOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType(Math.Round((UTCOffset.Ticks / 600000000)), Long)
+        Dim OffsetMins As Long = CType(Math.Round((UTCOffset.Ticks / TimeSpan.TicksPerMinute)), Long)
         Dim utcString As String = String.Empty
         ' The DMTF offset has only three digits, so an offset beyond 999 minutes cannot be
         ' written. The value is then written in UTC with an offset of +000.
@@ -633,7 +633,7 @@ Public Class ServerSession
             If (UTCOffset.Ticks >= 0) Then
                 ' Positive whole-minute offsets are padded to three digits, so 60 minutes
                 ' becomes "+060".
-                utcString = String.Concat("+", (UTCOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                utcString = String.Concat("+", (UTCOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' The minus sign of the string form is dropped before padding and put back in
                 ' front. For example, -300 stays "-300" and -30 becomes "-030".
@@ -653,7 +653,7 @@ Public Class ServerSession
         ' Ticks times 1000 divided by 10000 equals ticks divided by 10, which is microseconds.
         ' For example, 5,000,000 ticks gives 500000.
         Dim microsec As Long = CType(Math.Round(((([date].Ticks - dtTemp.Ticks) * 1000) _
-                        \ 10000)), Long)
+                        \ TimeSpan.TicksPerMillisecond)), Long)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
