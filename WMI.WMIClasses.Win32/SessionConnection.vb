@@ -347,16 +347,16 @@ Public Class SessionConnection
                     AndAlso (String.Compare(CType(theObj("__CLASS"),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0)) Then
             Return true
         Else
-            Dim OldArr As System.Array
+            Dim parentArray As System.Array
             ' __DERIVATION lists the superclass chain. An instance of a class derived from
             ' Win32_SessionConnection is therefore accepted even though its __CLASS differs.
-            OldArr = CType(theObj("__DERIVATION"),System.Array)
-            If (Not (OldArr) Is Nothing) Then
+            parentArray = CType(theObj("__DERIVATION"),System.Array)
+            If (Not (parentArray) Is Nothing) Then
                 Dim tmpStr As String
                 Dim iIdx As Integer
                 iIdx = 0
-                Do While (iIdx < OldArr.Length)
-                    tmpStr = CType(OldArr.GetValue(iIdx),String)
+                Do While (iIdx < parentArray.Length)
+                    tmpStr = CType(parentArray.GetValue(iIdx),String)
                     If (String.Compare(tmpStr, Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
                         Return true
                     End If
