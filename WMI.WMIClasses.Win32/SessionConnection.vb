@@ -256,12 +256,10 @@ Public Class SessionConnection
         Set
             ' For an embedded object the new path is ignored without validation.
             If (Me.isEmbedded = false) Then
-                Dim tmpBool1 As Boolean
                 ' Unlike the constructor, this check runs after curObj is set. The new path
                 ' must match the current object's own __CLASS, or one of its superclasses, not
                 ' only Win32_SessionConnection.
-                tmpBool1 = Me.CheckIfProperClass(Nothing, value, Nothing)
-                If (tmpBool1=True) Then
+                If (Me.CheckIfProperClass(Nothing, value, Nothing)=True) Then
                     Me.PrivateLateBoundObject.Path = value
                 Else
                     Throw New System.ArgumentException("Class name does not match.")
