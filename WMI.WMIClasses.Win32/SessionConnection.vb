@@ -555,15 +555,15 @@ Public Class SessionConnection
         End Property
         
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            Dim tmp As Integer
+            Dim i As Integer
             Me.ObjectCollection.CopyTo(array, index)
-            tmp = index
-            Do While (tmp < (index + Me.ObjectCollection.Count))
+            i = index
+            Do While (i < (index + Me.ObjectCollection.Count))
                 ' Overwrites every copied ManagementObject in place with a SessionConnection
                 ' wrapper. The target array's element type must accept both types, for example
                 ' an Object array, or SetValue throws.
-                array.SetValue(New SessionConnection(CType(array.GetValue(tmp),System.Management.ManagementObject)), tmp)
-                tmp = (tmp + 1)
+                array.SetValue(New SessionConnection(CType(array.GetValue(i),System.Management.ManagementObject)), i)
+                i = (i + 1)
             Loop
         End Sub
         
