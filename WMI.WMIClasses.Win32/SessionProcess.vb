@@ -277,7 +277,7 @@ Public Class SessionProcess
     
     'Check to see if the class is the proper type.
     Private Function CheckIfProperClass(theObj As ManagementBaseObject) As Boolean
-        Dim strRet As String
+        Dim parentClass As String
         If ((Not (theObj) Is Nothing)  _
                     AndAlso (String.Compare(CType(theObj("__CLASS"),String), Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0)) Then
             Return true
@@ -288,8 +288,8 @@ Public Class SessionProcess
             If (Not (arrClasses) Is Nothing) Then
                 Dim iCounter As Integer = 0
                 For iCounter = 0 To (arrClasses.Length - 1)
-                    strRet = CType(arrClasses.GetValue(iCounter),String)
-                    If (String.Compare(strRet, Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0) Then
+                    parentClass = CType(arrClasses.GetValue(iCounter),String)
+                    If (String.Compare(parentClass, Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0) Then
                         Return true
                     End If
                 Next
