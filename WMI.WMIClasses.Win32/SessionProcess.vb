@@ -409,10 +409,10 @@ Public Class SessionProcess
             mgmtScope = statMgmtScope
         End If
         Dim mgmtPath As New ManagementPath(CreatedClassName)
-        Dim newInstance As New ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim mgmtClass As New ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' The new instance exists only locally until CommitObject calls Put. The namespace comes
         ' from the scope, because the path holds only the class name.
-        Return New SessionProcess(newInstance.CreateInstance)
+        Return New SessionProcess(mgmtClass.CreateInstance)
     End Function
     
     <BrowsableAttribute(true)>  _
