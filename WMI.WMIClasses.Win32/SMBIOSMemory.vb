@@ -1383,7 +1383,7 @@ Public Class SMBIOSMemory
         ' Ticks past the whole second, times 1000 over TicksPerMillisecond, is the tick count
         ' divided by 10, which gives microseconds. For example, 1234560 leftover ticks give
         ' 123456. Sub-microsecond ticks are dropped.
-        Dim microsec As Long = CLng(((([date].Ticks - dtTemp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond))
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the microsecond field at six characters so the total length stays 25.
         If (strMicrosec.Length > 6) Then
