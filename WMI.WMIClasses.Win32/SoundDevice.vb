@@ -985,22 +985,22 @@ Public Class SoundDevice
         ' example, UTC+1 gives "+060" and UTC-5 gives "-300".
         Dim tempSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim offsetToBeAdjusted As Long = tempSpan.Ticks \ TimeSpan.TicksPerMinute
-        Dim strSign As String = String.Empty
+        Dim utcString As String = String.Empty
 
         ' An offset of more than 999 minutes either way cannot be written in three digits. In
         ' that case the date is turned into UTC and marked "+000".
         If Math.Abs(offsetToBeAdjusted) > 999 Then
             [date] = [date].ToUniversalTime
-            strSign = "+000"
+            utcString = "+000"
         Else
             If tempSpan.Ticks >= 0 Then
-                strSign = String.Concat("+", CType(tempSpan.Ticks \ TimeSpan.TicksPerMinute, String).PadLeft(3, "0"c))
+                utcString = String.Concat("+", CType(tempSpan.Ticks \ TimeSpan.TicksPerMinute, String).PadLeft(3, "0"c))
             Else
                 ' For a negative offset, ToString yields a leading minus, for example "-90".
                 ' Substring(1) drops the minus, the digits are padded to three, and the sign
                 ' is put back, giving "-090".
-                strSign = offsetToBeAdjusted.ToString
-                strSign = String.Concat("-", strSign.Substring(1, strSign.Length - 1).PadLeft(3, "0"c))
+                utcString = offsetToBeAdjusted.ToString
+                utcString = String.Concat("-", utcString.Substring(1, utcString.Length - 1).PadLeft(3, "0"c))
             End If
         End If
 
@@ -1019,16 +1019,16 @@ Public Class SoundDevice
         ' Using only the millisecond part avoids the possibilty of overflow, since
         ' .net ticks are a bigger range than DMTF interval format.
         Dim microsec As Long = ([date].Ticks - dummyDate.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond
-        Dim strUTC As String = microsec.ToString
+        Dim strMicrosec As String = microsec.ToString
 
-        If strUTC.Length > 6 Then
-            strUTC = strUTC.Substring(0, 6)
+        If strMicrosec.Length > 6 Then
+            strMicrosec = strMicrosec.Substring(0, 6)
         End If
 
         ' The fraction is padded to six digits. For example, 250 µs is written as "000250",
         ' which keeps the 25-character layout that ToDateTime expects.
-        tempDmtfDate = String.Concat(tempDmtfDate, strUTC.PadLeft(6, "0"c))
-        tempDmtfDate = String.Concat(tempDmtfDate, strSign)
+        tempDmtfDate = String.Concat(tempDmtfDate, strMicrosec.PadLeft(6, "0"c))
+        tempDmtfDate = String.Concat(tempDmtfDate, utcString)
 
         Return tempDmtfDate
     End Function
