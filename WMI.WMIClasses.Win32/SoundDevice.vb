@@ -862,7 +862,7 @@ Public Class SoundDevice
         Dim minute As Integer = initializer.Minute
         initializer = DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim millisec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim returnValue As DateTime = DateTime.MinValue
         Dim tempDate As String = String.Empty
@@ -919,13 +919,13 @@ Public Class SoundDevice
             ' 1234560 ticks, which is 0.123456 s added by AddTicks below.
             tempDate = tempString.Substring(15, 6)
             If "******" <> tempDate Then
-                millisec = Int64.Parse(tempDate) * 10
+                ticks = Int64.Parse(tempDate) * 10
             End If
 
             ' Int32.Parse accepts a leading sign, so a field such as "-1" parses without
             ' error. This check turns any negative field into the same exception as other bad
             ' input.
-            If year < 0 OrElse month < 0 OrElse day < 0 OrElse hour < 0 OrElse minute < 0 OrElse minute < 0 OrElse second < 0 OrElse millisec < 0 Then
+            If year < 0 OrElse month < 0 OrElse day < 0 OrElse hour < 0 OrElse minute < 0 OrElse minute < 0 OrElse second < 0 OrElse ticks < 0 Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch ex As Exception
@@ -937,7 +937,7 @@ Public Class SoundDevice
         ' This call is outside the try block. A month of 13 or a day that does not exist in
         ' the month therefore throws straight from the DateTime constructor.
         returnValue = New DateTime(year, month, day, hour, minute, second, 0)
-        returnValue = returnValue.AddTicks(millisec)
+        returnValue = returnValue.AddTicks(ticks)
 
         ' The local offset is taken for the parsed moment itself. The daylight saving state in
         ' force at that moment applies, not the one in force now.
