@@ -408,7 +408,7 @@ Public Class SystemAccount
         Dim millisec As Long = 0
         Dim dmtf As String = dmtfDate
         Dim tempDate As DateTime = System.DateTime.MinValue
-        Dim utcString As String = String.Empty
+        Dim tempString As String = String.Empty
 
         If dmtf Is Nothing Then
             Throw New ArgumentOutOfRangeException
@@ -422,36 +422,36 @@ Public Class SystemAccount
             Throw New ArgumentOutOfRangeException
         End If
         Try
-            utcString = dmtf.Substring(0, 4)
-            If ("****" <> utcString) Then
-                year = Integer.Parse(utcString)
+            tempString = dmtf.Substring(0, 4)
+            If ("****" <> tempString) Then
+                year = Integer.Parse(tempString)
             End If
-            utcString = dmtf.Substring(4, 2)
-            If ("**" <> utcString) Then
-                month = Integer.Parse(utcString)
+            tempString = dmtf.Substring(4, 2)
+            If ("**" <> tempString) Then
+                month = Integer.Parse(tempString)
             End If
-            utcString = dmtf.Substring(6, 2)
-            If ("**" <> utcString) Then
-                day = Integer.Parse(utcString)
+            tempString = dmtf.Substring(6, 2)
+            If ("**" <> tempString) Then
+                day = Integer.Parse(tempString)
             End If
-            utcString = dmtf.Substring(8, 2)
-            If ("**" <> utcString) Then
-                hour = Integer.Parse(utcString)
+            tempString = dmtf.Substring(8, 2)
+            If ("**" <> tempString) Then
+                hour = Integer.Parse(tempString)
             End If
-            utcString = dmtf.Substring(10, 2)
-            If ("**" <> utcString) Then
-                minute = Integer.Parse(utcString)
+            tempString = dmtf.Substring(10, 2)
+            If ("**" <> tempString) Then
+                minute = Integer.Parse(tempString)
             End If
-            utcString = dmtf.Substring(12, 2)
-            If ("**" <> utcString) Then
-                second = Integer.Parse(utcString)
+            tempString = dmtf.Substring(12, 2)
+            If ("**" <> tempString) Then
+                second = Integer.Parse(tempString)
             End If
-            utcString = dmtf.Substring(15, 6)
-            If ("******" <> utcString) Then
+            tempString = dmtf.Substring(15, 6)
+            If ("******" <> tempString) Then
                 ' Six digits of microseconds times ten gives ticks of 100 ns. So "123456"
                 ' becomes 1234560 ticks, or 0.123456 s, and millisec holds ticks rather than
                 ' milliseconds.
-                millisec = CLng(Long.Parse(utcString) * 10.0)
+                millisec = CLng(Long.Parse(tempString) * 10.0)
             End If
             If year < 0 OrElse month < 0 OrElse day < 0 OrElse hour < 0 OrElse minute < 0 OrElse minute < 0 OrElse second < 0 OrElse millisec < 0 Then
                 Throw New ArgumentOutOfRangeException
@@ -477,12 +477,12 @@ Public Class SystemAccount
         Dim localdiff As Long = CLng(tickOffset.Ticks / 600000000)
         ' Only the three digits are tested for asterisks. When digits are present, the sign at
         ' index 21 is parsed with them, so "-300" gives -300.
-        utcString = dmtf.Substring(22, 3)
+        tempString = dmtf.Substring(22, 3)
 
-        If (utcString <> "***") Then
-            utcString = dmtf.Substring(21, 4)
+        If (tempString <> "***") Then
+            tempString = dmtf.Substring(21, 4)
             Try
-                diff = Integer.Parse(utcString)
+                diff = Integer.Parse(tempString)
             Catch e As Exception
                 Throw New ArgumentOutOfRangeException
             End Try
