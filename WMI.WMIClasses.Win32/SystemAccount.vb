@@ -405,7 +405,7 @@ Public Class SystemAccount
         Dim hour As Integer = initializer.Hour
         Dim minute As Integer = initializer.Minute
         Dim second As Integer = initializer.Second
-        Dim millisec As Long = 0
+        Dim ticks As Long = 0
         Dim dmtf As String = dmtfDate
         Dim tempDate As DateTime = System.DateTime.MinValue
         Dim tempString As String = String.Empty
@@ -449,11 +449,10 @@ Public Class SystemAccount
             tempString = dmtf.Substring(15, 6)
             If ("******" <> tempString) Then
                 ' Six digits of microseconds times ten gives ticks of 100 ns. So "123456"
-                ' becomes 1234560 ticks, or 0.123456 s, and millisec holds ticks rather than
-                ' milliseconds.
-                millisec = CLng(Long.Parse(tempString) * 10.0)
+                ' becomes 1234560 ticks, or 0.123456 s.
+                ticks = CLng(Long.Parse(tempString) * 10.0)
             End If
-            If year < 0 OrElse month < 0 OrElse day < 0 OrElse hour < 0 OrElse minute < 0 OrElse minute < 0 OrElse second < 0 OrElse millisec < 0 Then
+            If year < 0 OrElse month < 0 OrElse day < 0 OrElse hour < 0 OrElse minute < 0 OrElse minute < 0 OrElse second < 0 OrElse ticks < 0 Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -465,7 +464,7 @@ Public Class SystemAccount
         ' This runs outside the Try. A month of 13 or a day of 32 still throws
         ' ArgumentOutOfRangeException, raised by the DateTime constructor.
         tempDate = New DateTime(year, month, day, hour, minute, second, 0)
-        tempDate = tempDate.AddTicks(millisec)
+        tempDate = tempDate.AddTicks(ticks)
         ' The local offset is taken for the parsed time before the UTC shift, so daylight
         ' saving is judged from the time as written.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
