@@ -471,7 +471,7 @@ Public Class SystemAccount
 
         'Convert the +/- UTC into number
         Dim diff As Integer = 0
-        Dim isInt As Long = 0
+        Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute, so a local offset of -5 hours gives -300.
         Dim localdiff As Long = CLng(tickOffset.Ticks / 600000000)
         ' Only the three digits are tested for asterisks. When digits are present, the sign at
@@ -488,8 +488,8 @@ Public Class SystemAccount
             ' Shifting by the local offset minus the written offset moves the value into local
             ' time. Written +060 on a machine at -300 adds -360 minutes, so 12:00 becomes
             ' 06:00. With "***" no shift happens and the time is returned as written.
-            isInt = localdiff - diff
-            tempDate = tempDate.AddMinutes(isInt)
+            OffsetToBeAdjusted = localdiff - diff
+            tempDate = tempDate.AddMinutes(OffsetToBeAdjusted)
         End If
 
         Return tempDate
@@ -502,11 +502,11 @@ Public Class SystemAccount
         ' Builds the same 25-character layout that ToDateTime reads, with the machine's offset
         ' for this date as the suffix.
         Dim tempLocal As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim isInt As Long = CLng(tempLocal.Ticks / 600000000)
+        Dim OffsetMins As Long = CLng(tempLocal.Ticks / 600000000)
         Dim tempString As String
         ' The suffix holds only three digits of minutes. An offset beyond 999 minutes either
         ' way cannot be written, so the date is converted to UTC and marked +000 instead.
-        If (Math.Abs(isInt) > 999) Then
+        If (Math.Abs(OffsetMins) > 999) Then
             [date] = [date].ToUniversalTime
             utcString = "+000"
         Else
@@ -517,7 +517,7 @@ Public Class SystemAccount
             Else
                 ' For a negative offset the minus sign is stripped from the digits and put
                 ' back in front after padding, so -60 becomes "-060" rather than "0-60".
-                tempString = isInt.ToString
+                tempString = OffsetMins.ToString
                 utcString = String.Concat("-", tempString.Substring(1, (tempString.Length - 1)).PadLeft(3, "0"c))
             End If
         End If
