@@ -533,7 +533,7 @@ Public Class SystemAccount
         Dim tempDateTime As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The part below whole seconds, in ticks, times 1000 over 10000 is microseconds. For
         ' example, 0.25 s is 2,500,000 ticks and becomes 250000.
-        Dim microsec As Long = CLng((([date].Ticks - tempDateTime.Ticks) * 1000) \ 10000)
+        Dim microsec As Long = (([date].Ticks - tempDateTime.Ticks) * 1000) \ 10000
         tempString = microsec.ToString
         ' The field has room for six digits only, so a longer text is cut rather than rounded.
         If (tempString.Length > 6) Then
