@@ -473,7 +473,7 @@ Public Class SystemAccount
         Dim diff As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute, so a local offset of -5 hours gives -300.
-        Dim localdiff As Long = CLng(tickOffset.Ticks / 600000000)
+        Dim localdiff As Long = CLng(tickOffset.Ticks / TimeSpan.TicksPerMinute)
         ' Only the three digits are tested for asterisks. When digits are present, the sign at
         ' index 21 is parsed with them, so "-300" gives -300.
         tempString = dmtf.Substring(22, 3)
@@ -502,7 +502,7 @@ Public Class SystemAccount
         ' Builds the same 25-character layout that ToDateTime reads, with the machine's offset
         ' for this date as the suffix.
         Dim tempLocal As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CLng(tempLocal.Ticks / 600000000)
+        Dim OffsetMins As Long = CLng(tempLocal.Ticks / TimeSpan.TicksPerMinute)
         Dim tempString As String
         ' The suffix holds only three digits of minutes. An offset beyond 999 minutes either
         ' way cannot be written, so the date is converted to UTC and marked +000 instead.
@@ -513,7 +513,7 @@ Public Class SystemAccount
             If (tempLocal.Ticks >= 0) Then
                 ' A zero or positive offset is padded to three digits, so 60 minutes becomes
                 ' "+060".
-                utcString = String.Concat("+", (tempLocal.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                utcString = String.Concat("+", (tempLocal.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' For a negative offset the minus sign is stripped from the digits and put
                 ' back in front after padding, so -60 becomes "-060" rather than "0-60".
@@ -533,7 +533,7 @@ Public Class SystemAccount
         Dim tempDateTime As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The part below whole seconds, in ticks, times 1000 over 10000 is microseconds. For
         ' example, 0.25 s is 2,500,000 ticks and becomes 250000.
-        Dim microsec As Long = (([date].Ticks - tempDateTime.Ticks) * 1000) \ 10000
+        Dim microsec As Long = (([date].Ticks - tempDateTime.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond
         tempString = microsec.ToString
         ' The field has room for six digits only, so a longer text is cut rather than rounded.
         If (tempString.Length > 6) Then
