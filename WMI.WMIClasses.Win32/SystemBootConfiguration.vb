@@ -277,12 +277,12 @@ Public Class SystemBootConfiguration
 			' Win32_SystemBootConfiguration are accepted as well.
 			Dim parents As Array =  CType(theObj("__DERIVATION"), Array)
 			If parents IsNot Nothing Then
-				Dim rootindex As Integer = 0
-				For rootindex = 0 To parents.Length - 1
-					If (String.Compare(CStr(parents.GetValue(rootindex)), ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
+				Dim i As Integer = 0
+				For i = 0 To parents.Length - 1
+					If (String.Compare(CStr(parents.GetValue(i)), ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
 						Return True
 					End If
-				Next rootindex
+				Next i
 			End If
 		End If
 		Return False
