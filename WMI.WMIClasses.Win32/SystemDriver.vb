@@ -863,7 +863,7 @@ Public Class SystemDriver
     ''' UTC+1 ends in ".500000+060".
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As Date) As String
-        Dim utility As String = String.Empty
+        Dim utcString As String = String.Empty
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim convertToMinutes As Long = (tickOffset.Ticks \ TimeSpan.TicksPerMinute)
         Dim dmtfDateTime As String
@@ -871,17 +871,17 @@ Public Class SystemDriver
         ' written. In that case the value is converted to UTC and marked "+000".
         If (Math.Abs(convertToMinutes) > 999) Then
             [date] = [date].ToUniversalTime
-            utility = "+000"
+            utcString = "+000"
         Else
             If (tickOffset.Ticks >= 0) Then
-                utility = ("+" _
+                utcString = ("+" _
                             + (tickOffset.Ticks \ TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' For a negative offset, convertToMinutes.ToString gives e.g. "-300" or "-30".
                 ' Dropping the minus sign and padding gives "300" or "030", and the sign is
                 ' then prefixed again.
                 Dim strTemp As String = convertToMinutes.ToString
-                utility = ("-" _
+                utcString = ("-" _
                             + strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c))
             End If
         End If
@@ -906,7 +906,7 @@ Public Class SystemDriver
             strMicrosec = strMicrosec.Substring(0, 6)
         End If
         dmtfDateTime = dmtfDateTime + strMicrosec.PadLeft(6, "0"c)
-        dmtfDateTime = dmtfDateTime + utility
+        dmtfDateTime = dmtfDateTime + utcString
         Return dmtfDateTime
     End Function
 
