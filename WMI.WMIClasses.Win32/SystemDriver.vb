@@ -1105,8 +1105,7 @@ Public Class SystemDriver
         Dim clsPath As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
         Dim tmpMgmtClass As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, clsPath, Nothing)
         ' The new instance exists only in memory until CommitObject writes it with Put.
-        Dim instance As System.Management.ManagementObject = tmpMgmtClass.CreateInstance()
-        Return New SystemDriver(instance)
+        Return New SystemDriver(tmpMgmtClass.CreateInstance())
     End Function
 
     ''' <summary>
