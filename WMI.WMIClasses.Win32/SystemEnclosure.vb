@@ -342,7 +342,7 @@ Public Class SystemEnclosure
 			' The same holds for every Boolean, numeric and enum property that has an Is...Null
 			' partner.
 			If (curObj("AudibleAlarm") Is Nothing) Then
-				Return CType(CBool(false),Boolean)
+				Return false
 			Else
 				Return CType(curObj("AudibleAlarm"),Boolean)
 			End If
@@ -427,7 +427,7 @@ Public Class SystemEnclosure
 			' A negative value means current produced rather than drawn, as the description
 			' states.
 			If (curObj("CurrentRequiredOrProduced") Is Nothing) Then
-				Return CType(CShort(0),Short)
+				Return CShort(0)
 			Else
 				Return CType(curObj("CurrentRequiredOrProduced"),Short)
 			End If
@@ -453,7 +453,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property Depth() As Single
 		Get
 			If (curObj("Depth") Is Nothing) Then
-				Return CType(CSng(0),Single)
+				Return CSng(0)
 			Else
 				Return CType(curObj("Depth"),Single)
 			End If
@@ -488,7 +488,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property HeatGeneration() As UShort
 		Get
 			If (curObj("HeatGeneration") Is Nothing) Then
-				Return CType(CUShort(0),UShort)
+				Return CUShort(0)
 			Else
 				' DirectCast needs the boxed value to be exactly a UShort; System.Management
 				' returns uint16 values as UInt16.
@@ -516,7 +516,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property Height() As Single
 		Get
 			If (curObj("Height") Is Nothing) Then
-				Return CType(CSng(0),Single)
+				Return CSng(0)
 			Else
 				Return CType(curObj("Height"),Single)
 			End If
@@ -542,7 +542,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property HotSwappable() As Boolean
 		Get
 			If (curObj("HotSwappable") Is Nothing) Then
-				Return CType(CBool(false),Boolean)
+				Return false
 			Else
 				Return CType(curObj("HotSwappable"),Boolean)
 			End If
@@ -763,7 +763,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property LockPresent() As Boolean
 		Get
 			If (curObj("LockPresent") Is Nothing) Then
-				Return CType(CBool(false),Boolean)
+				Return false
 			Else
 				Return CType(curObj("LockPresent"),Boolean)
 			End If
@@ -816,7 +816,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property NumberOfPowerCords() As UShort
 		Get
 			If (curObj("NumberOfPowerCords") Is Nothing) Then
-				Return CType(CUShort(0),UShort)
+				Return CUShort(0)
 			Else
 				Return DirectCast(curObj("NumberOfPowerCords"),UShort)
 			End If
@@ -860,7 +860,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property PoweredOn() As Boolean
 		Get
 			If (curObj("PoweredOn") Is Nothing) Then
-				Return CType(CBool(false),Boolean)
+				Return false
 			Else
 				Return CType(curObj("PoweredOn"),Boolean)
 			End If
@@ -886,7 +886,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property Removable() As Boolean
 		Get
 			If (curObj("Removable") Is Nothing) Then
-				Return CType(CBool(false),Boolean)
+				Return false
 			Else
 				Return CType(curObj("Removable"),Boolean)
 			End If
@@ -912,7 +912,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property Replaceable() As Boolean
 		Get
 			If (curObj("Replaceable") Is Nothing) Then
-				Return CType(CBool(false),Boolean)
+				Return false
 			Else
 				Return CType(curObj("Replaceable"),Boolean)
 			End If
@@ -1076,7 +1076,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property VisibleAlarm() As Boolean
 		Get
 			If (curObj("VisibleAlarm") Is Nothing) Then
-				Return CType(CBool(false),Boolean)
+				Return false
 			Else
 				Return CType(curObj("VisibleAlarm"),Boolean)
 			End If
@@ -1102,7 +1102,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property Weight() As Single
 		Get
 			If (curObj("Weight") Is Nothing) Then
-				Return CType(CSng(0),Single)
+				Return CSng(0)
 			Else
 				Return CType(curObj("Weight"),Single)
 			End If
@@ -1128,7 +1128,7 @@ Public Class SystemEnclosure
 	Public ReadOnly Property Width() As Single
 		Get
 			If (curObj("Width") Is Nothing) Then
-				Return CType(CSng(0),Single)
+				Return CSng(0)
 			Else
 				Return CType(curObj("Width"),Single)
 			End If
