@@ -653,7 +653,7 @@ Public Class SystemEnclosure
 		Dim UTCInMinutes As Long = 0
 		' 600,000,000 ticks are one minute (10,000,000 ticks per second times 60), so this is the
 		' machine's UTC offset in minutes, for example -300 for five hours behind UTC.
-		Dim tickOffsetInMinutes As Long = (tempTimeSpan.Ticks/600000000)
+		Dim tickOffsetInMinutes As Long = (tempTimeSpan.Ticks/TimeSpan.TicksPerMinute)
 		' Characters 22 to 24 hold the offset minutes. "***" means no offset was given, and the
 		' time is returned as parsed with no zone shift.
 		strTargetString = strDateTime.Substring(22, 3)
@@ -685,7 +685,7 @@ Public Class SystemEnclosure
 		' The value is treated as local time, and its offset is the one this machine's zone has at
 		' that date.
 		Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		Dim tickOffsetInMinutes As Long = (tempTimeSpan.Ticks/600000000)
+		Dim tickOffsetInMinutes As Long = (tempTimeSpan.Ticks/TimeSpan.TicksPerMinute)
 		' The offset field has only three digits. An offset beyond 999 minutes cannot be written,
 		' so the time is converted to UTC and written with "+000".
 		If (Math.Abs(tickOffsetInMinutes) > 999) Then
@@ -696,7 +696,7 @@ Public Class SystemEnclosure
 				' A positive offset is padded to three digits: 60 becomes "+060" and 0 becomes
 				' "+000".
 				utcString = ("+" _
-							+ (tempTimeSpan.Ticks/600000000).ToString.PadLeft(3, Convert.ToChar("0")))
+							+ (tempTimeSpan.Ticks/TimeSpan.TicksPerMinute).ToString.PadLeft(3, Convert.ToChar("0")))
 			Else
 				' For a negative offset, the minus of e.g. "-60" is dropped, the digits are padded
 				' to "060", and the sign is put back, giving "-060".
