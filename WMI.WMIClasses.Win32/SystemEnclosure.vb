@@ -581,7 +581,7 @@ Public Class SystemEnclosure
 		Dim minute As Integer = initializer.Minute
 		initializer = DateTime.MinValue
 		Dim second As Integer = initializer.Second
-		Dim millisec As Long = 0
+		Dim ticks As Long = 0
 		Dim strDateTime As String = dmtfDate
 		Dim tempDateTime As DateTime = DateTime.MinValue
 		Dim strTargetString As String = String.Empty
@@ -627,7 +627,7 @@ Public Class SystemEnclosure
 			If ("******" <> strTargetString) Then
 				' These are six digits of microseconds, and one microsecond is 10 ticks, so
 				' "123456" becomes 1,234,560 ticks. They are added after the DateTime is built.
-				millisec = (Int64.Parse(strTargetString)*10)
+				ticks = (Int64.Parse(strTargetString)*10)
 			End If
 			If ((year < 0) _
 						OrElse ((month < 0) _
@@ -635,7 +635,7 @@ Public Class SystemEnclosure
 						OrElse ((hour < 0) _
 						OrElse ((minute < 0) _
 						OrElse ((minute < 0) _
-						OrElse ((second < 0) OrElse (millisec < 0)))))))) Then
+						OrElse ((second < 0) OrElse (ticks < 0)))))))) Then
 				Throw New ArgumentOutOfRangeException
 			End If
 		Catch Exception As Exception
@@ -645,7 +645,7 @@ Public Class SystemEnclosure
 		' ticks, so microsecond precision is kept. An out-of-range field such as month 13 throws
 		' here, outside the Try.
 		tempDateTime = New DateTime(year, month, day, hour, minute, second, 0)
-		tempDateTime = tempDateTime.AddTicks(millisec)
+		tempDateTime = tempDateTime.AddTicks(ticks)
 		' The offset is looked up for the parsed time itself, so daylight saving applies as of
 		' that moment, not as of now.
 		Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
