@@ -594,7 +594,7 @@ Public Class ServerConnection
         Dim minute As Integer = initializer.Minute
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim returnValue As DateTime = System.DateTime.MinValue
         Dim tempStr As String = String.Empty
@@ -640,7 +640,7 @@ Public Class ServerConnection
             tempStr = tempString.Substring(15, 6)
             If (String.CompareOrdinal("******", tempStr) <> 0) Then
                 ' One microsecond is 10 ticks, so "123456" becomes 1,234,560 ticks.
-                microsec = (Int64.Parse(tempStr) * 10)
+                ticks = (Int64.Parse(tempStr) * 10)
             End If
             If (((((((((year < 0)  _
                         OrElse (month < 0))  _
@@ -649,7 +649,7 @@ Public Class ServerConnection
                         OrElse (minute < 0))  _
                         OrElse (minute < 0))  _
                         OrElse (second < 0))  _
-                        OrElse (microsec < 0))  _
+                        OrElse (ticks < 0))  _
                         = true) Then
                 Throw New System.ArgumentOutOfRangeException
             End If
@@ -662,7 +662,7 @@ Public Class ServerConnection
         ' here, from the DateTime constructor.
         initializer = New DateTime(year, month, day, hour, minute, second, 0)
         returnValue = initializer
-        returnValue = returnValue.AddTicks(microsec)
+        returnValue = returnValue.AddTicks(ticks)
         ' The local offset is taken for the parsed date itself, so a daylight-saving offset
         ' applies only to dates that fall inside it.
         Dim utcOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
