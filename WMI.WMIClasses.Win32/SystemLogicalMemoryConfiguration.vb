@@ -277,12 +277,12 @@ Public Class SystemLogicalMemoryConfiguration
 			'Check for the derivation hierarchy to see if the classes derive from the specified class.
 			Dim arrDerivation As Array = CType(theObj("__DERIVATION"), Array)
 			If (Not arrDerivation Is Nothing) Then
-				Dim strClass As Integer = 0
-				For strClass = 0 To arrDerivation.Length - 1
-					If (String.Compare(CType(arrDerivation.GetValue(strClass), String), Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0) Then
+				Dim i As Integer = 0
+				For i = 0 To arrDerivation.Length - 1
+					If (String.Compare(CType(arrDerivation.GetValue(i), String), Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0) Then
 						Return true
 					End If
-				Next strClass
+				Next i
 			End If				
 		end if
 		return false
