@@ -579,8 +579,7 @@ Public Class SystemMemoryResource
         dmtfDateTime = (dmtfDateTime + CType([date].Minute,String).PadLeft(2, Char.Parse("0")))
         dmtfDateTime = (dmtfDateTime + CType([date].Second,String).PadLeft(2, Char.Parse("0")))
         dmtfDateTime = (dmtfDateTime + ".")
-        Dim initializer As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        Dim dtTemp As System.DateTime = initializer
+        Dim dtTemp As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' (ticks * 1000) / 10000 equals ticks / 10, which is microseconds within the second.
         ' The division is integer division and drops the remainder, so 1234567 ticks gives
         ' 123456.
