@@ -583,8 +583,8 @@ Public Class SystemMemoryResource
         ' (ticks * 1000) / 10000 equals ticks / 10, which is microseconds within the second.
         ' The division is integer division and drops the remainder, so 1234567 ticks gives
         ' 123456.
-        Dim microsec As Long = CType((((([date].Ticks - dtTemp.Ticks)*1000)  _
-                    \10000)),Int64)
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks)*1000)  _
+                    \10000)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps at most six digits so the microsecond field stays fixed-width and the total
         ' length stays 25.
