@@ -526,7 +526,7 @@ Public Class SystemMemoryResource
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute, so this turns the local UTC offset into whole
         ' minutes. For example, +2 h is 72,000,000,000 ticks, which gives 120.
-        Dim UTCOffsetInMinutes As Long = CType((tempTimeSpan.Ticks/600000000),Int64)
+        Dim UTCOffsetInMinutes As Long = CType((tempTimeSpan.Ticks/TimeSpan.TicksPerMinute),Int64)
         ' Only the three offset digits are tested for asterisks. If they are "***", no zone
         ' shift is made and the value is returned as parsed.
         tempStr = tempString.Substring(22, 3)
@@ -556,7 +556,7 @@ Public Class SystemMemoryResource
     Public Shared Function ToDmtfDateTime(ByVal [date] As Date) As String
         Dim utcString As String = String.Empty
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim UTCOffsetInMinutes As Long = CType((tempTimeSpan.Ticks/600000000),Int64)
+        Dim UTCOffsetInMinutes As Long = CType((tempTimeSpan.Ticks/TimeSpan.TicksPerMinute),Int64)
         ' The offset field holds only three digits. If the zone offset exceeds 999 minutes,
         ' the value is converted to UTC and written with "+000" instead.
         If (Math.Abs(UTCOffsetInMinutes) > 999) Then
@@ -564,7 +564,7 @@ Public Class SystemMemoryResource
             utcString = "+000"
         Else
             If (tempTimeSpan.Ticks >= 0) Then
-                utcString = String.Concat("+", CType((tempTimeSpan.Ticks/600000000),Int64).ToString.PadLeft(3, Char.Parse("0")))
+                utcString = String.Concat("+", CType((tempTimeSpan.Ticks/TimeSpan.TicksPerMinute),Int64).ToString.PadLeft(3, Char.Parse("0")))
             Else
                 ' Strips the leading minus from the number's text and pads the rest, then puts
                 ' the sign back. For example, -90 becomes "90", then "090", then "-090".
@@ -584,7 +584,7 @@ Public Class SystemMemoryResource
         ' The division is integer division and drops the remainder, so 1234567 ticks gives
         ' 123456.
         Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks)*1000)  _
-                    \10000)
+                    \TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps at most six digits so the microsecond field stays fixed-width and the total
         ' length stays 25.
