@@ -453,7 +453,7 @@ Public Class SystemMemoryResource
         Dim minute As Integer = initializer.Minute
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim dt As System.DateTime = System.DateTime.MinValue
         Dim tempStr As String = String.Empty
@@ -499,7 +499,7 @@ Public Class SystemMemoryResource
             If (String.CompareOrdinal("******", tempStr) <> 0) Then
                 ' One tick is 100 ns, so microseconds times 10 gives ticks. For example,
                 ' 123456 µs becomes 1234560 ticks, which is 0.123456 s.
-                microsec = (Int64.Parse(tempStr)*10)
+                ticks = (Int64.Parse(tempStr)*10)
             End If
             If ((((((((year < 0)  _
                         OrElse (month < 0))  _
@@ -508,7 +508,7 @@ Public Class SystemMemoryResource
                         OrElse (minute < 0))  _
                         OrElse (minute < 0))  _
                         OrElse (second < 0))  _
-                        OrElse (microsec < 0)) Then
+                        OrElse (ticks < 0)) Then
                 Throw New System.ArgumentOutOfRangeException
             End If
         Catch e As System.Exception
@@ -520,7 +520,7 @@ Public Class SystemMemoryResource
         ' own exception.
         initializer = New System.DateTime(year, month, day, hour, minute, second, 0)
         dt = initializer
-        dt = dt.AddTicks(microsec)
+        dt = dt.AddTicks(ticks)
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dt)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
