@@ -257,11 +257,11 @@ Public Class SystemNetworkConnections
         If (theObj Is Nothing = False) AndAlso (String.Compare(CStr(theObj("__CLASS")), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
             Return True
         Else
-            Dim LateBoundObjArray As System.Array = CType(theObj("__DERIVATION"), System.Array)
-            If (LateBoundObjArray Is Nothing = False) Then
+            Dim parentArray As System.Array = CType(theObj("__DERIVATION"), System.Array)
+            If (parentArray Is Nothing = False) Then
                 Dim iCounter As Integer = 0
-                For iCounter = 0 To LateBoundObjArray.Length - 1
-                    If String.Compare(CStr(LateBoundObjArray.GetValue(iCounter)), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0 Then
+                For iCounter = 0 To parentArray.Length - 1
+                    If String.Compare(CStr(parentArray.GetValue(iCounter)), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0 Then
                         Return True
                     End If
                 Next
