@@ -341,8 +341,8 @@ Public Class SystemOperatingSystem
        ''' </summary>
        Private Shared Function ConstructPath(ByVal keyGroupComponent As ManagementPath, ByVal keyPartComponent As ManagementPath) As String
            Dim strPath As String = "root\CimV2:Win32_SystemOperatingSystem"
-           strPath = String.Concat(strPath, String.Concat(".GroupComponent=", Chr(34), keyGroupComponent.ToString.Replace("\", "\\").Replace(Chr(34), "\" & Chr(34)), Chr(34)))
-           strPath = String.Concat(strPath, String.Concat(",PartComponent=", Chr(34), keyPartComponent.ToString.Replace("\", "\\").Replace(Chr(34), "\" & Chr(34)), Chr(34)))
+           strPath = String.Concat(strPath, String.Concat(".GroupComponent=", ControlChars.Quote, keyGroupComponent.ToString.Replace("\", "\\").Replace(ControlChars.Quote, "\" & ControlChars.Quote), ControlChars.Quote))
+           strPath = String.Concat(strPath, String.Concat(",PartComponent=", ControlChars.Quote, keyPartComponent.ToString.Replace("\", "\\").Replace(ControlChars.Quote, "\" & ControlChars.Quote), ControlChars.Quote))
            Return strPath
        End Function
 
