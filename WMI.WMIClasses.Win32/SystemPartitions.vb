@@ -415,13 +415,13 @@ Public Class SystemPartitions
         ' The condition becomes the WHERE clause, and a Nothing property list selects every
         ' property. If the list leaves out GroupComponent or PartComponent, those properties
         ' read as Nothing on the results.
-        Dim clsObject As New ManagementObjectSearcher(mgmtScope, New SelectQuery("Win32_SystemPartitions", condition, selectedProperties))
+        Dim ObjectSearcher As New ManagementObjectSearcher(mgmtScope, New SelectQuery("Win32_SystemPartitions", condition, selectedProperties))
         ' These options always replace any searcher defaults, so results here are always
         ' locatable.
         Dim enumOptions As EnumerationOptions = New EnumerationOptions()
         enumOptions.EnsureLocatable = true
-        clsObject.Options = enumOptions
-        Return New SystemPartitionsCollection(clsObject.Get)
+        ObjectSearcher.Options = enumOptions
+        Return New SystemPartitionsCollection(ObjectSearcher.Get)
     End Function
     
     ' <summary>
