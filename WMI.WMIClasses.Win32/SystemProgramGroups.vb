@@ -386,14 +386,14 @@ Public Class SystemProgramGroups
         ' namespace.
         mgmtPath.ClassName = "Win32_SystemProgramGroups"
         mgmtPath.NamespacePath = "root\CimV2"
-        Dim ObjectSearcher As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim clsObject As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' EnsureLocatable is set only when the caller passes no options. Caller-supplied options
         ' are used exactly as given.
         If (enumOptions Is Nothing) Then
             enumOptions = New System.Management.EnumerationOptions()
             enumOptions.EnsureLocatable = True
         End If
-        Return New SystemProgramGroupsCollection(ObjectSearcher.GetInstances(enumOptions))
+        Return New SystemProgramGroupsCollection(clsObject.GetInstances(enumOptions))
     End Function
 
     '''Used to enumerate all instances of this WMI class
