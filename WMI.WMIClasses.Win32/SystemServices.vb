@@ -328,8 +328,8 @@ Public Class SystemServices
         ' "root\CimV2:Win32_SystemServices.GroupComponent="G",PartComponent="P""; each key
         ' text is quoted, with its backslashes and double quotes escaped.
         Dim strPath As String = "root\CimV2:Win32_SystemServices"
-        strPath = String.Concat(strPath, CType(String.Concat(".GroupComponent=""", keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"),String))
-        strPath = String.Concat(strPath, CType(String.Concat(",PartComponent=""", keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"),String))
+        strPath = String.Concat(strPath, String.Concat(".GroupComponent=""", keyGroupComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
+        strPath = String.Concat(strPath, String.Concat(",PartComponent=""", keyPartComponent.ToString.Replace("\", "\\").Replace("""", "\"""), """"))
         Return strPath
     End Function
     
