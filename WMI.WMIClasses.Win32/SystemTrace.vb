@@ -559,8 +559,7 @@ Public Class SystemTrace
            tmpMgmtClass = New ManagementClass(mgmtScope, tmpPath, Nothing)
            ' CreateInstance returns a ManagementObject, so this wrapper is not embedded. Nothing
            ' is written to WMI until a setter runs with AutoCommit on or CommitObject is called.
-           Dim newObj As SystemTrace = New SystemTrace(tmpMgmtClass.CreateInstance)
-           Return newObj
+           Return New SystemTrace(tmpMgmtClass.CreateInstance)
        End Function
 
        '/// <remarks>
