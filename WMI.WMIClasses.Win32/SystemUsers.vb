@@ -214,8 +214,7 @@ Public Class SystemUsers
 			If Not (curObj("GroupComponent") Is Nothing) Then
 				' Each read builds a new ManagementPath from the reference's string form.
 				' Changing the returned path does not change the association.
-				Dim mgmtTemp As ManagementPath = New ManagementPath((curObj("GroupComponent").ToString))
-				Return mgmtTemp
+				Return New ManagementPath((curObj("GroupComponent").ToString))
 			Else
 				Return Nothing
 			End If
@@ -229,8 +228,7 @@ Public Class SystemUsers
 			If Not (curObj("PartComponent") Is Nothing) Then
 				' Each read builds a new ManagementPath. Returns Nothing when the reference is
 				' absent.
-				Dim mgmtTemp As ManagementPath = New ManagementPath((curObj("PartComponent").ToString))
-				Return mgmtTemp
+				Return New ManagementPath((curObj("PartComponent").ToString))
 			Else
 				Return Nothing
 			End If
