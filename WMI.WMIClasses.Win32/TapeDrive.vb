@@ -1272,7 +1272,7 @@ Public Class TapeDrive
         Dim millisec As Long = 0
         Dim dmtf As String = dmtfDate
         Dim tempDate As DateTime = System.DateTime.MinValue
-        Dim utcString As String = String.Empty
+        Dim tempString As String = String.Empty
         If (dmtf Is Nothing) Then
             Throw New System.ArgumentOutOfRangeException
         End If
@@ -1287,39 +1287,39 @@ Public Class TapeDrive
             Throw New System.ArgumentOutOfRangeException
         End If
         Try 
-            utcString = dmtf.Substring(0, 4)
+            tempString = dmtf.Substring(0, 4)
             ' A field made only of asterisks is a wildcard and leaves the default in place.
             ' Any other content must parse as an integer, or the catch below turns the failure
             ' into ArgumentOutOfRangeException.
-            If ("****" <> utcString) Then
-                year = Int32.Parse(utcString)
+            If ("****" <> tempString) Then
+                year = Int32.Parse(tempString)
             End If
-            utcString = dmtf.Substring(4, 2)
-            If ("**" <> utcString) Then
-                month = Int32.Parse(utcString)
+            tempString = dmtf.Substring(4, 2)
+            If ("**" <> tempString) Then
+                month = Int32.Parse(tempString)
             End If
-            utcString = dmtf.Substring(6, 2)
-            If ("**" <> utcString) Then
-                day = Int32.Parse(utcString)
+            tempString = dmtf.Substring(6, 2)
+            If ("**" <> tempString) Then
+                day = Int32.Parse(tempString)
             End If
-            utcString = dmtf.Substring(8, 2)
-            If ("**" <> utcString) Then
-                hour = Int32.Parse(utcString)
+            tempString = dmtf.Substring(8, 2)
+            If ("**" <> tempString) Then
+                hour = Int32.Parse(tempString)
             End If
-            utcString = dmtf.Substring(10, 2)
-            If ("**" <> utcString) Then
-                minute = Int32.Parse(utcString)
+            tempString = dmtf.Substring(10, 2)
+            If ("**" <> tempString) Then
+                minute = Int32.Parse(tempString)
             End If
-            utcString = dmtf.Substring(12, 2)
-            If ("**" <> utcString) Then
-                second = Int32.Parse(utcString)
+            tempString = dmtf.Substring(12, 2)
+            If ("**" <> tempString) Then
+                second = Int32.Parse(tempString)
             End If
             ' The dot sits at index 14, so the microseconds occupy indexes 15 to 20.
-            utcString = dmtf.Substring(15, 6)
-            If ("******" <> utcString) Then
+            tempString = dmtf.Substring(15, 6)
+            If ("******" <> tempString) Then
                 ' One microsecond is ten 100-nanosecond ticks. The field "500000" becomes
                 ' 5,000,000 ticks, which is half a second.
-                millisec = (Int64.Parse(utcString) * CType(10,Int64))
+                millisec = (Int64.Parse(tempString) * CType(10,Int64))
             End If
             ' Int32.Parse accepts a leading sign, so a field such as "-1" would parse.
             ' Negative components are rejected explicitly here.
@@ -1347,13 +1347,13 @@ Public Class TapeDrive
         Dim UTCOffsetInMinutes As Long = (tempspan.Ticks / 600000000)
         ' Indexes 22 to 24 hold the offset minutes. When they are asterisks, no shift is
         ' applied and the parsed value is returned as local time.
-        utcString = dmtf.Substring(22, 3)
-        If ("***" <> utcString) Then
+        tempString = dmtf.Substring(22, 3)
+        If ("***" <> tempString) Then
             ' Starting one character earlier takes in the sign at index 21, so "+060" parses
             ' to 60 and "-300" parses to -300.
-            utcString = dmtf.Substring(21, 4)
+            tempString = dmtf.Substring(21, 4)
             Try 
-                UTCOffset = Int32.Parse(utcString)
+                UTCOffset = Int32.Parse(tempString)
             Catch e As System.Exception
                 Throw New System.ArgumentOutOfRangeException
             End Try
