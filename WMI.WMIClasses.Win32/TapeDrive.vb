@@ -1269,7 +1269,7 @@ Public Class TapeDrive
         Dim minute As Integer = initializer.Minute
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim millisec As Long = 0
+        Dim ticks As Long = 0
         Dim dmtf As String = dmtfDate
         Dim tempDate As DateTime = System.DateTime.MinValue
         Dim tempString As String = String.Empty
@@ -1319,11 +1319,11 @@ Public Class TapeDrive
             If ("******" <> tempString) Then
                 ' One microsecond is ten 100-nanosecond ticks. The field "500000" becomes
                 ' 5,000,000 ticks, which is half a second.
-                millisec = (Int64.Parse(tempString) * CType(10,Int64))
+                ticks = (Int64.Parse(tempString) * CType(10,Int64))
             End If
             ' Int32.Parse accepts a leading sign, so a field such as "-1" would parse.
             ' Negative components are rejected explicitly here.
-            If ((((((((year < 0) OrElse (month < 0)) OrElse (day < 0)) OrElse (hour < 0)) OrElse (minute < 0)) OrElse (minute < 0)) OrElse (second < 0)) OrElse (millisec < 0)) Then
+            If ((((((((year < 0) OrElse (month < 0)) OrElse (day < 0)) OrElse (hour < 0)) OrElse (minute < 0)) OrElse (minute < 0)) OrElse (second < 0)) OrElse (ticks < 0)) Then
                 Throw New System.ArgumentOutOfRangeException
             End If
         Catch e As System.Exception
@@ -1336,7 +1336,7 @@ Public Class TapeDrive
         ' DateTime constructor throws ArgumentOutOfRangeException for an impossible month, day
         ' or time, which is the same type thrown above.
         tempDate = New DateTime(year, month, day, hour, minute, second, 0)
-        tempDate = tempDate.AddTicks(millisec)
+        tempDate = tempDate.AddTicks(ticks)
         ' The local offset is taken for the parsed date itself, so the daylight-saving rule in
         ' force on that date applies rather than the current one.
         Dim tempspan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
