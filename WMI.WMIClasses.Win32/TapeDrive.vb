@@ -1344,7 +1344,7 @@ Public Class TapeDrive
         Dim UTCOffsetDifferenceInMinutes As Long = 0
         ' A tick is 100 nanoseconds, so 600,000,000 ticks make one minute. An offset of +5:30
         ' is 198,000,000,000 ticks, which gives 330 minutes.
-        Dim UTCOffsetInMinutes As Long = (tempspan.Ticks / 600000000)
+        Dim UTCOffsetInMinutes As Long = (tempspan.Ticks / TimeSpan.TicksPerMinute)
         ' Indexes 22 to 24 hold the offset minutes. When they are asterisks, no shift is
         ' applied and the parsed value is returned as local time.
         tempString = dmtf.Substring(22, 3)
@@ -1374,7 +1374,7 @@ Public Class TapeDrive
         Dim utcString As String = String.Empty
         ' This is the local zone's offset from UTC on the given date, in ticks.
         Dim tempspan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim UTCOffsetInMinutes As Long = (tempspan.Ticks / 600000000)
+        Dim UTCOffsetInMinutes As Long = (tempspan.Ticks / TimeSpan.TicksPerMinute)
         ' The offset field has room for three digits only. An offset beyond 999 minutes in
         ' either direction cannot be written, so the date is converted to UTC and tagged
         ' "+000" instead.
@@ -1385,7 +1385,7 @@ Public Class TapeDrive
             If (tempspan.Ticks >= 0) Then
                 ' Zero and positive offsets are padded to three digits: 60 minutes gives
                 ' "+060" and 330 minutes gives "+330".
-                utcString = String.Concat("+",(tempspan.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                utcString = String.Concat("+",(tempspan.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' The minus sign from ToString is stripped before padding and written back in
                 ' front. This way -60 becomes "-060" and not "0-60".
@@ -1408,7 +1408,7 @@ Public Class TapeDrive
         ' Multiplying ticks by 1000 and dividing by 10000 is the same as dividing ticks by
         ' ten, which gives microseconds. For example, 1,234,560 ticks past the second give
         ' 123,456 microseconds.
-        Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks)*CType(1000,Int64))\CType(10000,Int64))
+        Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks)*CType(1000,Int64))\TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
