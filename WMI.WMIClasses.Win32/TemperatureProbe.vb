@@ -118,7 +118,7 @@ Public Class TemperatureProbe
 
             '''Move to the next item in the collection
             Function MoveNext() As Boolean Implements IEnumerator.MoveNext
-                Return CType(ObjectEnumerator.MoveNext, Boolean)
+                Return ObjectEnumerator.MoveNext
             End Function
 
             '''Resets the iteration
