@@ -1946,8 +1946,7 @@ Public Class TemperatureProbe
         Dim tempMgmtClass As ManagementClass = New ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' ManagementClass.CreateInstance returns a ManagementObject, so the bound constructor
         ' is chosen. The new instance exists only in memory until CommitObject calls Put.
-        Dim NewInst As TemperatureProbe = New TemperatureProbe(tempMgmtClass.CreateInstance)
-        Return NewInst
+        Return New TemperatureProbe(tempMgmtClass.CreateInstance)
     End Function
 
     '''<summary>
