@@ -1447,7 +1447,7 @@ Public Class TemperatureProbe
         Dim minute As Integer = initializer.Minute
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim millisec As Long = 0
+        Dim ticks As Long = 0
         Dim strDmtf As String = dmtfDate
         Dim dateRet As DateTime = System.DateTime.MinValue
         Dim tempString As String = String.Empty
@@ -1494,14 +1494,14 @@ Public Class TemperatureProbe
             End If
             ' Positions 15 to 20 hold microseconds. A tick is 100 ns, so one microsecond is
             ' TicksPerMillisecond / 1000 = 10 ticks. "123456" becomes 1,234,560 ticks, which
-            ' is 123.456 ms. millisec holds ticks, not milliseconds.
+            ' is 123.456 ms.
             tempString = strDmtf.Substring(15, 6)
             If "******" <> tempString Then
-                millisec = Int64.Parse(tempString) * (TimeSpan.TicksPerMillisecond / 1000)
+                ticks = Int64.Parse(tempString) * (TimeSpan.TicksPerMillisecond / 1000)
             End If
             ' Integer.Parse accepts a leading sign, so a field such as "-1" parses. This check
             ' turns it into the same exception as any other bad field.
-            If year < 0 OrElse month < 0 OrElse day < 0 OrElse hour < 0 OrElse minute < 0 OrElse minute < 0 OrElse second < 0 OrElse millisec < 0 Then
+            If year < 0 OrElse month < 0 OrElse day < 0 OrElse hour < 0 OrElse minute < 0 OrElse minute < 0 OrElse second < 0 OrElse ticks < 0 Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -1515,7 +1515,7 @@ Public Class TemperatureProbe
         ' ArgumentOutOfRangeException. Milliseconds are 0 because the sub-second part is added
         ' as ticks on the next line.
         dateRet = (New System.DateTime(year, month, day, hour, minute, second, 0))
-        dateRet = dateRet.AddTicks(millisec)
+        dateRet = dateRet.AddTicks(ticks)
         ' The local offset is taken for the parsed wall-clock value before any shift. Near a
         ' daylight-saving change, it is the offset of that unshifted time.
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateRet)
