@@ -1520,8 +1520,8 @@ Public Class TemperatureProbe
         ' daylight-saving change, it is the offset of that unshifted time.
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dateRet)
         Dim UTCOffset As Integer = 0
-        Dim UTCOffsetInMin As Int64 = 0
-        Dim UTCOffsetDifference As Int64 = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
+        Dim OffsetToBeAdjusted As Int64 = 0
+        Dim OffsetMins As Int64 = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
         ' Only the three digits after the sign are tested for asterisks. When they are
         ' present, the sign is parsed together with them, so "+060" gives 60 and "-300" gives
         ' -300. An all-asterisk offset leaves the time as written, with no zone conversion.
@@ -1536,8 +1536,8 @@ Public Class TemperatureProbe
             ' This shifts from the string's offset to this machine's offset. Example: 10:00
             ' written with +060 on a machine at -300 minutes gives -300 - 60 = -360 minutes,
             ' so the result is 04:00 local time.
-            UTCOffsetInMin = (UTCOffsetDifference - UTCOffset)
-            dateRet = dateRet.AddMinutes(CDbl(UTCOffsetInMin))
+            OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+            dateRet = dateRet.AddMinutes(CDbl(OffsetToBeAdjusted))
         End If
         Return dateRet
     End Function 'ToDateTime
