@@ -1581,14 +1581,14 @@ Public Class TemperatureProbe
         ' Ticks are 100 ns, so ticks * 1000 / TicksPerMillisecond equals ticks / 10, which is
         ' microseconds. For example, 1,234,560 ticks past the second give 123456.
         Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
-        Dim strMillisec As String = microsec.ToString
+        Dim strMicrosec As String = microsec.ToString
         ' Keeps the microsecond field at six characters, so the whole string stays at the 25
         ' characters ToDateTime demands.
-        If strMillisec.Length > 6 Then
-            strMillisec = strMillisec.Substring(0, 6)
+        If strMicrosec.Length > 6 Then
+            strMicrosec = strMicrosec.Substring(0, 6)
         End If
         ' Left padding keeps small values in place: 42 microseconds are written as "000042".
-        dmtfDateTime = dmtfDateTime & strMillisec.PadLeft(6, "0"c)
+        dmtfDateTime = dmtfDateTime & strMicrosec.PadLeft(6, "0"c)
         dmtfDateTime = dmtfDateTime & utcString
         Return dmtfDateTime
     End Function 'ToDmtfDateTime
