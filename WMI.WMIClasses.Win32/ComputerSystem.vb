@@ -254,11 +254,11 @@ Public Class ComputerSystem
         If ((theObj Is Nothing) = False) AndAlso (String.Compare(CStr(theObj("__CLASS")), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
             Return True
         Else
-            Dim relP As System.Array = CType(theObj("__DERIVATION"), System.Array)
-            If ((relP Is Nothing) = False) Then
-                Dim _diCount As Integer = 0
-                For _diCount = 0 To relP.Length - 1
-                    If (String.Compare(CStr(relP.GetValue(_diCount)), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+            Dim parentClasses As System.Array = CType(theObj("__DERIVATION"), System.Array)
+            If ((parentClasses Is Nothing) = False) Then
+                Dim count As Integer = 0
+                For count = 0 To parentClasses.Length - 1
+                    If (String.Compare(CStr(parentClasses.GetValue(count)), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
                         Return True
                     End If
                 Next
@@ -688,7 +688,7 @@ Public Class ComputerSystem
         Dim millisec As Long = 0
         Dim tempString As String = dmtfDate
         Dim returnValue As DateTime = DateTime.MinValue
-        Dim sign As String = String.Empty
+        Dim fieldText As String = String.Empty
         Dim totalMinutes As Integer = 0
         Dim tickOffset As Long = 0
         Dim UTC As Long = 0
@@ -708,36 +708,36 @@ Public Class ComputerSystem
             ' The positions are fixed: 0-3 year, 4-5 month, 6-7 day, 8-9 hour, 10-11 minute,
             ' 12-13 second, 14 the dot, 15-20 microseconds, 21 sign, 22-24 offset minutes. The
             ' character at 14 is never read.
-            sign = tempString.Substring(0, 4)
-            If (sign <> "****") Then
-                year = Int32.Parse(sign)
+            fieldText = tempString.Substring(0, 4)
+            If (fieldText <> "****") Then
+                year = Int32.Parse(fieldText)
             End If
-            sign = tempString.Substring(4, 2)
-            If (sign <> "**") Then
-                month = Int32.Parse(sign)
+            fieldText = tempString.Substring(4, 2)
+            If (fieldText <> "**") Then
+                month = Int32.Parse(fieldText)
             End If
-            sign = tempString.Substring(6, 2)
-            If (sign <> "**") Then
-                day = Int32.Parse(sign)
+            fieldText = tempString.Substring(6, 2)
+            If (fieldText <> "**") Then
+                day = Int32.Parse(fieldText)
             End If
-            sign = tempString.Substring(8, 2)
-            If (sign <> "**") Then
-                hour = Int32.Parse(sign)
+            fieldText = tempString.Substring(8, 2)
+            If (fieldText <> "**") Then
+                hour = Int32.Parse(fieldText)
             End If
-            sign = tempString.Substring(10, 2)
-            If (sign <> "**") Then
-                minute = Int32.Parse(sign)
+            fieldText = tempString.Substring(10, 2)
+            If (fieldText <> "**") Then
+                minute = Int32.Parse(fieldText)
             End If
-            sign = tempString.Substring(12, 2)
-            If (sign <> "**") Then
-                second = Int32.Parse(sign)
+            fieldText = tempString.Substring(12, 2)
+            If (fieldText <> "**") Then
+                second = Int32.Parse(fieldText)
             End If
-            sign = tempString.Substring(15, 6)
-            If (sign <> "******") Then
+            fieldText = tempString.Substring(15, 6)
+            If (fieldText <> "******") Then
                 ' The field holds microseconds, and a tick is a tenth of a microsecond, so the
                 ' factor is 10000 / 1000 = 10. For example "500000" becomes 5,000,000 ticks,
                 ' half a second. Despite its name, millisec holds ticks.
-                millisec = CLng(Int64.Parse(sign) * (System.TimeSpan.TicksPerMillisecond / 1000))
+                millisec = CLng(Int64.Parse(fieldText) * (System.TimeSpan.TicksPerMillisecond / 1000))
             End If
             ' Int32.Parse accepts a leading minus sign, so a field such as "-1" parses.
             ' Negative parts are rejected here instead of reaching the DateTime constructor.
@@ -773,19 +773,19 @@ Public Class ComputerSystem
         returnValue = returnValue.AddTicks(millisec)
         ' The local offset is taken for the parsed wall-clock value before any zone
         ' adjustment. Near a daylight-saving change it is the offset in force at that reading.
-        Dim tickOffsetAttain As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
+        Dim offsetSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
         ' 600,000,000 ticks make one minute, so tickOffset is the local offset in minutes. For
         ' example, a local offset of one hour gives 60.
-        tickOffset = CType((tickOffsetAttain.Ticks / 600000000), Long)
+        tickOffset = CType((offsetSpan.Ticks / 600000000), Long)
         ' Only the three digits are tested for asterisks. When they are wildcards the value is
         ' returned as parsed, with no zone shift at all.
-        sign = tempString.Substring(22, 3)
-        If (sign <> "***") Then
+        fieldText = tempString.Substring(22, 3)
+        If (fieldText <> "***") Then
             ' The sign is read together with the digits so that Int32.Parse yields a signed
             ' minute count. For example "-300" gives -300 and "+060" gives 60.
-            sign = tempString.Substring(21, 4)
+            fieldText = tempString.Substring(21, 4)
             Try
-                totalMinutes = Int32.Parse(sign)
+                totalMinutes = Int32.Parse(fieldText)
             Catch e As Exception
                 Throw New ArgumentOutOfRangeException
             End Try
@@ -803,17 +803,17 @@ Public Class ComputerSystem
         ' and the local UTC offset in minutes. A string made here and parsed back on the same
         ' machine needs no zone shift.
         Dim utcString As String = "+000"
-        Dim tickOffsetAttain As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim tickOffset As Long = CType((tickOffsetAttain.Ticks / 600000000), Long)
+        Dim offsetSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim tickOffset As Long = CType((offsetSpan.Ticks / 600000000), Long)
         ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the
         ' time is converted to UTC and the "+000" default is kept. ToUniversalTime treats date
         ' as local time.
         If (System.Math.Abs(tickOffset) > 999) Then
             [date] = [date].ToUniversalTime
         Else
-            If (tickOffsetAttain.Ticks >= 0) Then
+            If (offsetSpan.Ticks >= 0) Then
                 ' Example: a local offset of one hour is 60 minutes and gives "+060".
-                utcString = ("+" + CType((tickOffsetAttain.Ticks / 600000000), String).PadLeft(3, "0"c))
+                utcString = ("+" + CType((offsetSpan.Ticks / 600000000), String).PadLeft(3, "0"c))
             Else
                 ' The minus sign is dropped from the text of the negative minute count and
                 ' added back ahead of the padded digits. -300 stays "-300" and -60 becomes
