@@ -483,7 +483,7 @@ Public Class ComputerSystem
     Public Property CurrentTimeZone() As Short
         Get
             If (curObj("CurrentTimeZone") Is Nothing) Then
-                Return CType(System.Convert.ToInt16(0), Short)
+                Return System.Convert.ToInt16(0)
             Else
                 Return CType(curObj("CurrentTimeZone"), System.Int16)
             End If
@@ -835,7 +835,7 @@ Public Class ComputerSystem
         Dim dtTemp As DateTime = initializer
         ' Multiplying by 1000 and dividing by TicksPerMillisecond (10000) divides the ticks by
         ' 10, which gives microseconds. For example, 5,000,000 leftover ticks give 500000.
-        Dim microsec As Long = CType(((([date].Ticks - dtTemp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond), Long)
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the microsecond field to at most six characters so the result stays 25 long.
         If (strMicrosec.Length > 6) Then
@@ -1179,7 +1179,7 @@ Public Class ComputerSystem
     Public ReadOnly Property ResetCount() As Short
         Get
             If (curObj("ResetCount") Is Nothing) Then
-                Return CType(System.Convert.ToInt16(0), Short)
+                Return System.Convert.ToInt16(0)
             Else
                 Return CType(curObj("ResetCount"), System.Int16)
             End If
@@ -1204,7 +1204,7 @@ Public Class ComputerSystem
     Public ReadOnly Property ResetLimit() As Short
         Get
             If (curObj("ResetLimit") Is Nothing) Then
-                Return CType(System.Convert.ToInt16(0), Short)
+                Return System.Convert.ToInt16(0)
             Else
                 Return CType(curObj("ResetLimit"), System.Int16)
             End If
