@@ -831,8 +831,7 @@ Public Class ComputerSystem
         dmtfDateTime = (dmtfDateTime + ".")
         ' This is the same moment truncated to whole seconds, so the tick difference below is
         ' the fraction of a second.
-        Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        Dim dtTemp As DateTime = initializer
+        Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Multiplying by 1000 and dividing by TicksPerMillisecond (10000) divides the ticks by
         ' 10, which gives microseconds. For example, 5,000,000 leftover ticks give 500000.
         Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond)
