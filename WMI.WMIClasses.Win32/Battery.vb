@@ -369,7 +369,7 @@ Public Class Battery
         Get
             ' A missing value reads as False, the same as a real False.
             If (curObj("ConfigManagerUserConfig") Is Nothing) Then
-                Return CType(Convert.ToBoolean(0),Boolean)
+                Return Convert.ToBoolean(0)
             Else
                 Return CType(curObj("ConfigManagerUserConfig"),Boolean)
             End If
@@ -456,7 +456,7 @@ Public Class Battery
     Public ReadOnly Property ErrorCleared() As Boolean
         Get
             If (curObj("ErrorCleared") Is Nothing) Then
-                Return CType(Convert.ToBoolean(0),Boolean)
+                Return Convert.ToBoolean(0)
             Else
                 Return CType(curObj("ErrorCleared"),Boolean)
             End If
@@ -699,7 +699,7 @@ Public Class Battery
     Public ReadOnly Property PowerManagementSupported() As Boolean
         Get
             If (curObj("PowerManagementSupported") Is Nothing) Then
-                Return CType(Convert.ToBoolean(0),Boolean)
+                Return Convert.ToBoolean(0)
             Else
                 Return CType(curObj("PowerManagementSupported"),Boolean)
             End If
