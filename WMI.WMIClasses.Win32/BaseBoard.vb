@@ -871,12 +871,12 @@ Public Class BaseBoard
 		' that date and not as of today.
 		Dim tspan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
 		Dim UTCOffset As Integer = 0
-		Dim UTCOffsetDouble As Long = 0
+		Dim OffsetToBeAdjusted As Long = 0
 		' 600,000,000 ticks is one minute (10,000,000 ticks per second times 60), so this is
 		' the local UTC offset in minutes; for example, one hour is 36,000,000,000 ticks,
 		' which gives 60. With Option Strict Off the division is floating point and is rounded
 		' when stored in the Long.
-		Dim OffsetToBeAdjusted As Long = (tspan.Ticks / 600000000)
+		Dim OffsetMins As Long = (tspan.Ticks / 600000000)
 		' Characters 22 to 24 hold the offset minutes. "***" means the string carries no
 		' offset, and the date is then returned as parsed, with no time zone shift.
 		tempString = dmtf.Substring(22, 3)
@@ -892,8 +892,8 @@ Public Class BaseBoard
 			' Shift from the string's own offset to this machine's offset, so the result is
 			' local time. Example: string offset +060 and local offset +120 give 120 - 60 =
 			' 60, so 10:00 at UTC+1 becomes 11:00.
-			UTCOffsetDouble = (OffsetToBeAdjusted - UTCOffset)
-			parsedDate = parsedDate.AddMinutes(UTCOffsetDouble)
+			OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+			parsedDate = parsedDate.AddMinutes(OffsetToBeAdjusted)
 		End If
 		Return parsedDate
 	End Function
