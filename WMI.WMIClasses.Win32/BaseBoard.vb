@@ -908,13 +908,11 @@ Public Class BaseBoard
 		Dim tempString As String = String.Empty
 		Dim tickstring As String = String.Empty
 		Dim UTC As Long = 0
-		Dim UTCShifted As Long = 0
 		Dim tspan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
 		UTC = (tspan.Ticks / 600000000)
-		UTCShifted = UTC
 		' Three digits cannot hold an offset above 999 minutes. In that case the date is
 		' converted to UTC and written with "+000".
-		If (System.Math.Abs(UTCShifted) > 999) Then
+		If (System.Math.Abs(UTC) > 999) Then
 			[date] = [date].ToUniversalTime
 			utcString = "+000"
 		Else
@@ -923,7 +921,7 @@ Public Class BaseBoard
 				' becomes "+060".
 				utcString = String.Concat("+", CStr((tspan.Ticks / 600000000)).PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
 			Else
-				tempString = UTCShifted.ToString
+				tempString = UTC.ToString
 				' The minus sign is stripped from the number before padding and then put back
 				' in front, for example -60 becomes "-060".
 				utcString = String.Concat("-", tempString.Substring(1, (tempString.Length - 1)).PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
