@@ -945,9 +945,9 @@ Public Class BaseBoard
 		Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' Times 1000 divided by 10,000 is the same as dividing by 10, which turns ticks into
 		' microseconds; for example, 1,234,560 ticks gives 123456.
-		Dim ticks As Long = CType(((([date].Ticks - initializer.Ticks) _
+		Dim ticks As Long = ((([date].Ticks - initializer.Ticks) _
 					* 1000) _
-					\ 10000), Long)
+					\ 10000)
 		tickstring = ticks.ToString
 		' The fraction field has room for six digits only. Shorter values are left padded with
 		' zeros on the next line.
