@@ -565,9 +565,7 @@ Public Class AutochkSetting
             Dim i As System.Int32 = index
             Dim lastIndex As System.Int32 = index + ObjectCollection.Count
             While (i < lastIndex)
-                Dim tempObject As System.Management.ManagementObject
-                tempObject = CType(array.GetValue(i), System.Management.ManagementObject)
-                array.SetValue(New AutochkSetting(tempObject), i)
+                array.SetValue(New AutochkSetting(CType(array.GetValue(i), System.Management.ManagementObject)), i)
                 i = (i + 1)
             End While
         End Sub
