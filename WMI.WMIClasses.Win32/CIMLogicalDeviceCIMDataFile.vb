@@ -415,11 +415,11 @@ Public Class CIMLogicalDeviceCIMDataFile
         ' condition is the WQL WHERE text and selectedProperties limits the returned columns.
         ' Nothing for either means no filter or all properties. Properties left out read as
         ' Nothing, so Purpose then reports Unknown and Antecedent or Dependent return Nothing.
-        Dim aolObjectSearcher As ManagementObjectSearcher = New ManagementObjectSearcher(mgmtScope, New System.Management.SelectQuery(CIMLogicalDeviceCIMDataFile.CreatedClassName, condition, selectedProperties))
+        Dim ObjectSearcher As ManagementObjectSearcher = New ManagementObjectSearcher(mgmtScope, New System.Management.SelectQuery(CIMLogicalDeviceCIMDataFile.CreatedClassName, condition, selectedProperties))
         Dim enumOptions As System.Management.EnumerationOptions = New System.Management.EnumerationOptions
         enumOptions.EnsureLocatable = True
-        aolObjectSearcher.Options = enumOptions
-        Return New CIMLogicalDeviceCIMDataFileCollection(aolObjectSearcher.Get)
+        ObjectSearcher.Options = enumOptions
+        Return New CIMLogicalDeviceCIMDataFileCollection(ObjectSearcher.Get)
     End Function
 
     <System.ComponentModel.Browsable(True)> _
