@@ -530,24 +530,24 @@ Public Class ClassicCOMClass
         ' The local UTC offset is taken for the parsed wall-clock time before any adjustment,
         ' so daylight saving follows that date.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtResult)
-        Dim OffsetToBeAdjusted As Int32 = 0
-        Dim OffsetMins As Int64 = 0
-        Dim OffsetToBeAdjustedInTicks As Int64 = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
+        Dim UTCOffset As Int32 = 0
+        Dim OffsetToBeAdjusted As Int64 = 0
+        Dim OffsetMins As Int64 = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         ' Characters 22 to 24 hold the offset in minutes and character 21 holds its sign. When
         ' the digits are all asterisks, the time is left as written with no zone shift.
         tempString = dmtf.Substring(22, 3)
         If (tempString <> "***") Then
             tempString = dmtf.Substring(21, 4)
             Try
-                OffsetToBeAdjusted = Int32.Parse(tempString)
+                UTCOffset = Int32.Parse(tempString)
             Catch ex As Exception
                 Throw New ArgumentOutOfRangeException
             End Try
             ' This shifts the time from the string's zone into local time. For example, with
             ' local offset +60 and a string offset of -300, 60 - (-300) = 360 minutes are
             ' added.
-            OffsetMins = OffsetToBeAdjustedInTicks - OffsetToBeAdjusted
-            dtResult = dtResult.AddMinutes(OffsetMins)
+            OffsetToBeAdjusted = OffsetMins - UTCOffset
+            dtResult = dtResult.AddMinutes(OffsetToBeAdjusted)
         End If
         Return dtResult
     End Function
@@ -556,7 +556,7 @@ Public Class ClassicCOMClass
     ''' Utility: to map a DateTime => DMTF datetime.
     ''' </summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
-        Dim utf As String = String.Empty
+        Dim utcString As String = String.Empty
         ' The offset written into the string is the local zone's offset for this date. The
         ' date is therefore treated as local time.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
@@ -568,16 +568,16 @@ Public Class ClassicCOMClass
         'using a zero offset...
         If (Math.Abs(OffsetMins) > 999) Then
             [date] = [date].ToUniversalTime()
-            utf = "+000"
+            utcString = "+000"
         Else
             If (tickOffset.Ticks >= 0) Then
                 ' For example, an offset of +60 minutes becomes "+060".
-                utf = String.Concat("+", CType((tickOffset.Ticks / TimeSpan.TicksPerMinute), String).PadLeft(3, "0"c))
+                utcString = String.Concat("+", CType((tickOffset.Ticks / TimeSpan.TicksPerMinute), String).PadLeft(3, "0"c))
             Else
                 ' Substring(1) drops the minus sign from the number so that padding applies to
                 ' the digits only. For example, -60 gives "60", then "060", then "-060".
-                utf = OffsetMins.ToString.Substring(1).PadLeft(3, "0"c)
-                utf = String.Concat("-", utf)
+                utcString = OffsetMins.ToString.Substring(1).PadLeft(3, "0"c)
+                utcString = String.Concat("-", utcString)
             End If
         End If
         Dim tempString As String = System.Convert.ToString([date].Year)
@@ -607,7 +607,7 @@ Public Class ClassicCOMClass
             tempString = tempString.Substring(0, 6)
         End If
         dmtfDateTime = String.Concat(dmtfDateTime, tempString.PadLeft(6, "0"c))
-        dmtfDateTime = String.Concat(dmtfDateTime, utf)
+        dmtfDateTime = String.Concat(dmtfDateTime, utcString)
         Return dmtfDateTime
     End Function
 
