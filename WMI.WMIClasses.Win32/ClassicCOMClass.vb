@@ -524,8 +524,7 @@ Public Class ClassicCOMClass
         End Try
         ' Impossible calendar values such as month 13 or day 32 are rejected here by the
         ' DateTime constructor, also as ArgumentOutOfRangeException.
-        Dim tempDateTime As DateTime = New DateTime(year, month, day, hour, minute, second, 0)
-        dtResult = tempDateTime
+        dtResult = New DateTime(year, month, day, hour, minute, second, 0)
         dtResult = dtResult.AddTicks(millisec)
         ' The local UTC offset is taken for the parsed wall-clock time before any adjustment,
         ' so daylight saving follows that date.
@@ -674,8 +673,7 @@ Public Class ClassicCOMClass
             End If
         End If
         Dim mgmtPath As ManagementPath = New ManagementPath
-        Dim ClassName As String = "Win32_ClassicCOMClass"
-        mgmtPath.ClassName = ClassName
+        mgmtPath.ClassName = "Win32_ClassicCOMClass"
         mgmtPath.NamespacePath = "root\CimV2"
         Dim mgmtClass As ManagementClass = New ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' A caller-supplied EnumerationOptions is used unchanged, including its
