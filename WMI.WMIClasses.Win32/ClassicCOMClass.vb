@@ -598,7 +598,7 @@ Public Class ClassicCOMClass
         ' Ticks * 1000 / TicksPerMillisecond is ticks / 10, which is microseconds. For
         ' example, 5000000 ticks gives 500000, written as ".500000". The integer division drops
         ' any remainder below a microsecond.
-        Dim microsec As Int64 = CType((([date].Ticks - initializer.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond), Int64)
+        Dim microsec As Int64 = (([date].Ticks - initializer.Ticks) * 1000 \ TimeSpan.TicksPerMillisecond)
         tempString = microsec.ToString
         ' At most six digits are kept so that the string stays at 25 characters and can be
         ' read back by ToDateTime.
