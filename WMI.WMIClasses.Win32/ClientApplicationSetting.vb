@@ -532,7 +532,7 @@ Public Class ClientApplicationSetting
 
 			' Values the property descriptor would not serialize show as an empty string in
 			' the designer. When context is given, its PropertyDescriptor is dereferenced.
-			If Not(context Is Nothing) AndAlso Not(context.PropertyDescriptor.ShouldSerializeValue(CType(context.Instance, Object))) Then
+			If Not(context Is Nothing) AndAlso Not(context.PropertyDescriptor.ShouldSerializeValue(context.Instance)) Then
 				Return ""
 			End If
                Return baseConverter.ConvertTo(context, culture, value, destinationType)
