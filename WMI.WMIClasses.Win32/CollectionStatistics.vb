@@ -233,8 +233,7 @@ Public Class CollectionStatistics
             ' ManagementPath, so editing the returned path changes nothing until it is
             ' assigned back.
             If (Not (Me.curObj("Collection")) Is Nothing) Then
-                Dim SingleObj As New ManagementPath(Me.curObj("Collection").ToString)
-                Return SingleObj
+                Return New ManagementPath(Me.curObj("Collection").ToString)
             Else
                 Return Nothing
             End If
@@ -258,8 +257,7 @@ Public Class CollectionStatistics
             ' Each read returns a new ManagementPath built from the stored string. Assign it
             ' back through the setter to change the instance.
             If (Not (Me.curObj("Stats")) Is Nothing) Then
-                Dim SingleObj As New ManagementPath(Me.curObj("Stats").ToString)
-                Return SingleObj
+                Return New ManagementPath(Me.curObj("Stats").ToString)
             Else
                 Return Nothing
             End If
@@ -412,7 +410,6 @@ Public Class CollectionStatistics
     Public Shared Overloads Function GetInstances(ByVal mgmtScope As System.Management.ManagementScope, ByVal condition As String, ByVal selectedProperties As String()) As CollectionStatisticsCollection
         Dim tmpEnumOptions As EnumerationOptions
         Dim tmpMgmtObjSearch As ManagementObjectSearcher
-        Dim tmpObjColl As ManagementObjectCollection
         If (mgmtScope Is Nothing) Then
             If (CollectionStatistics.statMgmtScope Is Nothing) Then
                 mgmtScope = New ManagementScope()
@@ -430,8 +427,7 @@ Public Class CollectionStatistics
         ' take caller options.
         tmpEnumOptions.EnsureLocatable = true
         tmpMgmtObjSearch.Options = tmpEnumOptions
-        tmpObjColl = tmpMgmtObjSearch.Get
-        Return New CollectionStatisticsCollection(tmpObjColl)
+        Return New CollectionStatisticsCollection(tmpMgmtObjSearch.Get)
     End Function
     
     <Browsable(true)>  _
