@@ -358,11 +358,11 @@ Public Class COMApplication
 	
 		Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtmDate)
 	
-		Dim OffsetMins As Int32 = 0
+		Dim UTCOffset As Int32 = 0
 		Dim OffsetToBeAdjusted As Int64 = 0
 		' 600,000,000 ticks make one minute, so this is the local UTC offset in minutes at
 		' that date, which depends on daylight saving time.
-		Dim OrgDateInMinutes As Int64 = CType(tickOffset.Ticks / 600000000L, Int64)
+		Dim OffsetMins As Int64 = CType(tickOffset.Ticks / 600000000L, Int64)
 			
 		TempString = dmtfDate.Substring(22, 3)
 	
@@ -371,14 +371,14 @@ Public Class COMApplication
 			' "+060" to 60.
 			TempString = dmtfDate.Substring(21, 4)
 			Try
-				OffsetMins = Int32.Parse(TempString)
+				UTCOffset = Int32.Parse(TempString)
 			Catch e As Exception
 				Throw New System.ArgumentOutOfRangeException()
 			End Try
 			' The result is moved into local time. With a local offset of 120 and a text
 			' offset of +060, 60 minutes are added. With an all-asterisk offset, the time is
 			' returned unchanged.
-			OffsetToBeAdjusted = OrgDateInMinutes - OffsetMins
+			OffsetToBeAdjusted = OffsetMins - UTCOffset
 			dtmDate = dtmDate.AddMinutes(OffsetToBeAdjusted)
 		End If
 	
@@ -391,22 +391,22 @@ Public Class COMApplication
 		' The given DateTime is treated as local time; its offset at that date is what gets
 		' written.
 		Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		Dim OrgDateInMinutes As Int64 = CType(tickOffset.Ticks / 600000000L, Int64)
-		Dim OffsetToBeAdjustedInMinutes As String
+		Dim OffsetMins As Int64 = CType(tickOffset.Ticks / 600000000L, Int64)
+		Dim utcString As String
 	
 		' Only three digits are available for the offset. An offset beyond 999 minutes cannot
 		' be written, so the value is converted to UTC and marked "+000".
-		If Math.Abs(OrgDateInMinutes) > 999 Then
+		If Math.Abs(OffsetMins) > 999 Then
 			[date] = [date].ToUniversalTime()
-			OffsetToBeAdjustedInMinutes = "+000"
+			utcString = "+000"
 		Else
 			If tickOffset.Ticks >= 0 Then
-				OffsetToBeAdjustedInMinutes = "+" + ((tickOffset.Ticks / 600000000L).ToString()).PadLeft(3, "0"C)
+				utcString = "+" + ((tickOffset.Ticks / 600000000L).ToString()).PadLeft(3, "0"C)
 			Else
-				Dim strTemp As String = OrgDateInMinutes.ToString()
+				Dim strTemp As String = OffsetMins.ToString()
 				' The leading minus of the number is removed before padding, so -60 becomes
 				' "-060".
-				OffsetToBeAdjustedInMinutes = "-" + strTemp.Substring(1, strTemp.Length - 1).PadLeft(3, "0"C)
+				utcString = "-" + strTemp.Substring(1, strTemp.Length - 1).PadLeft(3, "0"C)
 			End If
 		End If
 	
@@ -439,7 +439,7 @@ Public Class COMApplication
 	
 		dmtfDateTime += strMicrosec.PadLeft(6, "0"C)
 	
-		dmtfDateTime += OffsetToBeAdjustedInMinutes
+		dmtfDateTime += utcString
 
 		' The result has the same 25-character layout that ToDateTime reads back.
 		Return dmtfDateTime
