@@ -425,11 +425,10 @@ Public Class COMApplication
 		dmtfDateTime += "."
 
 		Dim initializer As System.DateTime = new System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-		Dim dummyDate As System.DateTime = initializer
 	
 		' The ticks beyond whole seconds, divided by 10, give microseconds, e.g. 2500 ticks
 		' become 250 and are padded to "000250".
-		Dim microsec As Int64 = CType((([date].Ticks - dummyDate.Ticks) * 1000L \ 10000), Int64)
+		Dim microsec As Int64 = CType((([date].Ticks - initializer.Ticks) * 1000L \ 10000), Int64)
 	
 		Dim strMicrosec As String = microsec.ToString()
 	
