@@ -428,7 +428,7 @@ Public Class COMApplication
 	
 		' The ticks beyond whole seconds, divided by 10, give microseconds, e.g. 2500 ticks
 		' become 250 and are padded to "000250".
-		Dim microsec As Int64 = CType((([date].Ticks - initializer.Ticks) * 1000L \ 10000), Int64)
+		Dim microsec As Int64 = (([date].Ticks - initializer.Ticks) * 1000L \ 10000)
 	
 		Dim strMicrosec As String = microsec.ToString()
 	
