@@ -266,12 +266,12 @@ Public Class COMClass
 		If theObj Is Nothing OrElse string.Compare(CStr(theObj("__CLASS")), ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) <> 0 Then
 			Dim parents As System.Array = theObj("__DERIVATION")
 			If Not (parents Is Nothing) Then
-				Dim z As Integer
-				For z = 0 To parents.Length - 1
-					If string.Compare(CStr(parents.GetValue(z)), ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0 Then
+				Dim count As Integer
+				For count = 0 To parents.Length - 1
+					If string.Compare(CStr(parents.GetValue(count)), ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0 Then
 						Return True ' One of the parents matched the class name.
 					End If
-				Next z
+				Next count
 			End If
 			Return False ' Neither of class and parents match the class name.
 		End If
@@ -410,10 +410,10 @@ Public Class COMClass
 		Dim dmtfDateTime As New String("*", 25)
 		Dim tempDate As DateTime = DateTime.MinValue
 		tempDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-		Dim ticksToAdd As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) \ 10000),Long) 
-		Dim tempString01 As String = ticksToAdd.ToString
-		If tempString01.Length > 6 Then
-			tempString01 = tempString01.Substring(0, 6)
+		Dim microsec As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) \ 10000),Long) 
+		Dim strMicrosec As String = microsec.ToString
+		If strMicrosec.Length > 6 Then
+			strMicrosec = strMicrosec.Substring(0, 6)
 		End If
 		dmtfDateTime = ([date].Year.ToString.PadLeft(4, "0"c) & [date].Month.ToString.PadLeft(2, "0"c))
 		dmtfDateTime = (dmtfDateTime & [date].Day.ToString.PadLeft(2, "0"c))
@@ -421,7 +421,7 @@ Public Class COMClass
 		dmtfDateTime = (dmtfDateTime & [date].Minute.ToString.PadLeft(2, "0"c))
 		dmtfDateTime = (dmtfDateTime & [date].Second.ToString.PadLeft(2, "0"c))
 		dmtfDateTime = (dmtfDateTime & ".")
-		dmtfDateTime = (dmtfDateTime & tempString01.PadLeft(6, "0"c))
+		dmtfDateTime = (dmtfDateTime & strMicrosec.PadLeft(6, "0"c))
 		dmtfDateTime = (dmtfDateTime & utcString)
 		Return dmtfDateTime
 	End Function
@@ -484,7 +484,7 @@ Public Class COMClass
 		Dim ManagementPath As New System.Management.ManagementPath
 		ManagementPath.ClassName = "Win32_COMClass"
 		ManagementPath.NamespacePath = "root\CimV2"
-		Dim ClassName As New System.Management.ManagementClass(mgmtScope, managementPath, Nothing)
+		Dim clsObject As New System.Management.ManagementClass(mgmtScope, managementPath, Nothing)
 		If enumOptions Is Nothing Then
 			enumOptions = New System.Management.EnumerationOptions
 			' EnsureLocatable makes each returned object carry its path, so it can later be
@@ -492,7 +492,7 @@ Public Class COMClass
 			' as given.
 			enumOptions.EnsureLocatable = True
 		End If
-		Return New COMClassCollection(ClassName.GetInstances(enumOptions))
+		Return New COMClassCollection(clsObject.GetInstances(enumOptions))
 	End Function
 
 	Public Shared Function GetInstances(ByVal mgmtScope As System.Management.ManagementScope, ByVal condition As String) As COMClassCollection
@@ -527,17 +527,17 @@ Public Class COMClass
 	'''</summary>
 	<BrowsableAttribute(True)> _
 	Public Shared Function CreateInstance() As COMClass
-		Dim firstMgmtScope As System.Management.ManagementScope = Nothing
+		Dim mgmtScope As System.Management.ManagementScope = Nothing
 		If (statMgmtScope Is Nothing) Then
-			firstMgmtScope = New System.Management.ManagementScope
-			firstMgmtScope.Path.NamespacePath = CreatedWmiNamespace
+			mgmtScope = New System.Management.ManagementScope
+			mgmtScope.Path.NamespacePath = CreatedWmiNamespace
 		Else
-			firstMgmtScope = statMgmtScope
+			mgmtScope = statMgmtScope
 		End If
-		Dim firstManagementPath As New System.Management.ManagementPath(CreatedClassName)
-		Dim firstClass As New System.Management.ManagementClass(firstMgmtScope, firstManagementPath, Nothing)
+		Dim mgmtPath As New System.Management.ManagementPath(CreatedClassName)
+		Dim tmpMgmtClass As New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
 		' The new instance exists only in memory until CommitObject writes it with Put.
-		Return New COMClass(firstClass.CreateInstance)
+		Return New COMClass(tmpMgmtClass.CreateInstance)
 	End Function
 
 	<BrowsableAttribute(True)> _
