@@ -342,7 +342,7 @@ Public Class COMClass
 			If "******" <> tempStr Then
 				' Multiplying by 10 turns microseconds into ticks of 100 ns, so "000250"
 				' becomes 2500 ticks, which is 250 microseconds.
-				microsecond = CType(Int64.Parse(tempStr) * 10,Long) 
+				microsecond = Int64.Parse(tempStr) * 10 
 			End If
 			If (((((year < 0) OrElse (month < 0)) OrElse (day < 0)) OrElse (hour < 0)) OrElse ((minute < 0) OrElse (minute < 0))) OrElse ((second < 0) OrElse (microsecond < 0)) Then
 				Throw New System.ArgumentOutOfRangeException
@@ -410,7 +410,7 @@ Public Class COMClass
 		Dim dmtfDateTime As New String("*", 25)
 		Dim tempDate As DateTime = DateTime.MinValue
 		tempDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-		Dim microsec As Long = CType(((([date].Ticks - tempDate.Ticks) * 1000) \ 10000),Long) 
+		Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ 10000) 
 		Dim strMicrosec As String = microsec.ToString
 		If strMicrosec.Length > 6 Then
 			strMicrosec = strMicrosec.Substring(0, 6)
