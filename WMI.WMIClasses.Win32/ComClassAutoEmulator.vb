@@ -309,8 +309,7 @@ Public Class ComClassAutoEmulator
             ' The reference is stored as a path string and parsed into a ManagementPath. When the
             ' property is null, Nothing is returned.
             If Not curObj.Item("NewVersion") Is Nothing Then
-                Dim singleNewVersion As New System.Management.ManagementPath(curObj.Item("NewVersion").ToString())
-                Return singleNewVersion
+                Return New System.Management.ManagementPath(curObj.Item("NewVersion").ToString())
             Else
                 Return Nothing
             End If
@@ -330,8 +329,7 @@ Public Class ComClassAutoEmulator
             ' Same rule as NewVersion: a null property gives Nothing, otherwise the string is
             ' parsed as a path.
             If Not curObj.Item("OldVersion") Is Nothing Then
-                Dim singleOldVersion As New System.Management.ManagementPath(curObj.Item("OldVersion").ToString())
-                Return singleOldVersion
+                Return New System.Management.ManagementPath(curObj.Item("OldVersion").ToString())
             Else
                 Return Nothing
             End If
