@@ -397,7 +397,7 @@ Public Class ComponentCategory
 
         Dim microsec As Long = 0
         Dim UTC As Long
-        Dim hourDifference As Integer
+        Dim UTCOffset As Integer
         Dim minuteDifference As Long
         Dim tempString As String = String.Empty
         Dim tempTimeStamp As System.DateTime = System.DateTime.MinValue
@@ -474,7 +474,7 @@ Public Class ComponentCategory
 
         tempTimeStamp = tempTimeStamp.AddTicks(microsec)
         timespan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempTimeStamp)
-        hourDifference = 0
+        UTCOffset = 0
         UTC = 0
         ' GetUtcOffset is measured at the parsed timestamp, so the daylight saving rule for
         ' that date applies rather than today's. Dividing ticks by 600000000 gives whole
@@ -488,7 +488,7 @@ Public Class ComponentCategory
             ' value is returned as local time with no shift.
             tempString = dmtfDate.Substring(21, 4)
             Try
-                hourDifference = Integer.Parse(tempString)
+                UTCOffset = Integer.Parse(tempString)
             Catch e As Exception
                 Throw New ArgumentOutOfRangeException()
             End Try
@@ -496,7 +496,7 @@ Public Class ComponentCategory
             ' This moves the value from the string's own offset to the local offset. For
             ' example, with local offset +120 and string offset +060, UTC is 60 and an hour is
             ' added. With local +060 and string -300, 360 minutes are added.
-            UTC = minuteDifference - hourDifference
+            UTC = minuteDifference - UTCOffset
             tempTimeStamp = tempTimeStamp.AddMinutes(UTC)
         End If
 
