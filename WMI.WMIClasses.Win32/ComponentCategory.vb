@@ -385,8 +385,6 @@ Public Class ComponentCategory
     ''' (the latter being for unknown timezone).
     '''</summary>
     Public Shared Function ToDateTime(ByVal dmtfDate As String) As System.DateTime
-        Dim theDate As System.DateTime
-
         Dim iYear As Integer = System.DateTime.MinValue.Year
         Dim sMonth As Integer = System.DateTime.MinValue.Month
         Dim sDay As Integer = System.DateTime.MinValue.Day
@@ -469,8 +467,7 @@ Public Class ComponentCategory
 
         ' A field that parses but is out of calendar range, such as month 13, fails here in
         ' the DateTime constructor rather than inside the Try above.
-        theDate = New DateTime(iYear, sMonth, sDay, sHour, sMinute, sSecond, 0)
-        tempTimeStamp = theDate
+        tempTimeStamp = New DateTime(iYear, sMonth, sDay, sHour, sMinute, sSecond, 0)
 
         tempTimeStamp = tempTimeStamp.AddTicks(microsec)
         timespan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempTimeStamp)
@@ -713,8 +710,7 @@ Public Class ComponentCategory
         Dim mgmtPath As New System.Management.ManagementPath(CreatedClassName)
         Dim ObjClass As New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' The new instance exists only locally until CommitObject calls Put.
-        Dim theObject As System.Management.ManagementObject = ObjClass.CreateInstance()
-        Return new ComponentCategory(theObject)
+        Return new ComponentCategory(ObjClass.CreateInstance())
     End Function
 
     '''<summary>
