@@ -450,7 +450,7 @@ Public Class ComponentCategory
                 ' Six fraction digits are microseconds, and one microsecond is 10 ticks. For
                 ' example, "500000" becomes 5,000,000 ticks, which is half a second. All
                 ' asterisks leave the fraction at zero.
-                microsec = CLng(Long.Parse(tempString) * 10)
+                microsec = Long.Parse(tempString) * 10
             End If
 
             ' Integer.Parse accepts a leading sign, so a field such as "-1" parses. That case
@@ -554,7 +554,7 @@ Public Class ComponentCategory
         tempTimeStamp = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' This takes the sub-second remainder in ticks and divides by 10 to get microseconds.
         ' For example, 5,000,000 ticks becomes 500000.
-        microsec = CLng((([date].Ticks - tempTimeStamp.Ticks) * 1000) \ 10000)
+        microsec = (([date].Ticks - tempTimeStamp.Ticks) * 1000) \ 10000
         tempString = microsec.ToString()
         If tempString.Length > 6 Then
             tempString = tempString.Substring(0, 6)
