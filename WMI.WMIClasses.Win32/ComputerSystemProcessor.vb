@@ -325,7 +325,7 @@ Public Class ComputerSystemProcessor
         Dim mgmtPath As System.Management.ManagementPath = New System.Management.ManagementPath
         mgmtPath.ClassName = "Win32_ComputerSystemProcessor"
         mgmtPath.NamespacePath = "root\CimV2"
-        Dim ocObjectSearcher As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim clsObject As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' EnsureLocatable is only set on options built here. Options passed by the caller are
         ' used unchanged.
         If (enumOptions Is Nothing) Then
@@ -334,7 +334,7 @@ Public Class ComputerSystemProcessor
             ' which Path, CommitObject and Delete depend on.
             enumOptions.EnsureLocatable = true
         End If
-        Return New ComputerSystemProcessorCollection(ocObjectSearcher.GetInstances(enumOptions))
+        Return New ComputerSystemProcessorCollection(clsObject.GetInstances(enumOptions))
     End Function
     
     Public Shared Function GetInstances(ByVal mgmtScope As System.Management.ManagementScope, ByVal condition As String) As ComputerSystemProcessorCollection 
@@ -377,10 +377,10 @@ Public Class ComputerSystemProcessor
             mgmtScope = statMgmtScope
         End If
         Dim mgmtPath As System.Management.ManagementPath = New System.Management.ManagementPath(CreatedClassName)
-        Dim ocObjectSearcher As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim clsObject As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' CreateInstance returns a ManagementObject, so the bound-object constructor is chosen
         ' and the result is not embedded. Nothing is stored until CommitObject calls Put.
-        Dim newObj As ComputerSystemProcessor = New ComputerSystemProcessor(ocObjectSearcher.CreateInstance)
+        Dim newObj As ComputerSystemProcessor = New ComputerSystemProcessor(clsObject.CreateInstance)
         Return newObj
     End Function
     
