@@ -359,8 +359,7 @@ Public Class ComputerSystemProcessor
                 mgmtScope = statMgmtScope
             End If
         End If
-        Dim objectQuery As System.Management.ObjectQuery = New System.Management.SelectQuery("Win32_ComputerSystemProcessor", condition, selectedProperties)
-        Dim objectSearcher As System.Management.ManagementObjectSearcher = New System.Management.ManagementObjectSearcher(mgmtScope, objectQuery)
+        Dim objectSearcher As System.Management.ManagementObjectSearcher = New System.Management.ManagementObjectSearcher(mgmtScope, New System.Management.SelectQuery("Win32_ComputerSystemProcessor", condition, selectedProperties))
         Dim enumOptions As System.Management.EnumerationOptions = New System.Management.EnumerationOptions
         enumOptions.EnsureLocatable = true
         objectSearcher.Options = enumOptions
@@ -380,8 +379,7 @@ Public Class ComputerSystemProcessor
         Dim clsObject As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' CreateInstance returns a ManagementObject, so the bound-object constructor is chosen
         ' and the result is not embedded. Nothing is stored until CommitObject calls Put.
-        Dim newObj As ComputerSystemProcessor = New ComputerSystemProcessor(clsObject.CreateInstance)
-        Return newObj
+        Return New ComputerSystemProcessor(clsObject.CreateInstance)
     End Function
     
     <BrowsableAttribute(true)>  _
