@@ -256,8 +256,7 @@ Public Class ControllerHasHub
             If (Not (curObj("Antecedent")) Is Nothing) Then
                 ' A new ManagementPath is parsed from the stored reference string on every read,
                 ' so editing the returned path never changes this object.
-                Dim tmpPath As ManagementPath = New ManagementPath(curObj("Antecedent").ToString)
-                Return tmpPath
+                Return New ManagementPath(curObj("Antecedent").ToString)
             Else
                 Return Nothing
             End If
@@ -270,8 +269,7 @@ Public Class ControllerHasHub
     Public ReadOnly Property Dependent() As ManagementPath
         Get
             If (Not (curObj("Dependent")) Is Nothing) Then
-                Dim tmpPath As ManagementPath = New ManagementPath(curObj("Dependent").ToString)
-                Return tmpPath
+                Return New ManagementPath(curObj("Dependent").ToString)
             Else
                 Return Nothing
             End If
