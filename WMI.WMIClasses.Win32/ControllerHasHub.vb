@@ -299,7 +299,7 @@ Public Class ControllerHasHub
     Public ReadOnly Property NegotiatedDataWidth() As UInt32
         Get
             If (curObj("NegotiatedDataWidth") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInt32)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return CType(curObj("NegotiatedDataWidth"),UInt32)
             End If
@@ -330,7 +330,7 @@ Public Class ControllerHasHub
     Public ReadOnly Property NegotiatedSpeed() As UInt64
         Get
             If (curObj("NegotiatedSpeed") Is Nothing) Then
-                Return CType(System.Convert.ToUInt64(0),UInt64)
+                Return System.Convert.ToUInt64(0)
             Else
                 ' The value is in bits per second, so 480000000 means 480 Mbit/s.
                 Return CType(curObj("NegotiatedSpeed"),UInt64)
@@ -360,7 +360,7 @@ Public Class ControllerHasHub
     Public ReadOnly Property NumberOfHardResets() As UInt32
         Get
             If (curObj("NumberOfHardResets") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInt32)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return CType(curObj("NumberOfHardResets"),UInt32)
             End If
@@ -389,7 +389,7 @@ Public Class ControllerHasHub
     Public ReadOnly Property NumberOfSoftResets() As UInt32
         Get
             If (curObj("NumberOfSoftResets") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInt32)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return CType(curObj("NumberOfSoftResets"),UInt32)
             End If
