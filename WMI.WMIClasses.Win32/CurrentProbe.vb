@@ -520,7 +520,7 @@ Public Class CurrentProbe
 			If (Not (curObj("InstallDate")) Is Nothing) Then
 				Return ToDateTime(CType(curObj("InstallDate"),String))
 			Else
-				Return CType(System.DateTime.MinValue,DateTime)
+				Return System.DateTime.MinValue
 			End If
 		End Get
 	End Property
@@ -1334,9 +1334,9 @@ Public Class CurrentProbe
 		' Sub-second ticks times 1000, divided by 10,000 ticks per millisecond, equals ticks
 		' divided by ten, which is microseconds. The integer division drops the remainder, so
 		' a remainder of 1,234,567 ticks is written as 123456.
-		Dim microsec As Long = CType(((([date].Ticks - initialValue.Ticks) _
+		Dim microsec As Long = ((([date].Ticks - initialValue.Ticks) _
 						* 1000)  _
-						\ TimeSpan.TicksPerMillisecond),Long)
+						\ TimeSpan.TicksPerMillisecond)
 		Dim strMicrosec As String = microsec.ToString
 		' The microsecond field must be six characters for the result to stay at 25. A longer
 		' value is cut to its first six digits, and a shorter one is left-padded with zeros,
@@ -1376,9 +1376,9 @@ Public Class CurrentProbe
 			ret = (ret + second.ToString.PadLeft(2, "0"c))
 			ret = (ret + ".")
 			initialValue = New DateTime(DateTmp.Year, DateTmp.Month, DateTmp.Day, DateTmp.Hour, DateTmp.Minute, DateTmp.Second, 0)
-			microsec = CType((((DateTmp.Ticks - initialValue.Ticks) _
+			microsec = (((DateTmp.Ticks - initialValue.Ticks) _
 							* 1000)  _
-							\ TimeSpan.TicksPerMillisecond),Long)
+							\ TimeSpan.TicksPerMillisecond)
 			strMicrosec = microsec.ToString
 			If (strMicrosec.Length > 6) Then
 				strMicrosec = strMicrosec.Substring(0, 6)
