@@ -391,9 +391,9 @@ Public Class DCOMApplication
         Dim ticks As Long = 0
         Dim dmtf As String = dmtfDate
         Dim tempDate As System.DateTime = System.DateTime.MinValue
-        Dim space As String
-        Dim exJ As Exception
-        space = String.Empty
+        Dim tempString As String
+        Dim caughtException As Exception
+        tempString = String.Empty
         If ((dmtf Is Nothing) = true) Then
             Throw New System.ArgumentOutOfRangeException
         End If
@@ -404,34 +404,34 @@ Public Class DCOMApplication
             Throw New System.ArgumentOutOfRangeException
         End If
         Try 
-            space = dmtf.Substring(0, 4)
-            If (Not (space = "****") = true) Then
-                year = Integer.Parse(space)
+            tempString = dmtf.Substring(0, 4)
+            If (Not (tempString = "****") = true) Then
+                year = Integer.Parse(tempString)
             End If
-            space = dmtf.Substring(4, 2)
-            If (Not (space = "**") = true) Then
-                month = Integer.Parse(space)
+            tempString = dmtf.Substring(4, 2)
+            If (Not (tempString = "**") = true) Then
+                month = Integer.Parse(tempString)
             End If
-            space = dmtf.Substring(6, 2)
-            If (Not (space = "**") = true) Then
-                day = Integer.Parse(space)
+            tempString = dmtf.Substring(6, 2)
+            If (Not (tempString = "**") = true) Then
+                day = Integer.Parse(tempString)
             End If
-            space = dmtf.Substring(8, 2)
-            If (Not (space = "**") = true) Then
-                hour = Integer.Parse(space)
+            tempString = dmtf.Substring(8, 2)
+            If (Not (tempString = "**") = true) Then
+                hour = Integer.Parse(tempString)
             End If
-            space = dmtf.Substring(10, 2)
-            If (Not (space = "**") = true) Then
-                minute = Integer.Parse(space)
+            tempString = dmtf.Substring(10, 2)
+            If (Not (tempString = "**") = true) Then
+                minute = Integer.Parse(tempString)
             End If
-            space = dmtf.Substring(12, 2)
-            If (Not (space = "**") = true) Then
-                second = Integer.Parse(space)
+            tempString = dmtf.Substring(12, 2)
+            If (Not (tempString = "**") = true) Then
+                second = Integer.Parse(tempString)
             End If
-            space = dmtf.Substring(15, 6)
-            If (Not (space = "******") = true) Then
+            tempString = dmtf.Substring(15, 6)
+            If (Not (tempString = "******") = true) Then
                 ' One microsecond is ten ticks, so a field of 000250 adds 2,500 ticks.
-                ticks = (Long.Parse(space) * 10)
+                ticks = (Long.Parse(tempString) * 10)
             End If
             If (((year < 0) _
                         OrElse ((month < 0) _
@@ -443,7 +443,7 @@ Public Class DCOMApplication
                 Throw New System.ArgumentOutOfRangeException
             End If
         Catch e As System.Exception
-            exJ = e
+            caughtException = e
             Throw New System.ArgumentOutOfRangeException
         End Try
         ' This sits outside the Try, so an out-of-range field such as month 13 is rejected by
@@ -451,29 +451,29 @@ Public Class DCOMApplication
         tempDate = New System.DateTime(year, month, day, hour, minute, second, 0)
         tempDate = tempDate.AddTicks(ticks)
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
-        Dim tempOffset As Integer = 0
-        Dim tempOffsetMins As Long = 0
+        Dim utcOffset As Integer = 0
+        Dim offsetToBeAdjusted As Long = 0
         ' 600000000 ticks is one minute. Long divided by Long gives a Double in VB, and with
         ' Option Strict Off it is rounded back to a Long here, so the local offset is in whole
         ' minutes.
-        Dim tmpOffset As Long = (tempTimeSpan.Ticks / 600000000)
-        space = dmtf.Substring(22, 3)
+        Dim offsetMins As Long = (tempTimeSpan.Ticks / 600000000)
+        tempString = dmtf.Substring(22, 3)
         ' An offset of "***" means none was recorded, and the value is returned as written,
         ' without shifting. Otherwise the sign at index 21 is parsed together with the digits,
         ' so "-300" becomes -300.
-        If (Not (space = "***") = true) Then
-            space = dmtf.Substring(21, 4)
+        If (Not (tempString = "***") = true) Then
+            tempString = dmtf.Substring(21, 4)
             Try 
-                tempOffset = Integer.Parse(space)
+                utcOffset = Integer.Parse(tempString)
             Catch e As System.Exception
-                exJ = e
+                caughtException = e
                 Throw New System.ArgumentOutOfRangeException
             End Try
             ' Moves the value from the stored offset to the local one. With local +120 and
             ' stored +060, 60 minutes are added; with local +000 and stored -300, 300 minutes
             ' are added.
-            tempOffsetMins = (tmpOffset - tempOffset)
-            tempDate = tempDate.AddMinutes(tempOffsetMins)
+            offsetToBeAdjusted = (offsetMins - utcOffset)
+            tempDate = tempDate.AddMinutes(offsetToBeAdjusted)
         End If
         Return tempDate
     End Function
