@@ -397,8 +397,7 @@ Public Class DCOMApplicationAccessAllowedSetting
             mgmtScope = DCOMApplicationAccessAllowedSetting.statMgmtScope
         End If
         Dim mgmtPath As New ManagementPath(DCOMApplicationAccessAllowedSetting.CreatedClassName)
-        Dim newObj As New DCOMApplicationAccessAllowedSetting(New ManagementClass(mgmtScope, mgmtPath, Nothing).CreateInstance)
-        Return newObj
+        Return New DCOMApplicationAccessAllowedSetting(New ManagementClass(mgmtScope, mgmtPath, Nothing).CreateInstance)
     End Function
 
     <Browsable(true)> _
