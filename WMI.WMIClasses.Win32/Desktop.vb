@@ -943,8 +943,7 @@ Public Class Desktop
         Dim tmpMgmtClass As New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' CreateInstance returns a ManagementObject, so the bound-object constructor is
         ' chosen, not the embedded one, and Path, Scope and CommitObject work on the result.
-        Dim ret As Desktop = New Desktop(tmpMgmtClass.CreateInstance())
-        Return ret
+        Return New Desktop(tmpMgmtClass.CreateInstance())
     End Function
     
     <Browsable(true)>  _
