@@ -332,7 +332,7 @@ Public Class DeviceBus
         Dim mgmtPath As ManagementPath = New ManagementPath
         mgmtPath.ClassName = "Win32_DeviceBus"
         mgmtPath.NamespacePath = CreatedWmiNamespace
-        Dim ctrlObject As ManagementClass = New ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim clsObject As ManagementClass = New ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' EnsureLocatable is set only when the caller passes no options. Caller-supplied
         ' options are used exactly as given.
         If (enumOptions Is Nothing) Then
@@ -341,7 +341,7 @@ Public Class DeviceBus
             ' instance, so returned objects carry a path usable by CommitObject and Delete.
             enumOptions.EnsureLocatable = true
         End If
-        Return New DeviceBusCollection(ctrlObject.GetInstances(enumOptions))
+        Return New DeviceBusCollection(clsObject.GetInstances(enumOptions))
     End Function
     
     Public Shared Function GetInstances(mgmtScope As ManagementScope, condition As String) As DeviceBusCollection
@@ -384,9 +384,9 @@ Public Class DeviceBus
             mgmtScope = statMgmtScope
         End If
         Dim mgmtPath As ManagementPath = New ManagementPath(CreatedClassName)
-        Dim ctrlObject As ManagementClass = New ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim clsObject As ManagementClass = New ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' The new instance exists only in memory until CommitObject writes it with Put.
-        Return New DeviceBus(ctrlObject.CreateInstance)
+        Return New DeviceBus(clsObject.CreateInstance)
     End Function
     
     <BrowsableAttribute(true)> _
