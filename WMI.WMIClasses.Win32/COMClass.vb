@@ -449,9 +449,7 @@ Public Class COMClass
 	End Sub
 
 	Private Shared Function ConstructPath() As String
-		Dim strPath As String
-		strPath = "root\CimV2:Win32_COMClass"
-		Return strPath
+		Return "root\CimV2:Win32_COMClass"
 	End Function
 
 	Public Shared Function GetInstances() As COMClassCollection
