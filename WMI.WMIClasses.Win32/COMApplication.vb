@@ -467,8 +467,7 @@ Public Class COMApplication
 
 	' Different overloads of GetInstances() help in enumerating instances of the WMI class.
 	Private Shared Function ConstructPath() As String
-		Dim strPath As String = "root\CimV2:" + "Win32_COMApplication"
-		Return strPath
+		Return "root\CimV2:" + "Win32_COMApplication"
 	End Function
 
 	Public Shared Function GetInstances() As COMApplicationCollection
