@@ -500,9 +500,7 @@ Public Class DeviceChangeEvent
     '''Private method to to construct the path of WMI class
     '''</summary>
     Private Shared Function ConstructPath() As String
-        Dim strPath As String
-        strPath = "root\CimV2:Win32_DeviceChangeEvent"
-        Return strPath
+        Return "root\CimV2:Win32_DeviceChangeEvent"
     End Function
     
     '''<summary>
