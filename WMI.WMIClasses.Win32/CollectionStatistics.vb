@@ -338,9 +338,7 @@ Public Class CollectionStatistics
     
     '''This method returns the object path of the class
     Private Shared Function ConstructPath() As String
-        Dim strPath As String = "root\CimV2:Win32_CollectionStatistics"
-        
-        Return strPath
+        Return "root\CimV2:Win32_CollectionStatistics"
     End Function
     
     '''This static method is used to find all instances of the class on the specified scope.
