@@ -356,8 +356,7 @@ Public Class ComputerSystemEvent
     End Sub
     
     Private Shared Function ConstructPath() As String
-        Dim Path As String = "root\CimV2:Win32_ComputerSystemEvent"
-        Return Path
+        Return "root\CimV2:Win32_ComputerSystemEvent"
     End Function
     
     Public Shared Function GetInstances() As ComputerSystemEventCollection
