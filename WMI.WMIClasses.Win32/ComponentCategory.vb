@@ -386,11 +386,11 @@ Public Class ComponentCategory
     '''</summary>
     Public Shared Function ToDateTime(ByVal dmtfDate As String) As System.DateTime
         Dim iYear As Integer = System.DateTime.MinValue.Year
-        Dim sMonth As Integer = System.DateTime.MinValue.Month
-        Dim sDay As Integer = System.DateTime.MinValue.Day
-        Dim sHour As Integer = System.DateTime.MinValue.Hour
-        Dim sMinute As Integer = System.DateTime.MinValue.Minute
-        Dim sSecond As Integer = System.DateTime.MinValue.Second
+        Dim iMonth As Integer = System.DateTime.MinValue.Month
+        Dim iDay As Integer = System.DateTime.MinValue.Day
+        Dim iHour As Integer = System.DateTime.MinValue.Hour
+        Dim iMinute As Integer = System.DateTime.MinValue.Minute
+        Dim iSecond As Integer = System.DateTime.MinValue.Second
         Dim timespan As System.TimeSpan
 
         Dim microsec As Long = 0
@@ -422,27 +422,27 @@ Public Class ComponentCategory
 
             tempString = dmtfDate.Substring(4, 2)
             If "**" <> tempString Then
-                sMonth = Integer.Parse(tempString)
+                iMonth = Integer.Parse(tempString)
             End If
 
             tempString = dmtfDate.Substring(6, 2)
             If "**" <> tempString Then
-                sDay = Integer.Parse(tempString)
+                iDay = Integer.Parse(tempString)
             End If
 
             tempString = dmtfDate.Substring(8, 2)
             If "**" <> tempString Then
-                sHour = Integer.Parse(tempString)
+                iHour = Integer.Parse(tempString)
             End If
 
             tempString = dmtfDate.Substring(10, 2)
             If "**" <> tempString Then
-                sMinute = Integer.Parse(tempString)
+                iMinute = Integer.Parse(tempString)
             End If
 
             tempString = dmtfDate.Substring(12, 2)
             If "**" <> tempString Then
-                sSecond = Integer.Parse(tempString)
+                iSecond = Integer.Parse(tempString)
             End If
 
             tempString = dmtfDate.Substring(15, 6)
@@ -455,8 +455,8 @@ Public Class ComponentCategory
 
             ' Integer.Parse accepts a leading sign, so a field such as "-1" parses. That case
             ' is rejected here.
-            If (iYear < 0) Or (sMonth < 0) Or (sDay < 0) Or (sHour < 0) Or (sMinute < 0) _
-                Or (sMinute < 0) Or (sSecond < 0) Or (microsec < 0) Then
+            If (iYear < 0) Or (iMonth < 0) Or (iDay < 0) Or (iHour < 0) Or (iMinute < 0) _
+                Or (iMinute < 0) Or (iSecond < 0) Or (microsec < 0) Then
                 Throw New ArgumentOutOfRangeException()
             End If
         Catch e As Exception
@@ -467,7 +467,7 @@ Public Class ComponentCategory
 
         ' A field that parses but is out of calendar range, such as month 13, fails here in
         ' the DateTime constructor rather than inside the Try above.
-        tempTimeStamp = New DateTime(iYear, sMonth, sDay, sHour, sMinute, sSecond, 0)
+        tempTimeStamp = New DateTime(iYear, iMonth, iDay, iHour, iMinute, iSecond, 0)
 
         tempTimeStamp = tempTimeStamp.AddTicks(microsec)
         timespan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempTimeStamp)
