@@ -876,7 +876,7 @@ Public Class BaseBoard
 		' the local UTC offset in minutes; for example, one hour is 36,000,000,000 ticks,
 		' which gives 60. With Option Strict Off the division is floating point and is rounded
 		' when stored in the Long.
-		Dim OffsetMins As Long = (tspan.Ticks / 600000000)
+		Dim OffsetMins As Long = (tspan.Ticks / System.TimeSpan.TicksPerMinute)
 		' Characters 22 to 24 hold the offset minutes. "***" means the string carries no
 		' offset, and the date is then returned as parsed, with no time zone shift.
 		tempString = dmtf.Substring(22, 3)
@@ -909,7 +909,7 @@ Public Class BaseBoard
 		Dim tickstring As String = String.Empty
 		Dim UTC As Long = 0
 		Dim tspan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		UTC = (tspan.Ticks / 600000000)
+		UTC = (tspan.Ticks / System.TimeSpan.TicksPerMinute)
 		' Three digits cannot hold an offset above 999 minutes. In that case the date is
 		' converted to UTC and written with "+000".
 		If (System.Math.Abs(UTC) > 999) Then
@@ -919,7 +919,7 @@ Public Class BaseBoard
 			If (tspan.Ticks >= 0) Then
 				' A positive offset is zero padded to three digits, for example 60 minutes
 				' becomes "+060".
-				utcString = String.Concat("+", CStr((tspan.Ticks / 600000000)).PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
+				utcString = String.Concat("+", CStr((tspan.Ticks / System.TimeSpan.TicksPerMinute)).PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
 			Else
 				tempString = UTC.ToString
 				' The minus sign is stripped from the number before padding and then put back
@@ -947,7 +947,7 @@ Public Class BaseBoard
 		' microseconds; for example, 1,234,560 ticks gives 123456.
 		Dim ticks As Long = ((([date].Ticks - initializer.Ticks) _
 					* 1000) _
-					\ 10000)
+					\ System.TimeSpan.TicksPerMillisecond)
 		tickstring = ticks.ToString
 		' The fraction field has room for six digits only. Shorter values are left padded with
 		' zeros on the next line.
