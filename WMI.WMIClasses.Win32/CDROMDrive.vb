@@ -1517,7 +1517,7 @@ Public Class CDROMDrive
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60). A local
         ' offset of plus one hour is 36,000,000,000 ticks, which gives 60.
-        Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
+        Dim OffsetMins As Long = (tickOffset.Ticks / System.TimeSpan.TicksPerMinute)
         ' Only the three digits after the sign are checked for the wildcard. When they are
         ' present, the four characters from the sign on are parsed together, so "-300" becomes
         ' -300 and "+060" becomes 60.
@@ -1546,7 +1546,7 @@ Public Class CDROMDrive
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = String.Empty
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
+        Dim OffsetMins As Long = (tickOffset.Ticks / System.TimeSpan.TicksPerMinute)
         ' The offset field has room for only three digits, so an offset beyond 999 minutes
         ' cannot be written. The time is then sent as UTC with "+000" instead.
         If (System.Math.Abs(OffsetMins) > 999) Then
@@ -1555,7 +1555,7 @@ Public Class CDROMDrive
         Else
             If (tickOffset.Ticks >= 0) Then
                 ' A positive offset is padded to three digits: +60 minutes becomes "+060".
-                utcString = ("+" + (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                utcString = ("+" + (tickOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' For a negative offset the minus sign is stripped from the text before
                 ' padding. -300 gives "-300" and -60 gives "-060".
@@ -1579,7 +1579,7 @@ Public Class CDROMDrive
         ' Ticks times 1000 over 10000 is ticks divided by ten, which gives microseconds:
         ' 150,000 ticks (15 ms) becomes 15000, written as "015000".
         Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) _
-                    \ 10000)
+                    \ System.TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' The DMTF field holds at most six digits, so longer text is cut to its first six
         ' characters.
