@@ -362,7 +362,7 @@ Public Class COMApplication
 		Dim OffsetToBeAdjusted As Int64 = 0
 		' 600,000,000 ticks make one minute, so this is the local UTC offset in minutes at
 		' that date, which depends on daylight saving time.
-		Dim OffsetMins As Int64 = CType(tickOffset.Ticks / 600000000L, Int64)
+		Dim OffsetMins As Int64 = CType(tickOffset.Ticks / System.TimeSpan.TicksPerMinute, Int64)
 			
 		TempString = dmtfDate.Substring(22, 3)
 	
@@ -391,7 +391,7 @@ Public Class COMApplication
 		' The given DateTime is treated as local time; its offset at that date is what gets
 		' written.
 		Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		Dim OffsetMins As Int64 = CType(tickOffset.Ticks / 600000000L, Int64)
+		Dim OffsetMins As Int64 = CType(tickOffset.Ticks / System.TimeSpan.TicksPerMinute, Int64)
 		Dim utcString As String
 	
 		' Only three digits are available for the offset. An offset beyond 999 minutes cannot
@@ -401,7 +401,7 @@ Public Class COMApplication
 			utcString = "+000"
 		Else
 			If tickOffset.Ticks >= 0 Then
-				utcString = "+" + ((tickOffset.Ticks / 600000000L).ToString()).PadLeft(3, "0"C)
+				utcString = "+" + ((tickOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString()).PadLeft(3, "0"C)
 			Else
 				Dim strTemp As String = OffsetMins.ToString()
 				' The leading minus of the number is removed before padding, so -60 becomes
@@ -428,7 +428,7 @@ Public Class COMApplication
 	
 		' The ticks beyond whole seconds, divided by 10, give microseconds, e.g. 2500 ticks
 		' become 250 and are padded to "000250".
-		Dim microsec As Int64 = (([date].Ticks - initializer.Ticks) * 1000L \ 10000)
+		Dim microsec As Int64 = (([date].Ticks - initializer.Ticks) * 1000L \ System.TimeSpan.TicksPerMillisecond)
 	
 		Dim strMicrosec As String = microsec.ToString()
 	
