@@ -361,7 +361,7 @@ Public Class COMClass
 		Dim OffsetToBeAdjusted As Long = 0
 		' There are 600,000,000 ticks in a minute, so a local offset of UTC+1 gives
 		' 36,000,000,000 / 600,000,000 = 60 minutes.
-		Dim tzOffset As Long = CType(tickOffset.Ticks / 600000000,Long) 
+		Dim tzOffset As Long = CType(tickOffset.Ticks / TimeSpan.TicksPerMinute,Long) 
 		tempStr = tempString.Substring(22, 3)
 		' When the offset digits are "***", no zone adjustment is made and the fields are
 		' returned as written. Otherwise the sign at index 21 is parsed with the digits, so
@@ -388,7 +388,7 @@ Public Class COMClass
 	Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
 		Dim utcString As String = String.Empty
 		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000,Long) 
+		Dim OffsetMins As Long = CType(tickOffset.Ticks / TimeSpan.TicksPerMinute,Long) 
 		Dim tempString As String
 		' The offset field holds only three digits. When the local offset is beyond ±999
 		' minutes, the date is converted to UTC and written with "+000" instead.
@@ -399,7 +399,7 @@ Public Class COMClass
 			If Not (tickOffset.Ticks < 0) Then
 				' For a positive offset the division gives whole minutes as text, padded to
 				' three digits, so 60 becomes "+060" and 330 stays "+330".
-				utcString = ("+" & (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+				utcString = ("+" & (tickOffset.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
 			Else
 				tempString = OffsetMins.ToString
 				' For a negative offset the leading minus is dropped from the text before
@@ -410,7 +410,7 @@ Public Class COMClass
 		Dim dmtfDateTime As New String("*", 25)
 		Dim tempDate As DateTime = DateTime.MinValue
 		tempDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-		Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ 10000) 
+		Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond) 
 		Dim strMicrosec As String = microsec.ToString
 		If strMicrosec.Length > 6 Then
 			strMicrosec = strMicrosec.Substring(0, 6)
