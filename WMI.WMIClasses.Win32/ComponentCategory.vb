@@ -476,7 +476,7 @@ Public Class ComponentCategory
         ' GetUtcOffset is measured at the parsed timestamp, so the daylight saving rule for
         ' that date applies rather than today's. Dividing ticks by 600000000 gives whole
         ' minutes, because one minute is 600,000,000 ticks of 100 nanoseconds each.
-        minuteDifference = CLng(timespan.Ticks / 600000000)
+        minuteDifference = CLng(timespan.Ticks / System.TimeSpan.TicksPerMinute)
 
         tempString = dmtfDate.Substring(22, 3)
         If tempString <> "***" Then
@@ -524,7 +524,7 @@ Public Class ComponentCategory
         ' the local offset for that date. For example, 15 March 2004 12:30:45.5 at +60 gives
         ' "20040315123045.500000+060".
         timespan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        tempUtc = CLng(timespan.Ticks / 600000000)
+        tempUtc = CLng(timespan.Ticks / System.TimeSpan.TicksPerMinute)
 
         ' The offset field holds only three digits. When the local offset in minutes does not
         ' fit, the value is converted to UTC and written with "+000", so the string still
@@ -535,7 +535,7 @@ Public Class ComponentCategory
         ElseIf (timespan.Ticks >= 0) Then
             ' VB "/" is floating-point division, so a whole-minute offset such as 60 prints as
             ' "60" and is padded to "060".
-            utcString = "+" + (timespan.Ticks / 600000000).ToString().PadLeft(3,"0"C)
+            utcString = "+" + (timespan.Ticks / System.TimeSpan.TicksPerMinute).ToString().PadLeft(3,"0"C)
         Else
             tempString = tempUtc.ToString()
             ' The minus sign of the integer offset is stripped before padding and then put
@@ -554,7 +554,7 @@ Public Class ComponentCategory
         tempTimeStamp = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' This takes the sub-second remainder in ticks and divides by 10 to get microseconds.
         ' For example, 5,000,000 ticks becomes 500000.
-        microsec = (([date].Ticks - tempTimeStamp.Ticks) * 1000) \ 10000
+        microsec = (([date].Ticks - tempTimeStamp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond
         tempString = microsec.ToString()
         If tempString.Length > 6 Then
             tempString = tempString.Substring(0, 6)
