@@ -776,7 +776,7 @@ Public Class ComputerSystem
         Dim offsetSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
         ' 600,000,000 ticks make one minute, so tickOffset is the local offset in minutes. For
         ' example, a local offset of one hour gives 60.
-        tickOffset = CType((offsetSpan.Ticks / 600000000), Long)
+        tickOffset = CType((offsetSpan.Ticks / System.TimeSpan.TicksPerMinute), Long)
         ' Only the three digits are tested for asterisks. When they are wildcards the value is
         ' returned as parsed, with no zone shift at all.
         fieldText = tempString.Substring(22, 3)
@@ -804,7 +804,7 @@ Public Class ComputerSystem
         ' machine needs no zone shift.
         Dim utcString As String = "+000"
         Dim offsetSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim tickOffset As Long = CType((offsetSpan.Ticks / 600000000), Long)
+        Dim tickOffset As Long = CType((offsetSpan.Ticks / System.TimeSpan.TicksPerMinute), Long)
         ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the
         ' time is converted to UTC and the "+000" default is kept. ToUniversalTime treats date
         ' as local time.
@@ -813,7 +813,7 @@ Public Class ComputerSystem
         Else
             If (offsetSpan.Ticks >= 0) Then
                 ' Example: a local offset of one hour is 60 minutes and gives "+060".
-                utcString = ("+" + CType((offsetSpan.Ticks / 600000000), String).PadLeft(3, "0"c))
+                utcString = ("+" + CType((offsetSpan.Ticks / System.TimeSpan.TicksPerMinute), String).PadLeft(3, "0"c))
             Else
                 ' The minus sign is dropped from the text of the negative minute count and
                 ' added back ahead of the padded digits. -300 stays "-300" and -60 becomes
