@@ -456,7 +456,7 @@ Public Class DCOMApplication
         ' 600000000 ticks is one minute. Long divided by Long gives a Double in VB, and with
         ' Option Strict Off it is rounded back to a Long here, so the local offset is in whole
         ' minutes.
-        Dim offsetMins As Long = (tempTimeSpan.Ticks / 600000000)
+        Dim offsetMins As Long = (tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute)
         tempString = dmtf.Substring(22, 3)
         ' An offset of "***" means none was recorded, and the value is returned as written,
         ' without shifting. Otherwise the sign at index 21 is parsed together with the digits,
@@ -487,7 +487,7 @@ Public Class DCOMApplication
         Dim utcString As String = String.Empty
         Dim tempString As String
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim offsetMins As Long = (tempTimeSpan.Ticks / 600000000)
+        Dim offsetMins As Long = (tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute)
         ' Three digits hold at most 999 minutes, so a larger offset is written by converting
         ' to UTC and stamping +000 instead.
         If (System.Math.Abs(offsetMins) > 999) Then
@@ -495,7 +495,7 @@ Public Class DCOMApplication
             utcString = "+000"
         Else
             If (tempTimeSpan.Ticks >= 0) Then
-                utcString = String.Concat("+", (tempTimeSpan.Ticks / 600000000).ToString.PadLeft(3, "0"))
+                utcString = String.Concat("+", (tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"))
             Else
                 ' The string of a negative offset already starts with a minus sign. It is cut
                 ' off and put back in front so the padding lands between sign and digits: -60
@@ -514,7 +514,7 @@ Public Class DCOMApplication
         Dim dtTemp As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks beyond the whole second, times 1000 / 10000, are microseconds (ticks / 10).
         ' 1,234,567 ticks gives 123456: the integer division drops the remainder.
-        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) \ 10000)
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' Caps the field at six characters so the result keeps the 25-character length
         ' ToDateTime requires.
