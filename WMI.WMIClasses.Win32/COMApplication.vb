@@ -350,9 +350,7 @@ Public Class COMApplication
 	
 		' This is outside the Try, so a field that parses but is out of range for DateTime,
 		' such as month 13, throws from the DateTime constructor itself.
-		initializer = New System.DateTime(Year_, Month_, Day_, Hour_, Minute_, Second_, 0)
-	
-		Dim dtmDate As System.DateTime = initializer
+		Dim dtmDate As System.DateTime = New System.DateTime(Year_, Month_, Day_, Hour_, Minute_, Second_, 0)
 	
 		dtmDate = dtmDate.AddTicks(Microsecond_)
 	
