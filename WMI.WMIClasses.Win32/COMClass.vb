@@ -353,8 +353,7 @@ Public Class COMClass
 		End Try
 		' This constructor sits outside the Try block and throws ArgumentOutOfRangeException
 		' by itself for values such as month 13 or hour 25.
-		initializer = New DateTime(year, month, day, hour, minute, second, 0)
-		dtRet = initializer
+		dtRet = New DateTime(year, month, day, hour, minute, second, 0)
 		dtRet = dtRet.AddTicks(microsecond)
 		Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtRet)
 		Dim UTOffset As Integer = 0
