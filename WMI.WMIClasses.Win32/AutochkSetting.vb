@@ -332,11 +332,11 @@ Public Class AutochkSetting
         Else
             ' __DERIVATION lists the ancestor classes, so an instance of a class derived from
             ' Win32_AutochkSetting passes the check.
-            Dim propValue As System.Array = CType(theObj("__DERIVATION"), System.Array)
-            If (Not (propValue) Is Nothing) Then
-                Dim propArrayCount As Integer
-                For propArrayCount = 0 To propValue.Length - 1
-                    If (String.Compare(CType(propValue.GetValue(propArrayCount), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+            Dim ancestors As System.Array = CType(theObj("__DERIVATION"), System.Array)
+            If (Not (ancestors) Is Nothing) Then
+                Dim ancestorIndex As Integer
+                For ancestorIndex = 0 To ancestors.Length - 1
+                    If (String.Compare(CType(ancestors.GetValue(ancestorIndex), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
                         Return True
                     End If
                 Next
