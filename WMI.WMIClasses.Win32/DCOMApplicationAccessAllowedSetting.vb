@@ -265,7 +265,7 @@ Public Class DCOMApplicationAccessAllowedSetting
     End Function
 
     Private Function CheckIfProperClass(ByVal theObj As ManagementBaseObject) As Boolean
-        Dim propValue As System.Array
+        Dim ancestors As System.Array
         If ((Not (theObj) Is Nothing) _
                     AndAlso (String.Compare(CType(theObj("__CLASS"), String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0)) Then
             Return true
@@ -273,11 +273,11 @@ Public Class DCOMApplicationAccessAllowedSetting
             ' __DERIVATION lists ancestor classes, so an instance of a class derived from this
             ' one is also accepted. Comparisons ignore case under the invariant culture,
             ' matching how the service treats class names.
-            propValue = CType(theObj("__DERIVATION"), System.Array)
-            If (Not (propValue) Is Nothing) Then
+            ancestors = CType(theObj("__DERIVATION"), System.Array)
+            If (Not (ancestors) Is Nothing) Then
                 Dim count As Integer = 0
-                For count = 0 To (propValue.Length - 1)
-                    If (String.Compare(CType(propValue.GetValue(count), String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+                For count = 0 To (ancestors.Length - 1)
+                    If (String.Compare(CType(ancestors.GetValue(count), String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
                         Return true
                     End If
                 Next
