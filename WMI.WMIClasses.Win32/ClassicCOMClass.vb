@@ -449,11 +449,11 @@ Public Class ClassicCOMClass
             Return True
         End If
         'Get the array of derivations, and test each one.
-        Dim theArray As Array = CType(theObj("__DERIVATION"), Array)
-        If (Not theArray Is Nothing) Then
+        Dim ancestors As Array = CType(theObj("__DERIVATION"), Array)
+        If (Not ancestors Is Nothing) Then
             Dim i As Int32 = 0
-            For i = 0 To theArray.Length - 1
-                If (String.Compare(CStr(theArray.GetValue(i)), _
+            For i = 0 To ancestors.Length - 1
+                If (String.Compare(CStr(ancestors.GetValue(i)), _
                        Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
                     Return True
                 End If
