@@ -689,9 +689,9 @@ Public Class ComputerSystem
         Dim tempString As String = dmtfDate
         Dim returnValue As DateTime = DateTime.MinValue
         Dim fieldText As String = String.Empty
-        Dim totalMinutes As Integer = 0
-        Dim tickOffset As Long = 0
-        Dim UTC As Long = 0
+        Dim UTCOffset As Integer = 0
+        Dim OffsetMins As Long = 0
+        Dim OffsetToBeAdjusted As Long = 0
         ' Nothing is tested first because reading Length on it would raise
         ' NullReferenceException instead of the ArgumentOutOfRangeException that every other
         ' bad input gets.
@@ -773,10 +773,10 @@ Public Class ComputerSystem
         returnValue = returnValue.AddTicks(millisec)
         ' The local offset is taken for the parsed wall-clock value before any zone
         ' adjustment. Near a daylight-saving change it is the offset in force at that reading.
-        Dim offsetSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
-        ' 600,000,000 ticks make one minute, so tickOffset is the local offset in minutes. For
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnValue)
+        ' 600,000,000 ticks make one minute, so OffsetMins is the local offset in minutes. For
         ' example, a local offset of one hour gives 60.
-        tickOffset = CType((offsetSpan.Ticks / System.TimeSpan.TicksPerMinute), Long)
+        OffsetMins = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute), Long)
         ' Only the three digits are tested for asterisks. When they are wildcards the value is
         ' returned as parsed, with no zone shift at all.
         fieldText = tempString.Substring(22, 3)
@@ -785,15 +785,15 @@ Public Class ComputerSystem
             ' minute count. For example "-300" gives -300 and "+060" gives 60.
             fieldText = tempString.Substring(21, 4)
             Try
-                totalMinutes = Int32.Parse(fieldText)
+                UTCOffset = Int32.Parse(fieldText)
             Catch e As Exception
                 Throw New ArgumentOutOfRangeException
             End Try
             ' Moves the time from the string's offset to the local one. With a string offset
-            ' of +060 and a local offset of +120, UTC is 60 and one hour is added. A string
+            ' of +060 and a local offset of +120, OffsetToBeAdjusted is 60 and one hour is added. A string
             ' written in the local zone gives 0 and leaves the value unchanged.
-            UTC = (tickOffset - totalMinutes)
-            returnValue = returnValue.AddMinutes(UTC)
+            OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+            returnValue = returnValue.AddMinutes(OffsetToBeAdjusted)
         End If
         Return returnValue
     End Function
@@ -803,22 +803,22 @@ Public Class ComputerSystem
         ' and the local UTC offset in minutes. A string made here and parsed back on the same
         ' machine needs no zone shift.
         Dim utcString As String = "+000"
-        Dim offsetSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim tickOffset As Long = CType((offsetSpan.Ticks / System.TimeSpan.TicksPerMinute), Long)
+        Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute), Long)
         ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the
         ' time is converted to UTC and the "+000" default is kept. ToUniversalTime treats date
         ' as local time.
-        If (System.Math.Abs(tickOffset) > 999) Then
+        If (System.Math.Abs(OffsetMins) > 999) Then
             [date] = [date].ToUniversalTime
         Else
-            If (offsetSpan.Ticks >= 0) Then
+            If (tickOffset.Ticks >= 0) Then
                 ' Example: a local offset of one hour is 60 minutes and gives "+060".
-                utcString = ("+" + CType((offsetSpan.Ticks / System.TimeSpan.TicksPerMinute), String).PadLeft(3, "0"c))
+                utcString = ("+" + CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute), String).PadLeft(3, "0"c))
             Else
                 ' The minus sign is dropped from the text of the negative minute count and
                 ' added back ahead of the padded digits. -300 stays "-300" and -60 becomes
                 ' "-060".
-                Dim strTemp As String = tickOffset.ToString
+                Dim strTemp As String = OffsetMins.ToString
                 utcString = ("-" + strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c))
             End If
         End If
