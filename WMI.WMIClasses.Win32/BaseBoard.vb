@@ -906,13 +906,13 @@ Public Class BaseBoard
 		Dim dmtfDateTime As String
 		Dim utcString As String = String.Empty
 		Dim tempString As String = String.Empty
-		Dim tickstring As String = String.Empty
-		Dim UTC As Long = 0
+		Dim strMicrosec As String = String.Empty
+		Dim OffsetMins As Long = 0
 		Dim tspan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		UTC = (tspan.Ticks / System.TimeSpan.TicksPerMinute)
+		OffsetMins = (tspan.Ticks / System.TimeSpan.TicksPerMinute)
 		' Three digits cannot hold an offset above 999 minutes. In that case the date is
 		' converted to UTC and written with "+000".
-		If (System.Math.Abs(UTC) > 999) Then
+		If (System.Math.Abs(OffsetMins) > 999) Then
 			[date] = [date].ToUniversalTime
 			utcString = "+000"
 		Else
@@ -921,7 +921,7 @@ Public Class BaseBoard
 				' becomes "+060".
 				utcString = String.Concat("+", CStr((tspan.Ticks / System.TimeSpan.TicksPerMinute)).PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
 			Else
-				tempString = UTC.ToString
+				tempString = OffsetMins.ToString
 				' The minus sign is stripped from the number before padding and then put back
 				' in front, for example -60 becomes "-060".
 				utcString = String.Concat("-", tempString.Substring(1, (tempString.Length - 1)).PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
@@ -945,16 +945,16 @@ Public Class BaseBoard
 		Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' Times 1000 divided by 10,000 is the same as dividing by 10, which turns ticks into
 		' microseconds; for example, 1,234,560 ticks gives 123456.
-		Dim ticks As Long = ((([date].Ticks - initializer.Ticks) _
+		Dim microsec As Long = ((([date].Ticks - initializer.Ticks) _
 					* 1000) _
 					\ System.TimeSpan.TicksPerMillisecond)
-		tickstring = ticks.ToString
+		strMicrosec = microsec.ToString
 		' The fraction field has room for six digits only. Shorter values are left padded with
 		' zeros on the next line.
-		If (tickstring.Length > 6) Then
-			tickstring = tickstring.Substring(0, 6)
+		If (strMicrosec.Length > 6) Then
+			strMicrosec = strMicrosec.Substring(0, 6)
 		End If
-		dmtfDateTime = (dmtfDateTime + tickstring.PadLeft(6, Microsoft.VisualBasic.ChrW(48)))
+		dmtfDateTime = (dmtfDateTime + strMicrosec.PadLeft(6, Microsoft.VisualBasic.ChrW(48)))
 		dmtfDateTime = (dmtfDateTime + utcString)
 		Return dmtfDateTime
 	End Function
