@@ -394,7 +394,7 @@ Public Class ComponentCategory
         Dim timespan As System.TimeSpan
 
         Dim microsec As Long = 0
-        Dim UTC As Long
+        Dim OffsetToBeAdjusted As Long
         Dim UTCOffset As Integer
         Dim minuteDifference As Long
         Dim tempString As String = String.Empty
@@ -472,7 +472,7 @@ Public Class ComponentCategory
         tempTimeStamp = tempTimeStamp.AddTicks(microsec)
         timespan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempTimeStamp)
         UTCOffset = 0
-        UTC = 0
+        OffsetToBeAdjusted = 0
         ' GetUtcOffset is measured at the parsed timestamp, so the daylight saving rule for
         ' that date applies rather than today's. Dividing ticks by 600000000 gives whole
         ' minutes, because one minute is 600,000,000 ticks of 100 nanoseconds each.
@@ -491,10 +491,10 @@ Public Class ComponentCategory
             End Try
 
             ' This moves the value from the string's own offset to the local offset. For
-            ' example, with local offset +120 and string offset +060, UTC is 60 and an hour is
+            ' example, with local offset +120 and string offset +060, OffsetToBeAdjusted is 60 and an hour is
             ' added. With local +060 and string -300, 360 minutes are added.
-            UTC = minuteDifference - UTCOffset
-            tempTimeStamp = tempTimeStamp.AddMinutes(UTC)
+            OffsetToBeAdjusted = minuteDifference - UTCOffset
+            tempTimeStamp = tempTimeStamp.AddMinutes(OffsetToBeAdjusted)
         End If
 
         ToDateTime = tempTimeStamp
