@@ -370,11 +370,11 @@ Public Class AssociatedProcessorMemory
 				mgmtScope = AssociatedProcessorMemory.statMgmtScope
 			End If
 		End If
-		Dim ClsInstance As System.Management.ManagementClass
+		Dim clsObject As System.Management.ManagementClass
 		Dim mgmtPath As System.Management.ManagementPath = New System.Management.ManagementPath
 		mgmtPath.ClassName = AssociatedProcessorMemory.CreatedClassName
 		mgmtPath.NamespacePath = AssociatedProcessorMemory.CreatedWmiNamespace
-		ClsInstance = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
+		clsObject = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
 		' A caller-supplied enumOptions is used exactly as given. EnsureLocatable is set only
 		' on options built here.
 		If (enumOptions Is Nothing) Then
@@ -383,7 +383,7 @@ Public Class AssociatedProcessorMemory
 			' wrappers need for Put and Delete.
 			enumOptions.EnsureLocatable = true
 		End If
-		Return New AssociatedProcessorMemoryCollection(ClsInstance.GetInstances(enumOptions))
+		Return New AssociatedProcessorMemoryCollection(clsObject.GetInstances(enumOptions))
 	End Function
 	
 	Public Shared Function GetInstances(ByVal mgmtScope As System.Management.ManagementScope, ByVal condition As String) As AssociatedProcessorMemoryCollection
@@ -422,10 +422,10 @@ Public Class AssociatedProcessorMemory
 			mgmtScope = AssociatedProcessorMemory.statMgmtScope
 		End If
 		Dim mgmtPath As System.Management.ManagementPath = New System.Management.ManagementPath(AssociatedProcessorMemory.CreatedClassName)
-		Dim ManagementClass As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
+		Dim tmpMgmtClass As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
 		' The new instance exists only on the client until CommitObject is called. It goes
 		' through the ManagementObject constructor, so it is bound and gets the class check.
-		Return New AssociatedProcessorMemory(ManagementClass.CreateInstance)
+		Return New AssociatedProcessorMemory(tmpMgmtClass.CreateInstance)
 	End Function
 	
 	<BrowsableAttribute(true)> _
