@@ -551,14 +551,14 @@ Public Class DeviceChangeEvent
         Dim mgmtPath As System.Management.ManagementPath = New System.Management.ManagementPath
         mgmtPath.ClassName = "Win32_DeviceChangeEvent"
         mgmtPath.NamespacePath = "root\CimV2"
-        Dim ClsInstance As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
+        Dim clsObject As System.Management.ManagementClass = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' EnsureLocatable is set only on the default options, so that returned objects carry
         ' their path. Options passed in by a caller are used unchanged.
         If (enumOptions Is Nothing) Then
             enumOptions = New EnumerationOptions
             enumOptions.EnsureLocatable = true
         End If
-        Return New DeviceChangeEventCollection(ClsInstance.GetInstances(enumOptions))
+        Return New DeviceChangeEventCollection(clsObject.GetInstances(enumOptions))
     End Function
     
     '''<summary>
