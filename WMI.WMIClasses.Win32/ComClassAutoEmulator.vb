@@ -414,18 +414,18 @@ Public Class ComClassAutoEmulator
                 mgmtScope = statMgmtScope
             End If
         End If
-        Dim ClassInstance As System.Management.ManagementClass
+        Dim clsObject As System.Management.ManagementClass
         Dim mgmtPath As New System.Management.ManagementPath
         mgmtPath.ClassName = "Win32_ComClassAutoEmulator"
         mgmtPath.NamespacePath = "root\CimV2"
-        ClassInstance = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
+        clsObject = New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' EnsureLocatable makes each returned object carry a full path, so it can later be written
         ' back or deleted. Options passed in by the caller are used unchanged.
         If (enumOptions Is Nothing) Then
             enumOptions = New EnumerationOptions()
             enumOptions.EnsureLocatable = True
         End If
-        Return New ComClassAutoEmulatorCollection(ClassInstance.GetInstances(enumOptions))
+        Return New ComClassAutoEmulatorCollection(clsObject.GetInstances(enumOptions))
     End Function
 
     Overloads Public Shared Function GetInstances(ByVal mgmtScope As System.Management.ManagementScope, ByVal condition As String) As ComClassAutoEmulatorCollection
