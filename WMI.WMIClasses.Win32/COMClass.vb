@@ -478,10 +478,10 @@ Public Class COMClass
 				mgmtScope = statMgmtScope
 			End If
 		End If
-		Dim ManagementPath As New System.Management.ManagementPath
-		ManagementPath.ClassName = "Win32_COMClass"
-		ManagementPath.NamespacePath = "root\CimV2"
-		Dim clsObject As New System.Management.ManagementClass(mgmtScope, managementPath, Nothing)
+		Dim pathObj As New System.Management.ManagementPath
+		pathObj.ClassName = "Win32_COMClass"
+		pathObj.NamespacePath = "root\CimV2"
+		Dim clsObject As New System.Management.ManagementClass(mgmtScope, pathObj, Nothing)
 		If enumOptions Is Nothing Then
 			enumOptions = New System.Management.EnumerationOptions
 			' EnsureLocatable makes each returned object carry its path, so it can later be
