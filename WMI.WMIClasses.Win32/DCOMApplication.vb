@@ -832,7 +832,7 @@ Public Class DCOMApplication
                 Get
                     ' A new wrapper is made on every read, so two reads of Current give
                     ' distinct DCOMApplication objects over the same ManagementObject.
-                    Return DirectCast(New DCOMApplication(CType(Me.ObjectEnumerator.Current,System.Management.ManagementObject)),DCOMApplication)
+                    Return New DCOMApplication(CType(Me.ObjectEnumerator.Current,System.Management.ManagementObject))
                 End Get
             End Property
 
