@@ -287,7 +287,7 @@ Public Class PhysicalMemory
         Get
             ' A null reads as 0. Use IsCapacityNull to tell a missing value from a real 0.
             If (curObj("Capacity") Is Nothing) Then
-                Return CType(System.Convert.ToUInt64(0),ULong)
+                Return System.Convert.ToUInt64(0)
             Else
                 ' DirectCast needs the boxed value to be exactly ULong. Any other boxed
                 ' numeric type throws InvalidCastException; the same holds for the other
@@ -360,7 +360,7 @@ Public Class PhysicalMemory
     Public ReadOnly Property DataWidth() As UShort
         Get
             If (curObj("DataWidth") Is Nothing) Then
-                Return CType(System.Convert.ToUInt16(0),UShort)
+                Return System.Convert.ToUInt16(0)
             Else
                 Return DirectCast(curObj("DataWidth"), _
                     UShort)
@@ -548,7 +548,7 @@ Public Class PhysicalMemory
     Public ReadOnly Property InterleaveDataDepth() As UShort
         Get
             If (curObj("InterleaveDataDepth") Is Nothing) Then
-                Return CType(System.Convert.ToUInt16(0),UShort)
+                Return System.Convert.ToUInt16(0)
             Else
                 Return DirectCast(curObj("InterleaveDataDepth"), _
                     UShort)
@@ -589,7 +589,7 @@ Public Class PhysicalMemory
     Public ReadOnly Property InterleavePosition() As UInteger
         Get
             If (curObj("InterleavePosition") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return DirectCast(curObj("InterleavePosition"), _
                     UInteger)
@@ -750,7 +750,7 @@ Public Class PhysicalMemory
     Public ReadOnly Property PositionInRow() As UInteger
         Get
             If (curObj("PositionInRow") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 ' A null reads as 0, a value the description calls invalid, so 0 here means
                 ' missing or invalid.
@@ -938,7 +938,7 @@ Public Class PhysicalMemory
     Public ReadOnly Property Speed() As UInteger
         Get
             If (curObj("Speed") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return DirectCast(curObj("Speed"), _
                     UInteger)
@@ -1022,7 +1022,7 @@ Public Class PhysicalMemory
     Public ReadOnly Property TotalWidth() As UShort
         Get
             If (curObj("TotalWidth") Is Nothing) Then
-                Return CType(System.Convert.ToUInt16(0),UShort)
+                Return System.Convert.ToUInt16(0)
             Else
                 Return DirectCast(curObj("TotalWidth"), _
                     UShort)
@@ -1332,7 +1332,7 @@ Public Class PhysicalMemory
         Dim dummyDate As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks past the whole second divided by 10 give microseconds. 1,234,567 extra ticks
         ' give 123,456, as the integer division drops the rest.
-        Dim microsec As Long = CType((([date].Ticks - dummyDate.Ticks) * 1000 \ 10000),Long)
+        Dim microsec As Long = (([date].Ticks - dummyDate.Ticks) * 1000 \ 10000)
         Dim tempString As String = microsec.ToString
         ' At most six characters are kept, so the microsecond field cannot push the result
         ' past 25 characters.
