@@ -1267,7 +1267,7 @@ Public Class PhysicalMemory
         Dim tzOffset As Long = 0
         ' Ticks to whole minutes, since 600,000,000 ticks are 60 seconds. A local offset of
         ' +5:30 gives 330, and Math.Round drops any fraction.
-        Dim tickOffset As Long = CType(Math.Round((tempTimeSpan.Ticks / 600000000)),Long)
+        Dim tickOffset As Long = CType(Math.Round((tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute)),Long)
         ' Positions 22-24 hold the offset minutes. If they are all asterisks no offset was
         ' given, and the value is returned as parsed with no zone shift.
         tempDate = tempString.Substring(22, 3)
@@ -1299,7 +1299,7 @@ Public Class PhysicalMemory
         ' at the given date.
         Dim utcString As String = String.Empty
         Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim offsetMins As Long = CType(Math.Round((tickOffset.Ticks / 600000000)),Long)
+        Dim offsetMins As Long = CType(Math.Round((tickOffset.Ticks / System.TimeSpan.TicksPerMinute)),Long)
         ' Three digits hold at most 999 minutes. Beyond that the value is converted to UTC and
         ' written with "+000", so the string still has 25 characters.
         If (Math.Abs(offsetMins) > 999) Then
@@ -1310,7 +1310,7 @@ Public Class PhysicalMemory
                 ' VB "/" divides as Double. A whole-minute offset prints as an integer such as
                 ' "60", padded to "060", so +1:00 gives "+060".
                 utcString = ("+"  _
-                            & (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                            & (tickOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' The negative branch strips the minus sign from the rounded minutes: -300
                 ' becomes "300" and is written as "-300".
@@ -1332,7 +1332,7 @@ Public Class PhysicalMemory
         Dim dummyDate As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks past the whole second divided by 10 give microseconds. 1,234,567 extra ticks
         ' give 123,456, as the integer division drops the rest.
-        Dim microsec As Long = (([date].Ticks - dummyDate.Ticks) * 1000 \ 10000)
+        Dim microsec As Long = (([date].Ticks - dummyDate.Ticks) * 1000 \ System.TimeSpan.TicksPerMillisecond)
         Dim tempString As String = microsec.ToString
         ' At most six characters are kept, so the microsecond field cannot push the result
         ' past 25 characters.
