@@ -1267,7 +1267,7 @@ Public Class PhysicalMemory
         Dim tzOffset As Long = 0
         ' Ticks to whole minutes, since 600,000,000 ticks are 60 seconds. A local offset of
         ' +5:30 gives 330, and Math.Round drops any fraction.
-        Dim tickOffset As Long = CType(Math.Round((tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute)),Long)
+        Dim offsetMins As Long = CType(Math.Round((tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute)),Long)
         ' Positions 22-24 hold the offset minutes. If they are all asterisks no offset was
         ' given, and the value is returned as parsed with no zone shift.
         tempDate = tempString.Substring(22, 3)
@@ -1283,7 +1283,7 @@ Public Class PhysicalMemory
             ' Shifts from the string's offset to the local one. Example: string offset +060
             ' and a local offset of 120 minutes give 120 - 60 = 60 minutes added, so 10:00 at
             ' +060 becomes 11:00 local.
-            tzOffset = (tickOffset - tzInt)
+            tzOffset = (offsetMins - tzInt)
             ' Applied after the DateTime is built, so it can roll the day, month or year over.
             ' It runs outside the Try, so an exception here is not rewrapped.
             dtmResult = dtmResult.AddMinutes(tzOffset)
