@@ -1164,7 +1164,7 @@ Public Class PhysicalmemoryArray
     Public ReadOnly Property MaxCapacity() As UInteger
         Get
             If (curObj("MaxCapacity") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0), UInteger)
+                Return System.Convert.ToUInt32(0)
             End If
             ' DirectCast performs no conversion, so the boxed value must already be exactly a
             ' UInteger. A null becomes 0, the same value the description gives for an unknown
@@ -1196,7 +1196,7 @@ Public Class PhysicalmemoryArray
     Public ReadOnly Property MemoryDevices() As UInt16
         Get
             If (curObj("MemoryDevices") Is Nothing) Then
-                Return CType(System.Convert.ToUInt16(0), UInt16)
+                Return System.Convert.ToUInt16(0)
             End If
             ' DirectCast requires the boxed value to be exactly a UInt16. A null becomes 0
             ' slots.
