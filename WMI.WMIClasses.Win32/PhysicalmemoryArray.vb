@@ -613,7 +613,7 @@ Public Class PhysicalmemoryArray
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks equal one minute (10,000,000 per second × 60). A local offset of
         ' +2 hours is 72,000,000,000 ticks, which gives 120 minutes.
-        Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
+        Dim OffsetMins As Long = (tickOffset.Ticks / System.TimeSpan.TicksPerMinute)
         ' Only the three offset digits are tested for wildcards. When they are not "***",
         ' characters 21–24 are parsed together so the sign is kept: "-300" parses to -300 and
         ' "+060" to 60.
@@ -646,7 +646,7 @@ Public Class PhysicalmemoryArray
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         ' Offset in minutes from the current time zone, using the same 600,000,000 ticks per
         ' minute as ToDateTime.
-        Dim OffsetMins As Long = (tickOffset.Ticks / 600000000)
+        Dim OffsetMins As Long = (tickOffset.Ticks / System.TimeSpan.TicksPerMinute)
 
         ' The DMTF offset field has only three digits. An offset beyond ±999 minutes cannot be
         ' written, so the date is converted to UTC and "+000" is used instead.
@@ -657,7 +657,7 @@ Public Class PhysicalmemoryArray
             If (tickOffset.Ticks >= 0) Then
                 ' A positive offset is written with a plus sign and padded to three digits: 60
                 ' minutes gives "+060" and 330 minutes gives "+330".
-                utcString = String.Concat("+", (tickOffset.Ticks / 600000000).ToString().PadLeft(3, "0"c))
+                utcString = String.Concat("+", (tickOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString().PadLeft(3, "0"c))
             Else
                 tempString = OffsetMins.ToString()
                 ' The minus sign is stripped from the text before padding and then put back in
