@@ -908,7 +908,7 @@ Public Class PhysicalmemoryArray
         'Local variables
         Dim mgmtScope As System.Management.ManagementScope = Nothing
         Dim classPath As System.Management.ManagementPath = Nothing
-        Dim propertyValues As System.Management.ManagementClass = Nothing
+        Dim tmpMgmtClass As System.Management.ManagementClass = Nothing
         If (statMgmtScope Is Nothing) Then
 
             mgmtScope = New System.Management.ManagementScope()
@@ -920,11 +920,11 @@ Public Class PhysicalmemoryArray
         ' chosen above.
         classPath = New System.Management.ManagementPath(CreatedClassName)
         'Get the class from which the new instance is created
-        propertyValues = New System.Management.ManagementClass(mgmtScope, classPath, Nothing)
+        tmpMgmtClass = New System.Management.ManagementClass(mgmtScope, classPath, Nothing)
         ' ManagementClass.CreateInstance returns a ManagementObject, so the non-embedded
         ' constructor is used. The new instance exists only in memory until CommitObject
         ' writes it.
-        Return New PhysicalmemoryArray(propertyValues.CreateInstance)
+        Return New PhysicalmemoryArray(tmpMgmtClass.CreateInstance)
     End Function
 
 
