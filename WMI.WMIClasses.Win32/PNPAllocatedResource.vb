@@ -281,7 +281,7 @@ Public Class PNPAllocatedResource
 						CheckIfProperClass = true
 						Exit Function
 					End If
-					i = CType((i + 1),int32)
+					i = (i + 1)
 				Loop
 			End If
 		End If
@@ -432,7 +432,7 @@ Public Class PNPAllocatedResource
 			ObjectCollection.CopyTo(array, index)
 			Do While(j < last)
 				array.SetValue(New PNPAllocatedResource(CType(array.GetValue(j),ManagementObject)), j)
-				j = CType((j + 1),int32)
+				j = (j + 1)
 			Loop
 		End Sub
 		
