@@ -882,9 +882,9 @@ Public Class PNPEntity
         ' These are the ticks left over beyond the whole second, and ticks * 1000 / 10000 is
         ' ticks / 10, which is microseconds. For example, 0.25 s is 2,500,000 ticks, which
         ' gives 250000.
-        Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) _
+        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) _
                         * 1000)  _
-                        \ 10000),Long)
+                        \ 10000)
         tempString = microsec.ToString
         ' This keeps the fraction field at exactly 6 characters, so the total stays at 14 + 1
         ' + 6 + 4 = 25, the length ToDateTime requires.
