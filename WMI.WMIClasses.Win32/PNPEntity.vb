@@ -823,7 +823,7 @@ Public Class PNPEntity
         Dim tempMinsLong As Long = 0
         ' There are 600,000,000 ticks in one minute, so this gives the local offset in whole
         ' minutes. For example, +1h30m is 54,000,000,000 ticks, which gives 90.
-        Dim utcOffset As Long = CType((tempTimeSpan.Ticks / 600000000),Long)
+        Dim utcOffset As Long = CType((tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute),Long)
         ' Only the three offset digits are tested for wildcards. When they are "***", the sign
         ' is ignored and the value is returned as written, with no zone shift.
         tempString = dmtf.Substring(22, 3)
@@ -853,7 +853,7 @@ Public Class PNPEntity
         Dim utcString As String = String.Empty
         Dim tempString As String = String.Empty
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim utcOffset As Long = CType((tempTimeSpan.Ticks / 600000000),Long)
+        Dim utcOffset As Long = CType((tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute),Long)
         ' The offset field holds only three digits of minutes. Any offset whose size is above
         ' 999 is written as UTC with "+000" instead.
         If (System.Math.Abs(utcOffset) > 999) Then
@@ -863,7 +863,7 @@ Public Class PNPEntity
             If (tempTimeSpan.Ticks >= 0) Then
                 ' This is floating division, but whole-minute offsets print without a decimal
                 ' point. For example, 60 prints as "60", which is padded to "+060".
-                utcString = String.Concat("+", (tempTimeSpan.Ticks / 600000000).ToString.PadLeft(3, Global.Microsoft.VisualBasic.ChrW(48)))
+                utcString = String.Concat("+", (tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, Global.Microsoft.VisualBasic.ChrW(48)))
             Else
                 Dim strTemp As String = utcOffset.ToString
                 ' This drops the leading "-" from strings such as "-300" so the digits can be
@@ -884,7 +884,7 @@ Public Class PNPEntity
         ' gives 250000.
         Dim microsec As Long = ((([date].Ticks - initializer.Ticks) _
                         * 1000)  _
-                        \ 10000)
+                        \ System.TimeSpan.TicksPerMillisecond)
         tempString = microsec.ToString
         ' This keeps the fraction field at exactly 6 characters, so the total stays at 14 + 1
         ' + 6 + 4 = 25, the length ToDateTime requires.
