@@ -1256,7 +1256,7 @@ Public Class PortableBattery
 				Dim strUTC as string = Convert.ToString(UTCOffsetMinutes)
 				' Convert.ToString of -60 gives "-60". Dropping the first character and padding to
 				' three digits gives "-060".
-				utcString = Convert.ToString("-") + strUTC.Substring(1, strUTC.Length - 1).PadLeft(3,"0"c)
+				utcString = "-" + strUTC.Substring(1, strUTC.Length - 1).PadLeft(3,"0"c)
 		End If
 	End If
 	Dim dmtfDateTime as string = [date].Year.ToString().PadLeft(4, "0"c)
