@@ -1266,18 +1266,18 @@ Public Class PortableBattery
 	dmtfDateTime = dmtfDateTime + [date].Minute.ToString().PadLeft(2,"0"c)
 	dmtfDateTime = dmtfDateTime + [date].Second.ToString().PadLeft(2,"0"c)
 	dmtfDateTime = dmtfDateTime + "."
-	Dim milliseconds as long = 0
-	Dim tickString as string = String.Empty
+	Dim microsec as long = 0
+	Dim strMicrosec as string = String.Empty
 	' Ticks past the whole second, times 1000, divided by 10,000 ticks per millisecond, gives
 	' microseconds. Half a second is 5,000,000 ticks, which becomes 500000.
-	milliseconds = ([date].Ticks - (new DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks) * 1000 \ TimeSpan.TicksPerMillisecond
-	tickString = (milliseconds.ToString())
+	microsec = ([date].Ticks - (new DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)).Ticks) * 1000 \ TimeSpan.TicksPerMillisecond
+	strMicrosec = (microsec.ToString())
 	' This keeps the fraction at six characters, so together with the dot and the four-character
 	' offset the result stays 25 long.
-	If tickString.Length > 6 Then
-		tickString = tickString.Substring(0, 6)
+	If strMicrosec.Length > 6 Then
+		strMicrosec = strMicrosec.Substring(0, 6)
 	End If
-	dmtfDateTime = dmtfDateTime + tickString.PadLeft(6,"0"c)
+	dmtfDateTime = dmtfDateTime + strMicrosec.PadLeft(6,"0"c)
 	
 	dmtfDateTime = dmtfDateTime + utcString
 	Return dmtfDateTime
