@@ -253,7 +253,7 @@ Public Class PortResource
         Get
             ' A missing value reads as False, the same as a real False.
             If (curObj("Alias") Is Nothing) Then
-                Return CType(System.Convert.ToBoolean(0),Boolean)
+                Return System.Convert.ToBoolean(0)
             Else
                 Return CType(curObj("Alias"),Boolean)
             End If
@@ -325,7 +325,7 @@ Public Class PortResource
         Get
             ' A missing value reads as 0, the same as a real address of 0.
             If (curObj("EndingAddress") Is Nothing) Then
-                Return CType(System.Convert.ToUInt64(0),ULong)
+                Return System.Convert.ToUInt64(0)
             Else
                 Return CType(curObj("EndingAddress"),ULong)
             End If
@@ -388,7 +388,7 @@ Public Class PortResource
     Public ReadOnly Property StartingAddress() As ULong
         Get
             If (curObj("StartingAddress") Is Nothing) Then
-                Return CType(System.Convert.ToUInt64(0),ULong)
+                Return System.Convert.ToUInt64(0)
             Else
                 Return CType(curObj("StartingAddress"),ULong)
             End If
@@ -595,7 +595,7 @@ Public Class PortResource
         initializer = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks after the whole second, divided by 10, give microseconds. 1,234,567 ticks
         ' become 123456, as the integer division drops the rest.
-        Dim microsec As Long = CType(((([date].Ticks - initializer.Ticks) * 1000) \ 10000),Long)
+        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) \ 10000)
         tempString = microsec.ToString
         ' Keeps at most six digits, so the field width stays fixed at six.
         If (tempString.Length > 6) Then
