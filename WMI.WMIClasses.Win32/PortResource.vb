@@ -595,7 +595,7 @@ Public Class PortResource
         initializer = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks after the whole second, divided by 10, give microseconds. 1,234,567 ticks
         ' become 123456, as the integer division drops the rest.
-        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) \ 10000)
+        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond)
         tempString = microsec.ToString
         ' Keeps at most six digits, so the field width stays fixed at six.
         If (tempString.Length > 6) Then
