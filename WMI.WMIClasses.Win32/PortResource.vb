@@ -573,23 +573,23 @@ Public Class PortResource
         Dim dmtfDateTime As String = DateTime.Now.ToString
         Dim tempString As String = String.Empty
         Dim initializer As DateTime = DateTime.MinValue
-        Dim utcapsString As String = String.Empty
+        Dim utcString As String = String.Empty
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         Dim OffsetMins As Long = CType((tickOffset.Ticks / &H23C34600),Long)
         ' Three digits hold at most 999 minutes. Beyond that, the value is converted to UTC and
         ' written with "+000".
         If (Math.Abs(OffsetMins) > 999) Then
             [date] = [date].ToUniversalTime
-            utcapsString = "+000"
+            utcString = "+000"
         Else
             If (tickOffset.Ticks >= 0) Then
                 ' For an offset of +60 minutes this yields "+060".
-                utcapsString = String.Concat("+", (tickOffset.Ticks / &H23C34600).ToString.PadLeft(3, ChrW(48)))
+                utcString = String.Concat("+", (tickOffset.Ticks / &H23C34600).ToString.PadLeft(3, ChrW(48)))
             Else
                 tempString = OffsetMins.ToString
                 ' Drops the minus sign from, say, "-300" and adds it back in front of the padded
                 ' digits, giving "-300". "-5" gives "-005".
-                utcapsString = String.Concat("-", tempString.Substring(1, (tempString.Length - 1)).PadLeft(3, ChrW(48)))
+                utcString = String.Concat("-", tempString.Substring(1, (tempString.Length - 1)).PadLeft(3, ChrW(48)))
             End If
         End If
         initializer = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
@@ -601,7 +601,7 @@ Public Class PortResource
         If (tempString.Length > 6) Then
             tempString = tempString.Substring(0, 6)
         End If
-        dmtfDateTime = String.Concat(String.Concat(String.Concat(String.Concat(String.Concat(String.Concat(String.Concat(String.Concat([date].Year.ToString.PadLeft(4, ChrW(48)), [date].Month.ToString.PadLeft(2, ChrW(48))), [date].Day.ToString.PadLeft(2, ChrW(48))), [date].Hour.ToString.PadLeft(2, ChrW(48))), [date].Minute.ToString.PadLeft(2, ChrW(48))), [date].Second.ToString.PadLeft(2, ChrW(48))), "."), tempString.PadLeft(6, ChrW(48))), utcapsString)
+        dmtfDateTime = String.Concat(String.Concat(String.Concat(String.Concat(String.Concat(String.Concat(String.Concat(String.Concat([date].Year.ToString.PadLeft(4, ChrW(48)), [date].Month.ToString.PadLeft(2, ChrW(48))), [date].Day.ToString.PadLeft(2, ChrW(48))), [date].Hour.ToString.PadLeft(2, ChrW(48))), [date].Minute.ToString.PadLeft(2, ChrW(48))), [date].Second.ToString.PadLeft(2, ChrW(48))), "."), tempString.PadLeft(6, ChrW(48))), utcString)
         Return dmtfDateTime
     End Function
     
