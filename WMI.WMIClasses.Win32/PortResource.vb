@@ -479,7 +479,7 @@ Public Class PortResource
         Dim microsec As Long = 0
         Dim timeVal As String = dmtfDate
         Dim tempDateTime As DateTime = DateTime.MinValue
-        Dim dtmfBase As String = String.Empty
+        Dim tempString As String = String.Empty
         ' Each field made of asterisks keeps its default from DateTime.MinValue. An all-asterisk
         ' field therefore yields year 1, month 1, day 1 or a zero time part.
         If (timeVal Is Nothing) Then
@@ -492,36 +492,36 @@ Public Class PortResource
             Throw New ArgumentOutOfRangeException
         End If
         Try 
-            dtmfBase = timeVal.Substring(0, 4)
-            If (String.CompareOrdinal("****", dtmfBase) <> 0) Then
-                year = Int32.Parse(dtmfBase)
+            tempString = timeVal.Substring(0, 4)
+            If (String.CompareOrdinal("****", tempString) <> 0) Then
+                year = Int32.Parse(tempString)
             End If
-            dtmfBase = timeVal.Substring(4, 2)
-            If (String.CompareOrdinal("**", dtmfBase) <> 0) Then
-                month = Int32.Parse(dtmfBase)
+            tempString = timeVal.Substring(4, 2)
+            If (String.CompareOrdinal("**", tempString) <> 0) Then
+                month = Int32.Parse(tempString)
             End If
-            dtmfBase = timeVal.Substring(6, 2)
-            If (String.CompareOrdinal("**", dtmfBase) <> 0) Then
-                day = Int32.Parse(dtmfBase)
+            tempString = timeVal.Substring(6, 2)
+            If (String.CompareOrdinal("**", tempString) <> 0) Then
+                day = Int32.Parse(tempString)
             End If
-            dtmfBase = timeVal.Substring(8, 2)
-            If (String.CompareOrdinal("**", dtmfBase) <> 0) Then
-                hour = Int32.Parse(dtmfBase)
+            tempString = timeVal.Substring(8, 2)
+            If (String.CompareOrdinal("**", tempString) <> 0) Then
+                hour = Int32.Parse(tempString)
             End If
-            dtmfBase = timeVal.Substring(10, 2)
-            If (String.CompareOrdinal("**", dtmfBase) <> 0) Then
-                minute = Int32.Parse(dtmfBase)
+            tempString = timeVal.Substring(10, 2)
+            If (String.CompareOrdinal("**", tempString) <> 0) Then
+                minute = Int32.Parse(tempString)
             End If
-            dtmfBase = timeVal.Substring(12, 2)
-            If (String.CompareOrdinal("**", dtmfBase) <> 0) Then
-                second = Int32.Parse(dtmfBase)
+            tempString = timeVal.Substring(12, 2)
+            If (String.CompareOrdinal("**", tempString) <> 0) Then
+                second = Int32.Parse(tempString)
             End If
             ' Character 14 is the '.' separator, so the microseconds start at index 15.
-            dtmfBase = timeVal.Substring(15, 6)
-            If (String.CompareOrdinal("******", dtmfBase) <> 0) Then
+            tempString = timeVal.Substring(15, 6)
+            If (String.CompareOrdinal("******", tempString) <> 0) Then
                 ' One microsecond is 10 ticks. ".123456" becomes 1,234,560 ticks, added after the
                 ' whole seconds.
-                microsec = (Long.Parse(dtmfBase) * 10)
+                microsec = (Long.Parse(tempString) * 10)
             End If
             If (((((year < 0)  _
                         OrElse (month < 0))  _
@@ -546,13 +546,13 @@ Public Class PortResource
         Dim OffsetToBeAdjusted As Long = 0
         ' &H23C34600 is 600,000,000 ticks, which is one minute. An offset of +2 hours gives 120.
         Dim OffsetMins As Long = CType((tickOffset.Ticks / &H23C34600),Long)
-        dtmfBase = timeVal.Substring(22, 3)
+        tempString = timeVal.Substring(22, 3)
         ' "***" in the offset field means no zone, and the time is returned as written. Otherwise
         ' the sign at index 21 and three digits are parsed together.
-        If (String.CompareOrdinal(dtmfBase, "***") <> 0) Then
-            dtmfBase = timeVal.Substring(21, 4)
+        If (String.CompareOrdinal(tempString, "***") <> 0) Then
+            tempString = timeVal.Substring(21, 4)
             Try 
-                UTCOffset = Int32.Parse(dtmfBase)
+                UTCOffset = Int32.Parse(tempString)
             Catch e As Exception
                 e = e
                 Throw New ArgumentOutOfRangeException
