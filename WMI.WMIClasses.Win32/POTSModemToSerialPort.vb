@@ -285,7 +285,7 @@ Public Class POTSModemToSerialPort
                ' A missing value reads as 0, the same as a stored 0. Use
                ' IsNegotiatedDataWidthNull to tell them apart.
                If (curObj("NegotiatedDataWidth") Is Nothing) Then
-                   Return CType(System.Convert.ToUInt32(0), UInteger)
+                   Return System.Convert.ToUInt32(0)
                End If
                ' DirectCast needs the boxed value to be exactly UInt32. A value boxed as any
                ' other integer type throws InvalidCastException instead of converting.
@@ -307,7 +307,7 @@ Public Class POTSModemToSerialPort
        Public ReadOnly Property NegotiatedSpeed() As ULong
            Get
                If (curObj("NegotiatedSpeed") Is Nothing) Then
-                   Return CType(System.Convert.ToUInt64(0), ULong)
+                   Return System.Convert.ToUInt64(0)
                End If
                ' DirectCast needs the boxed value to be exactly UInt64. A value boxed as any
                ' other integer type throws InvalidCastException.
@@ -329,7 +329,7 @@ Public Class POTSModemToSerialPort
        Public ReadOnly Property NumberOfHardResets() As UInteger
            Get
                If (curObj("NumberOfHardResets") Is Nothing) Then
-                   Return CType(System.Convert.ToUInt32(0), UInteger)
+                   Return System.Convert.ToUInt32(0)
                End If
                ' DirectCast needs the boxed value to be exactly UInt32.
                Return DirectCast(curObj("NumberOfHardResets"), UInteger)
@@ -350,7 +350,7 @@ Public Class POTSModemToSerialPort
        Public ReadOnly Property NumberOfSoftResets() As UInteger
            Get
                If (curObj("NumberOfSoftResets") Is Nothing) Then
-                   Return CType(System.Convert.ToUInt32(0), UInteger)
+                   Return System.Convert.ToUInt32(0)
                End If
                ' DirectCast needs the boxed value to be exactly UInt32.
                Return DirectCast(curObj("NumberOfSoftResets"), UInteger)
