@@ -53,7 +53,7 @@ Public Class PrinterController
     End Sub
     
     Public Sub New(ByVal mgmtScope As System.Management.ManagementScope, ByVal keyAntecedent As System.Management.ManagementPath, ByVal keyDependent As System.Management.ManagementPath)
-        Me.New(CType(mgmtScope,System.Management.ManagementScope), New System.Management.ManagementPath(ConstructPath(keyAntecedent, keyDependent)), CType(Nothing,System.Management.ObjectGetOptions))
+        Me.New(mgmtScope, New System.Management.ManagementPath(ConstructPath(keyAntecedent, keyDependent)), CType(Nothing,System.Management.ObjectGetOptions))
     End Sub
     
     Public Sub New(ByVal path As System.Management.ManagementPath, ByVal getOptions As System.Management.ObjectGetOptions)
