@@ -846,9 +846,9 @@ Public Class PrintJob
         ' Multiplying the sub-second ticks by 1000 and dividing by 10000 is the same as dividing
         ' ticks by 10, which gives microseconds. Example: 5000 leftover ticks give 500, padded to
         ' "000500".
-        Dim microsec As Long = CType(((([date].Ticks - dtTemp.Ticks) _
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) _
                         * 1000)  _
-                        \ 10000),Long)
+                        \ 10000)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the field to the six digits the format has room for, so the result stays 25
         ' characters long.
