@@ -789,7 +789,7 @@ Public Class PrintJob
         Dim OffsetToBeAdjusted As Long = 0
         ' One minute is 600000000 ticks (10,000,000 per second times 60), so this is the local UTC
         ' offset in minutes.
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute),Long)
         ' Characters 22 to 24 are the offset digits. If they are "***", no offset is known and the
         ' value is returned as written, with no conversion.
         tempDate = tempString.Substring(22, 3)
@@ -816,7 +816,7 @@ Public Class PrintJob
     Public Shared Function ToDmtfDateTime(ByVal [date] As System.DateTime) As String
         Dim utcString As String = String.Empty
         Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / 600000000),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute),Long)
         ' The offset field holds only a sign and three digits, so an offset beyond 999 minutes
         ' cannot be written. In that case the value is converted to UTC and marked +000 instead.
         If (System.Math.Abs(OffsetMins) > 999) Then
@@ -826,7 +826,7 @@ Public Class PrintJob
             If (tickOffset.Ticks >= 0) Then
                 ' Example: an offset of one hour is 36000000000 ticks, which is 60 minutes,
                 ' written as "+060".
-                utcString = String.Concat("+", (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                utcString = String.Concat("+", (tickOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' OffsetMins is negative here, so its text starts with "-", and Substring(1) drops
                 ' that sign before padding. Example: -300 is written "-300" and -60 is written
@@ -848,7 +848,7 @@ Public Class PrintJob
         ' "000500".
         Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) _
                         * 1000)  _
-                        \ 10000)
+                        \ System.TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the field to the six digits the format has room for, so the result stays 25
         ' characters long.
