@@ -437,7 +437,7 @@ Public Class QuickFixEngineering
             If ("******" <> timeVal) Then
                 ' Microseconds are multiplied by 10 because one tick is 100 ns. For example,
                 ' "000250" gives 2,500 ticks, which is 0.25 ms.
-                ticks = (CType(Long.Parse(timeVal), long) * 10)
+                ticks = (Long.Parse(timeVal) * 10)
             End If
             If ((((((((year < 0)  _
                         OrElse (month < 0))  _
@@ -525,7 +525,7 @@ Public Class QuickFixEngineering
         Dim initializer As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks past the whole second are divided by 10 to give microseconds. For example,
         ' 2,500 ticks gives 250, which is written as "000250".
-        Dim microsec As Long = ((CType(([date].Ticks - initializer.Ticks), long) * 1000) \ 10000)
+        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) \ 10000)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
