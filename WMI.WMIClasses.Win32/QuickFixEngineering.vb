@@ -465,7 +465,7 @@ Public Class QuickFixEngineering
         Dim tzOffsetLong As Long = 0
         ' Dividing ticks by 600,000,000 (ticks per minute) gives the local UTC offset in minutes;
         ' one hour, 36,000,000,000 ticks, gives 60.
-        Dim tzDifferenceLong As Long = (tZone.Ticks / 600000000)
+        Dim tzDifferenceLong As Long = (tZone.Ticks / System.TimeSpan.TicksPerMinute)
         timeVal = dmtf.Substring(22, 3)
         ' Only the three offset digits are checked for the "***" wildcard. When they are
         ' wildcards, the time is returned exactly as written, with no zone conversion.
@@ -494,7 +494,7 @@ Public Class QuickFixEngineering
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = System.String.Empty
         Dim tZone As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim tzDifferenceLong As Long = (tZone.Ticks / 600000000)
+        Dim tzDifferenceLong As Long = (tZone.Ticks / System.TimeSpan.TicksPerMinute)
         ' An offset of more than 999 minutes cannot fit in the three offset digits. In that case
         ' the value is converted to UTC and tagged "+000" instead.
         If (System.Math.Abs(tzDifferenceLong) > 999) Then
@@ -504,7 +504,7 @@ Public Class QuickFixEngineering
             If (tZone.Ticks >= 0) Then
                 ' A positive offset is written with a plus sign and padded to three digits, so 60
                 ' minutes becomes "+060".
-                utcString = String.Concat("+", (tZone.Ticks / 600000000).ToString.PadLeft(3, "0"C))
+                utcString = String.Concat("+", (tZone.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"C))
             Else
                 ' The leading minus of the number is cut off before padding and then put back in
                 ' front, so -30 becomes "-030" and -300 becomes "-300".
@@ -525,7 +525,7 @@ Public Class QuickFixEngineering
         Dim initializer As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks past the whole second are divided by 10 to give microseconds. For example,
         ' 2,500 ticks gives 250, which is written as "000250".
-        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) \ 10000)
+        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * 1000) \ System.TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
