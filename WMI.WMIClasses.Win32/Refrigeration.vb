@@ -951,8 +951,7 @@ Public Class Refrigeration
         Dim second As Integer = initializer6.Second
         Dim microsec As Long = 0
         Dim tempString As String = String.Empty
-        Dim initializer7 As DateTime = New DateTime
-        Dim dtRet As DateTime = initializer7
+        Dim dtRet As DateTime = New DateTime
         tempString = dmtfDate
         If (tempString Is Nothing) Then
             Throw New ArgumentOutOfRangeException
