@@ -1052,10 +1052,10 @@ Public Class Refrigeration
         Dim tempString As String = String.Empty
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         ' Holds the local offset in whole minutes.
-        Dim offsetToUTCInMs As Long = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
+        Dim offsetMins As Long = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
         ' A DMTF offset has only three digits, so offsets beyond 999 minutes are written as
         ' UTC with "+000".
-        If (Math.Abs(offsetToUTCInMs) > 999) Then
+        If (Math.Abs(offsetMins) > 999) Then
             ' ToUniversalTime treats the date as local time.
             [date] = [date].ToUniversalTime
             tempString = "+000"
@@ -1063,7 +1063,7 @@ Public Class Refrigeration
             ' Zero or positive offsets are left-padded: +60 minutes gives "+060".
             tempString = ("+" + (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
         Else
-            Dim strTemp As String = offsetToUTCInMs.ToString
+            Dim strTemp As String = offsetMins.ToString
             ' Drops the minus sign from the number and pads the rest: -300 gives "-300", and
             ' -45 gives "-045".
             tempString = ("-" + strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c))
