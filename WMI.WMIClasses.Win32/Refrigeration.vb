@@ -1020,14 +1020,14 @@ Public Class Refrigeration
         ' force at that time applies.
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtRet)
         Dim UTC As Integer = 0
-        Dim UTCAsTimespan As Long = 0
+        Dim offsetToBeAdjusted As Long = 0
         ' Ticks over TicksPerMinute gives the local offset in minutes. "/" yields a Double,
         ' which Option Strict Off converts to Long.
-        Dim tickValueLocal As Long = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
-        Dim sign As String = dmtfDate.Substring(22, 3)
+        Dim offsetMins As Long = (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute)
+        Dim offsetDigits As String = dmtfDate.Substring(22, 3)
         ' When the offset digits are "***", the value is taken as already local and is not
         ' shifted.
-        If (("***" = sign) = False) Then
+        If (("***" = offsetDigits) = False) Then
             ' Reads the sign together with the three digits, so Int32.Parse yields a signed
             ' minute count such as -300.
             tempString = dmtfDate.Substring(21, 4)
@@ -1038,8 +1038,8 @@ Public Class Refrigeration
             End Try
             ' Shifts from the string's offset to local time. With a string offset of -300 and
             ' a local offset of +60, 60 - (-300) = 360 minutes are added.
-            UTCAsTimespan = (tickValueLocal - UTC)
-            dtRet = dtRet.AddMinutes(CDbl(UTCAsTimespan))
+            offsetToBeAdjusted = (offsetMins - UTC)
+            dtRet = dtRet.AddMinutes(CDbl(offsetToBeAdjusted))
         End If
         ToDateTime = dtRet
         Exit Function
