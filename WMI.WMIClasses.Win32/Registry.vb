@@ -550,9 +550,9 @@ Public Class Registry
            initializer = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
            ' Sub-second ticks times 1000 divided by ticks per millisecond gives microseconds. A
            ' remainder of 1234560 ticks gives 123456.
-           Dim microsec As Int64 = CType(((([date].Ticks - initializer.Ticks) _
+           Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks) _
                            * 1000) _
-                           \ System.TimeSpan.TicksPerMillisecond), Int64)
+                           \ System.TimeSpan.TicksPerMillisecond)
            Dim strMillisec As String = microsec.ToString
            ' Keeps the field at six characters so the whole string stays 25 long.
            If (strMillisec.Length > 6) Then
