@@ -497,24 +497,24 @@ Public Class Registry
            ' The local offset is taken for the parsed moment, so it follows the daylight-saving
            ' rules in force on that date, not the current one.
            Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnDateTime)
-           Dim diff As Int32 = 0
-           Dim sign As Int64 = 0
-           Dim offsetToBeAdjusted As Int64 = tickOffset.Ticks / System.TimeSpan.TicksPerMinute
+           Dim utcOffset As Int32 = 0
+           Dim offsetToBeAdjusted As Int64 = 0
+           Dim offsetMins As Int64 = tickOffset.Ticks / System.TimeSpan.TicksPerMinute
            ' The offset check looks only at the last three characters, but the parse reads four
            ' so that the sign is included. "+060" gives 60 and "-300" gives -300.
            tString = tempString.Substring((tempString.Length - 3), 3)
            If (tString <> "***") Then
                tString = tempString.Substring((tempString.Length - 4), 4)
                Try
-                   diff = Int32.Parse(tString)
+                   utcOffset = Int32.Parse(tString)
                Catch e As Exception
                    Throw (New ArgumentOutOfRangeException)
                End Try
                ' Converts from the string's offset to local time. A string at +060 read on a
                ' machine at +120 gets 60 minutes added. A wildcard offset leaves the value
                ' unchanged and treats it as local.
-               sign = (offsetToBeAdjusted - diff)
-               returnDateTime = returnDateTime.AddMinutes(CType(sign, Double))
+               offsetToBeAdjusted = (offsetMins - utcOffset)
+               returnDateTime = returnDateTime.AddMinutes(CType(offsetToBeAdjusted, Double))
            End If
            Return returnDateTime
        End Function
