@@ -524,10 +524,10 @@ Public Class Registry
            Dim initializer As DateTime = System.DateTime.MinValue
            Dim utcString As String = String.Empty
            Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-           Dim offsetToBeAdjusted As Int64 = tickOffset.Ticks / System.TimeSpan.TicksPerMinute
+           Dim offsetMins As Int64 = tickOffset.Ticks / System.TimeSpan.TicksPerMinute
            ' The offset field has room for only three digits. An offset over 999 minutes is
            ' written as UTC with +000.
-           If (Math.Abs(offsetToBeAdjusted) > 999) Then
+           If (Math.Abs(offsetMins) > 999) Then
                [date] = [date].ToUniversalTime()
                utcString = "+000"
            Else
@@ -536,7 +536,7 @@ Public Class Registry
                Else
                    ' Strips the minus sign from the text before padding, so -60 becomes "-060"
                    ' and -300 stays "-300".
-                   Dim strTemp As String = offsetToBeAdjusted.ToString
+                   Dim strTemp As String = offsetMins.ToString
                    utcString = ("-" + strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c))
                End If
            End If
