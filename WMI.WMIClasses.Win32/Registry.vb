@@ -553,13 +553,13 @@ Public Class Registry
            Dim microsec As Int64 = ((([date].Ticks - initializer.Ticks) _
                            * 1000) _
                            \ System.TimeSpan.TicksPerMillisecond)
-           Dim strMillisec As String = microsec.ToString
+           Dim strMicrosec As String = microsec.ToString
            ' Keeps the field at six characters so the whole string stays 25 long.
-           If (strMillisec.Length > 6) Then
-               strMillisec = strMillisec.Substring(0, 6)
+           If (strMicrosec.Length > 6) Then
+               strMicrosec = strMicrosec.Substring(0, 6)
            End If
            dmtfDateTime = (dmtfDateTime _
-                       + (strMillisec.PadLeft(6, "0"c) + utcString))
+                       + (strMicrosec.PadLeft(6, "0"c) + utcString))
            Return dmtfDateTime
        End Function
 
