@@ -804,7 +804,7 @@ Public Class ScheduledJob
         Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks after the whole second, divided by 10, give microseconds; a remainder of 4,560
         ' ticks gives 456, padded below to "000456".
-        Dim microsec As Long = CType((([date].Ticks - initializer.Ticks) * 1000 \ 10000), Long)
+        Dim microsec As Long = (([date].Ticks - initializer.Ticks) * 1000 \ 10000)
         strbuilder = New System.Text.StringBuilder
         strbuilder.Append(microsec.ToString)
         ' The microsecond field must stay at six characters to keep the whole string at 25.
