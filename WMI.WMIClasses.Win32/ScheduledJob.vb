@@ -746,7 +746,7 @@ Public Class ScheduledJob
         Dim OffsetToBeAdjusted As Long = 0
         ' 600000000 ticks make one minute (60 seconds at 10,000,000 ticks per second), so this
         ' turns the machine's UTC offset into whole minutes, e.g. +60 for one hour east of UTC.
-        Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000, Long)
+        Dim OffsetMins As Long = CType(tickOffset.Ticks / System.TimeSpan.TicksPerMinute, Long)
         ' Characters 22 to 24 hold the offset minutes. When they are "***" no zone is known and
         ' the time is returned without any shift.
         tempString = dmtf.Substring(22, 3)
@@ -776,7 +776,7 @@ Public Class ScheduledJob
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = String.Empty
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType(tickOffset.Ticks / 600000000, Long)
+        Dim OffsetMins As Long = CType(tickOffset.Ticks / System.TimeSpan.TicksPerMinute, Long)
         Dim strbuilder As System.Text.StringBuilder
         ' The offset field holds only three digits, so beyond 999 minutes the value is converted
         ' to UTC and written with "+000" instead.
@@ -785,7 +785,7 @@ Public Class ScheduledJob
             utcString = "+000"
         Else
             If (tickOffset.Ticks >= 0) Then
-                utcString = ("+" + (tickOffset.Ticks / 600000000).ToString.PadLeft(3, "0"c))
+                utcString = ("+" + (tickOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
             Else
                 ' The minus sign is written separately, so it is stripped from the number before
                 ' padding: -60 becomes "-060".
@@ -804,7 +804,7 @@ Public Class ScheduledJob
         Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The ticks after the whole second, divided by 10, give microseconds; a remainder of 4,560
         ' ticks gives 456, padded below to "000456".
-        Dim microsec As Long = (([date].Ticks - initializer.Ticks) * 1000 \ 10000)
+        Dim microsec As Long = (([date].Ticks - initializer.Ticks) * 1000 \ System.TimeSpan.TicksPerMillisecond)
         strbuilder = New System.Text.StringBuilder
         strbuilder.Append(microsec.ToString)
         ' The microsecond field must stay at six characters to keep the whole string at 25.
