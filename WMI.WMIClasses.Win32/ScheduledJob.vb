@@ -1074,8 +1074,8 @@ Public Class ScheduledJob
 
     '/// This method sends a request to the scheduler to create a scheduled job. A successful return implies that the scheduler has accepted the job. On successful return, the only background operation possibly still in process is the scheduling of the next event epoch.
     Public Shared Function Create(ByVal Command As String, ByVal DaysOfMonth As UInt32, ByVal DaysOfWeek As UInt32, ByVal InteractWithDesktop As Boolean, ByVal RunRepeatedly As Boolean, ByVal StartTime As DateTime, ByRef JobId As UInt32) As UInt32
-        Dim Method As Boolean = True
-        If (Method = True) Then
+        Dim IsMethodStatic As Boolean = True
+        If (IsMethodStatic = True) Then
             Dim mgmtClass As System.Management.ManagementClass
             Dim inParams As System.Management.ManagementBaseObject = Nothing
 
