@@ -1054,10 +1054,8 @@ Public Class SCSIControllerDevice
         mgmtPath = New ManagementPath(CreatedClassName)
         Dim tmpMgmtClass As System.Management.ManagementClass 
         tmpMgmtClass = New ManagementClass(mgmtScope,mgmtPath,Nothing)
-        Dim newObject As ManagementObject 
         ' The new instance exists only in memory until CommitObject calls Put.
-        newObject = tmpMgmtClass.CreateInstance()
-        Return New SCSIControllerDevice(newObject)
+        Return New SCSIControllerDevice(tmpMgmtClass.CreateInstance())
     End Function
 
     '''<summary>
