@@ -397,13 +397,13 @@ Public Class SecuritySetting
 			Dim inParams As ManagementBaseObject = Nothing
 			' The method runs with privileges enabled, and the caller's setting is saved here
 			' so it can be put back after the call.
-			Dim CheckVal As Boolean = PrivateLateBoundObject.Scope.Options.EnablePrivileges
+			Dim curEnablePrivileges As Boolean = PrivateLateBoundObject.Scope.Options.EnablePrivileges
 			PrivateLateBoundObject.Scope.Options.EnablePrivileges = true
 			Dim outParams As ManagementBaseObject = PrivateLateBoundObject.InvokeMethod("GetSecurityDescriptor", inParams, Nothing)
 			' The descriptor comes back in the Descriptor out parameter. The number returned
 			' is the WMI method's own ReturnValue.
 			Descriptor = CType(outParams.Properties("Descriptor").Value,ManagementBaseObject)
-			PrivateLateBoundObject.Scope.Options.EnablePrivileges = CheckVal
+			PrivateLateBoundObject.Scope.Options.EnablePrivileges = curEnablePrivileges
 			Return Convert.ToUInt32(outParams.Properties("ReturnValue").Value)
 		Else
 			' Embedded objects invoke nothing and return 0, so a 0 result here does not mean a
@@ -416,14 +416,14 @@ Public Class SecuritySetting
 	Public Function SetSecurityDescriptor(ByVal Descriptor As System.Management.ManagementBaseObject) As UInteger
 		If (isEmbedded = false) Then
 			Dim inParams As ManagementBaseObject = Nothing
-			Dim CheckVal As Boolean = PrivateLateBoundObject.Scope.Options.EnablePrivileges
+			Dim curEnablePrivileges As Boolean = PrivateLateBoundObject.Scope.Options.EnablePrivileges
 			PrivateLateBoundObject.Scope.Options.EnablePrivileges = true
 			' The input parameter object is built from the method's definition before
 			' Descriptor is filled in.
 			inParams = PrivateLateBoundObject.GetMethodParameters("SetSecurityDescriptor")
 			inParams("Descriptor") = Descriptor
 			Dim outParams As ManagementBaseObject = PrivateLateBoundObject.InvokeMethod("SetSecurityDescriptor", inParams, Nothing)
-			PrivateLateBoundObject.Scope.Options.EnablePrivileges = CheckVal
+			PrivateLateBoundObject.Scope.Options.EnablePrivileges = curEnablePrivileges
 			Return Convert.ToUInt32(outParams.Properties("ReturnValue").Value)
 		Else
 			Return Convert.ToUInt32(0)
