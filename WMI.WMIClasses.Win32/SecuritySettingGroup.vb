@@ -217,7 +217,7 @@ Public Class SecuritySettingGroup
         Get
             ' A null Group value is returned as Nothing rather than an empty path.
             If Not (curObj("Group") Is Nothing) Then
-                Return New ManagementPath(CType(curObj("Group").ToString(), String))
+                Return New ManagementPath(curObj("Group").ToString())
             Else
                 Return Nothing
             End If
@@ -226,7 +226,7 @@ Public Class SecuritySettingGroup
             ' With AutoCommit on, every key setter writes at once, so setting both Group and
             ' SecuritySetting issues two Put calls. Turn AutoCommit off and call CommitObject
             ' to write both in one Put. Embedded objects are only changed in memory.
-            curObj("Group") = CType(Value.Path, String)
+            curObj("Group") = Value.Path
             If ((isEmbedded = False) _
                         AndAlso (AutoCommitProp = True)) Then
                 PrivateLateBoundObject.Put()
@@ -239,13 +239,13 @@ Public Class SecuritySettingGroup
         Get
             ' A null SecuritySetting value is returned as Nothing rather than an empty path.
             If Not (curObj("SecuritySetting") Is Nothing) Then
-                Return New ManagementPath(CType(curObj("SecuritySetting").ToString(), String))
+                Return New ManagementPath(curObj("SecuritySetting").ToString())
             Else
                 Return Nothing
             End If
         End Get
         Set(ByVal Value As ManagementPath)
-            curObj("SecuritySetting") = CType(Value.Path, String)
+            curObj("SecuritySetting") = Value.Path
             If ((isEmbedded = False) _
                         AndAlso (AutoCommitProp = True)) Then
                 PrivateLateBoundObject.Put()
