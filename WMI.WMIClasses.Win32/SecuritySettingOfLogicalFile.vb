@@ -731,9 +731,7 @@ Public Class SecuritySettingOfLogicalFile
             End If
         End If
         Dim ManagementPath As New ManagementPath
-        Dim tmpClassName As String
-        tmpClassName = "Win32_SecuritySettingOfLogicalFile"
-        ManagementPath.ClassName = tmpClassName
+        ManagementPath.ClassName = "Win32_SecuritySettingOfLogicalFile"
         ManagementPath.NamespacePath = "root\CimV2"
         ' The namespace is also set on the class path. When the scope points elsewhere, the path's
         ' namespace decides which class is enumerated.
