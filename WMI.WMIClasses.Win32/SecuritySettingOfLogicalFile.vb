@@ -730,12 +730,12 @@ Public Class SecuritySettingOfLogicalFile
                 mgmtScope = statMgmtScope
             End If
         End If
-        Dim ManagementPath As New ManagementPath
-        ManagementPath.ClassName = "Win32_SecuritySettingOfLogicalFile"
-        ManagementPath.NamespacePath = "root\CimV2"
+        Dim pathObj As New ManagementPath
+        pathObj.ClassName = "Win32_SecuritySettingOfLogicalFile"
+        pathObj.NamespacePath = "root\CimV2"
         ' The namespace is also set on the class path. When the scope points elsewhere, the path's
         ' namespace decides which class is enumerated.
-        Dim ClassObj As New ManagementClass(mgmtScope, ManagementPath, Nothing)
+        Dim ClassObj As New ManagementClass(mgmtScope, pathObj, Nothing)
         ' EnsureLocatable is forced only when the caller gives no options. Options passed in by
         ' the caller are used exactly as given.
         If (enumOptions Is Nothing) Then
