@@ -314,12 +314,12 @@ Public Class ProgramGroupContents
             ' __CLASS and Win32_ProgramGroupContents somewhere in its __DERIVATION list.
             Dim sysPropClassAry As System.Array = CType(theObj("__DERIVATION"), System.Array)
             If ((Not (sysPropClassAry) Is Nothing)) Then
-                Dim strTempBaseClass As Integer = 0
-                For strTempBaseClass = 0 To sysPropClassAry.Length - 1
-                    If (String.Compare(CType(sysPropClassAry.GetValue(strTempBaseClass), String), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
+                Dim i As Integer = 0
+                For i = 0 To sysPropClassAry.Length - 1
+                    If (String.Compare(CType(sysPropClassAry.GetValue(i), String), Me.ManagementClassName, True, CultureInfo.InvariantCulture) = 0) Then
                         Return True
                     End If
-                Next strTempBaseClass
+                Next i
             End If
         End If
         Return False
