@@ -382,16 +382,11 @@ Public Class QuickFixEngineering
         ' 00:00:00). A field given as asterisks keeps that value.
         Dim initializer As DateTime = CDate(Nothing)
         Dim year As Integer = initializer.Year
-        Dim initializer2 As DateTime = CDate(Nothing)
-        Dim month As Integer = initializer2.Month
-        Dim initializer3 As DateTime = CDate(Nothing)
-        Dim day As Integer = initializer3.Day
-        Dim initializer4 As DateTime = CDate(Nothing)
-        Dim hour As Integer = initializer4.Hour
-        Dim initializer5 As DateTime = CDate(Nothing)
-        Dim minute As Integer = initializer5.Minute
-        Dim initializer6 As DateTime = CDate(Nothing)
-        Dim second As Integer = initializer6.Second
+        Dim month As Integer = initializer.Month
+        Dim day As Integer = initializer.Day
+        Dim hour As Integer = initializer.Hour
+        Dim minute As Integer = initializer.Minute
+        Dim second As Integer = initializer.Second
         Dim ticks As Long = 0
         Dim dmtf As String = dmtfDate
         Dim tempDate As DateTime = CDate(Nothing)
