@@ -939,16 +939,11 @@ Public Class Refrigeration
         ' DateTime value (year 1, month 1, day 1, midnight).
         Dim initializer As DateTime = New DateTime
         Dim year As Integer = initializer.Year
-        Dim initializer2 As DateTime = New DateTime
-        Dim month As Integer = initializer2.Month
-        Dim initializer3 As DateTime = New DateTime
-        Dim day As Integer = initializer3.Day
-        Dim initializer4 As DateTime = New DateTime
-        Dim hour As Integer = initializer4.Hour
-        Dim initializer5 As DateTime = New DateTime
-        Dim minute As Integer = initializer5.Minute
-        Dim initializer6 As DateTime = New DateTime
-        Dim second As Integer = initializer6.Second
+        Dim month As Integer = initializer.Month
+        Dim day As Integer = initializer.Day
+        Dim hour As Integer = initializer.Hour
+        Dim minute As Integer = initializer.Minute
+        Dim second As Integer = initializer.Second
         Dim microsec As Long = 0
         Dim tempString As String = String.Empty
         Dim dtRet As DateTime = New DateTime
