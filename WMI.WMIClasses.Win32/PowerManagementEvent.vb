@@ -590,8 +590,7 @@ Public Class PowerManagementEvent
     Private Shared Function ConstructPath() As String
         ' The string names the class only, with no key values, so it identifies no single
         ' instance.
-        Dim strPath As String = "root\CimV2:Win32_PowerManagementEvent"
-        Return strPath
+        Return "root\CimV2:Win32_PowerManagementEvent"
     End Function
 
     '''<summary>
