@@ -789,8 +789,7 @@ Public Class ProcessStartTrace
     End Sub
     
     Private Shared Function ConstructPath() As String
-        Dim strPath As String = "root\CimV2:Win32_ProcessStartTrace"
-        Return strPath
+        Return "root\CimV2:Win32_ProcessStartTrace"
     End Function
     
     ''' <summary>
