@@ -390,8 +390,7 @@ Public Class SecurityDescriptor
     End Sub
 
     Private Shared Function ConstructPath() As String
-        Dim strPath As String = "root\CimV2:Win32_SecurityDescriptor"
-        Return strPath
+        Return "root\CimV2:Win32_SecurityDescriptor"
     End Function
 
     'Different overloads of GetInstances.
