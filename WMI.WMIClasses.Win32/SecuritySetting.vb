@@ -301,8 +301,7 @@ Public Class SecuritySetting
 	End Sub
 	
 	Private Shared Function ConstructPath() As String
-		Dim strPath As String = "root\CimV2:Win32_SecuritySetting"
-		Return strPath
+		Return "root\CimV2:Win32_SecuritySetting"
 	End Function
 	
 	Public Shared Function GetInstances() As SecuritySettingCollection
