@@ -780,11 +780,10 @@ Public Class PrintJob
         ' month 13, throws from the DateTime constructor itself, also as
         ' ArgumentOutOfRangeException.
         dtNew = New System.DateTime(year, month, day, hour, minute, second, 0)
-        initializer = dtNew
-        initializer = initializer.AddTicks(microsec)
+        dtNew = dtNew.AddTicks(microsec)
         ' The local offset is taken at the parsed moment rather than at the current time. Across a
         ' daylight-saving change, this gives the offset that applied at that moment.
-        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(initializer)
+        Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtNew)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
         ' One minute is 600000000 ticks (10,000,000 per second times 60), so this is the local UTC
@@ -804,9 +803,9 @@ Public Class PrintJob
             ' Shifts the value from the string's offset to the machine's local offset. Example: if
             ' the string says +060 and the machine is at +120 minutes, 60 minutes are added.
             OffsetToBeAdjusted = (OffsetMins - UTCOffset)
-            initializer = initializer.AddMinutes(CType(OffsetToBeAdjusted,Double))
+            dtNew = dtNew.AddMinutes(CType(OffsetToBeAdjusted,Double))
         End If
-        Return initializer
+        Return dtNew
     End Function
     
     ''' <summary>
