@@ -491,8 +491,7 @@ Public Class Registry
            End Try
            ' The DateTime constructor can still throw for values such as month 13 or day 0. That
            ' happens outside the Try, so it surfaces as the constructor's own exception.
-           initializer = New DateTime(year, month, day, hour, minute, second, 0)
-           returnDateTime = initializer
+           returnDateTime = New DateTime(year, month, day, hour, minute, second, 0)
            returnDateTime = returnDateTime.AddTicks(millisec)
            ' The local offset is taken for the parsed moment, so it follows the daylight-saving
            ' rules in force on that date, not the current one.
