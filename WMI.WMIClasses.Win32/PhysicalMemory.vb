@@ -1263,8 +1263,8 @@ Public Class PhysicalMemory
         ' code, so daylight saving at that date counts. A value read from a remote machine
         ' therefore ends up in this machine's local time, not the remote one's.
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtmResult)
-        Dim tzInt As Integer = 0
-        Dim tzOffset As Long = 0
+        Dim utcOffset As Integer = 0
+        Dim offsetToBeAdjusted As Long = 0
         ' Ticks to whole minutes, since 600,000,000 ticks are 60 seconds. A local offset of
         ' +5:30 gives 330, and Math.Round drops any fraction.
         Dim offsetMins As Long = CType(Math.Round((tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute)),Long)
@@ -1276,17 +1276,17 @@ Public Class PhysicalMemory
             ' -300 and "+060" to 60.
             tempDate = tempString.Substring(21, 4)
             Try 
-                tzInt = Integer.Parse(tempDate)
+                utcOffset = Integer.Parse(tempDate)
             Catch e As System.Exception
                 Throw New System.ArgumentOutOfRangeException
             End Try
             ' Shifts from the string's offset to the local one. Example: string offset +060
             ' and a local offset of 120 minutes give 120 - 60 = 60 minutes added, so 10:00 at
             ' +060 becomes 11:00 local.
-            tzOffset = (offsetMins - tzInt)
+            offsetToBeAdjusted = (offsetMins - utcOffset)
             ' Applied after the DateTime is built, so it can roll the day, month or year over.
             ' It runs outside the Try, so an exception here is not rewrapped.
-            dtmResult = dtmResult.AddMinutes(tzOffset)
+            dtmResult = dtmResult.AddMinutes(offsetToBeAdjusted)
         End If
         Return dtmResult
     End Function
