@@ -819,8 +819,8 @@ Public Class PNPEntity
         ' The local offset is taken at the parsed wall-clock value before any zone shift, so
         ' daylight saving is judged at that value.
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(datetime)
-        Dim tempMins As Integer = 0
-        Dim tempMinsLong As Long = 0
+        Dim dmtfOffset As Integer = 0
+        Dim offsetToBeAdjusted As Long = 0
         ' There are 600,000,000 ticks in one minute, so this gives the local offset in whole
         ' minutes. For example, +1h30m is 54,000,000,000 ticks, which gives 90.
         Dim utcOffset As Long = CType((tempTimeSpan.Ticks / System.TimeSpan.TicksPerMinute),Long)
@@ -832,15 +832,15 @@ Public Class PNPEntity
             ' Integer.Parse("-300") gives -300.
             tempString = dmtf.Substring(21, 4)
             Try
-                tempMins = Integer.Parse(tempString)
+                dmtfOffset = Integer.Parse(tempString)
             Catch e As System.Exception
                 Throw New System.ArgumentOutOfRangeException
             End Try
             ' This shifts the value from the source offset to the local offset. With a source
             ' of "-300" and a local offset of +60, 60 - (-300) = 360 minutes are added. The
             ' result is built with the plain Date constructor, so its Kind is Unspecified.
-            tempMinsLong = (utcOffset - tempMins)
-            datetime = datetime.AddMinutes(tempMinsLong)
+            offsetToBeAdjusted = (utcOffset - dmtfOffset)
+            datetime = datetime.AddMinutes(offsetToBeAdjusted)
         End If
         Return datetime
     End Function
