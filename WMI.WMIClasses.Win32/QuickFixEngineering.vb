@@ -457,7 +457,7 @@ Public Class QuickFixEngineering
         ' applies, not today's.
         Dim tZone As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
         Dim tzOffset As Integer = 0
-        Dim tzOffsetLong As Long = 0
+        Dim offsetToBeAdjusted As Long = 0
         ' Dividing ticks by 600,000,000 (ticks per minute) gives the local UTC offset in minutes;
         ' one hour, 36,000,000,000 ticks, gives 60.
         Dim tzDifferenceLong As Long = (tZone.Ticks / System.TimeSpan.TicksPerMinute)
@@ -477,8 +477,8 @@ Public Class QuickFixEngineering
             ' This moves the time from the offset written in the string to the local offset. For
             ' example, with a local offset of +60 and a string offset of -300, 60 - (-300) = 360
             ' minutes are added, so 10:30 at -300 reads as 16:30 local.
-            tzOffsetLong = (tzDifferenceLong - tzOffset)
-            tempDate = tempDate.AddMinutes(tzOffsetLong)
+            offsetToBeAdjusted = (tzDifferenceLong - tzOffset)
+            tempDate = tempDate.AddMinutes(offsetToBeAdjusted)
         End If
         Return tempDate
     End Function
