@@ -1215,7 +1215,7 @@ Public Class PortableBattery
 	' can convert differently at other times of year.
 	Dim tickOffset as TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(value)
 	Dim signAdjustedOffsetMinutes as integer = 0
-	Dim UTCOffsetLong as long = 0
+	Dim offsetToBeAdjusted as long = 0
 	Dim UTCOffsetMinutes as long = tickOffset.Ticks / TimeSpan.TicksPerMinute
 	' Only characters 22 to 24 decide whether an offset is present. When they are not asterisks,
 	' the sign at 21 is parsed with them, so "-300" gives -300 minutes.
@@ -1230,8 +1230,8 @@ Public Class PortableBattery
 		' This shifts the value from the string's offset into the machine's local offset. A string
 		' offset of -300 on a machine at +60 adds 60 - (-300) = 360 minutes. An asterisk offset
 		' skips the shift, so the value is taken as already local.
-		UTCOffsetLong = UTCOffsetMinutes - signAdjustedOffsetMinutes
-		value = value.AddMinutes (UTCOffsetLong)
+		offsetToBeAdjusted = UTCOffsetMinutes - signAdjustedOffsetMinutes
+		value = value.AddMinutes (offsetToBeAdjusted)
 	End If
 		Return value
 	End Function
