@@ -460,7 +460,7 @@ Public Class QuickFixEngineering
         Dim offsetToBeAdjusted As Long = 0
         ' Dividing ticks by 600,000,000 (ticks per minute) gives the local UTC offset in minutes;
         ' one hour, 36,000,000,000 ticks, gives 60.
-        Dim tzDifferenceLong As Long = (tZone.Ticks / System.TimeSpan.TicksPerMinute)
+        Dim offsetMins As Long = (tZone.Ticks / System.TimeSpan.TicksPerMinute)
         timeVal = dmtf.Substring(22, 3)
         ' Only the three offset digits are checked for the "***" wildcard. When they are
         ' wildcards, the time is returned exactly as written, with no zone conversion.
@@ -477,7 +477,7 @@ Public Class QuickFixEngineering
             ' This moves the time from the offset written in the string to the local offset. For
             ' example, with a local offset of +60 and a string offset of -300, 60 - (-300) = 360
             ' minutes are added, so 10:30 at -300 reads as 16:30 local.
-            offsetToBeAdjusted = (tzDifferenceLong - tzOffset)
+            offsetToBeAdjusted = (offsetMins - tzOffset)
             tempDate = tempDate.AddMinutes(offsetToBeAdjusted)
         End If
         Return tempDate
@@ -489,10 +489,10 @@ Public Class QuickFixEngineering
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
         Dim utcString As String = System.String.Empty
         Dim tZone As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim tzDifferenceLong As Long = (tZone.Ticks / System.TimeSpan.TicksPerMinute)
+        Dim offsetMins As Long = (tZone.Ticks / System.TimeSpan.TicksPerMinute)
         ' An offset of more than 999 minutes cannot fit in the three offset digits. In that case
         ' the value is converted to UTC and tagged "+000" instead.
-        If (System.Math.Abs(tzDifferenceLong) > 999) Then
+        If (System.Math.Abs(offsetMins) > 999) Then
             [date] = [date].ToUniversalTime
             utcString = "+000"
         Else
@@ -503,7 +503,7 @@ Public Class QuickFixEngineering
             Else
                 ' The leading minus of the number is cut off before padding and then put back in
                 ' front, so -30 becomes "-030" and -300 becomes "-300".
-                Dim strTemp As String = tzDifferenceLong.ToString
+                Dim strTemp As String = offsetMins.ToString
                 utcString = String.Concat("-", strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"C))
             End If
         End If
