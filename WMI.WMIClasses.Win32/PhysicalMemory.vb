@@ -1187,7 +1187,7 @@ Public Class PhysicalMemory
         Dim minute As Integer = initializer.Minute
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim dtmResult As System.DateTime = System.DateTime.MinValue
         Dim tempDate As String = String.Empty
@@ -1234,8 +1234,8 @@ Public Class PhysicalMemory
             tempDate = tempString.Substring(15, 6)
             If (String.CompareOrdinal("******", tempDate) <> 0) Then
                 ' Microseconds times 10 gives ticks, one tick being 100 ns, so "000123"
-                ' becomes 1230 ticks. With an all-asterisk field microsec stays 0.
-                microsec = (Long.Parse(tempDate) * 10)
+                ' becomes 1230 ticks. With an all-asterisk field ticks stays 0.
+                ticks = (Long.Parse(tempDate) * 10)
             End If
             ' Integer.Parse accepts a leading sign, so a field such as "-1" parses. This check
             ' turns a negative field into the same exception as a parse failure.
@@ -1246,7 +1246,7 @@ Public Class PhysicalMemory
                         OrElse ((minute < 0)  _
                         OrElse ((minute < 0)  _
                         OrElse ((second < 0)  _
-                        OrElse (microsec < 0)))))))) Then
+                        OrElse (ticks < 0)))))))) Then
                 Throw New System.ArgumentOutOfRangeException
             End If
         Catch e As System.Exception
@@ -1258,7 +1258,7 @@ Public Class PhysicalMemory
         ' outside the Try, so DateTime's own ArgumentOutOfRangeException reaches the caller.
         ' Milliseconds are 0 because the fraction is added as ticks on the next line.
         dtmResult = New System.DateTime(year, month, day, hour, minute, second, 0)
-        dtmResult = dtmResult.AddTicks(microsec)
+        dtmResult = dtmResult.AddTicks(ticks)
         ' The UTC offset is taken for the parsed wall-clock time on the machine running this
         ' code, so daylight saving at that date counts. A value read from a remote machine
         ' therefore ends up in this machine's local time, not the remote one's.
