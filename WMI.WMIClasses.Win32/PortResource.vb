@@ -476,7 +476,7 @@ Public Class PortResource
         Dim minute As Integer = initializer.Minute
         initializer = DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim timeVal As String = dmtfDate
         Dim tempDateTime As DateTime = DateTime.MinValue
         Dim tempString As String = String.Empty
@@ -521,7 +521,7 @@ Public Class PortResource
             If (String.CompareOrdinal("******", tempString) <> 0) Then
                 ' One microsecond is 10 ticks. ".123456" becomes 1,234,560 ticks, added after the
                 ' whole seconds.
-                microsec = (Long.Parse(tempString) * 10)
+                ticks = (Long.Parse(tempString) * 10)
             End If
             If (((((year < 0)  _
                         OrElse (month < 0))  _
@@ -530,7 +530,7 @@ Public Class PortResource
                         OrElse ((minute < 0)  _
                         OrElse ((minute < 0)  _
                         OrElse ((second < 0)  _
-                        OrElse (microsec < 0))))) Then
+                        OrElse (ticks < 0))))) Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -538,7 +538,7 @@ Public Class PortResource
             Throw New ArgumentOutOfRangeException
         End Try
         tempDateTime = New DateTime(year, month, day, hour, minute, second, 0)
-        tempDateTime = tempDateTime.AddTicks(microsec)
+        tempDateTime = tempDateTime.AddTicks(ticks)
         ' The local offset is taken for the parsed moment itself, so daylight saving at that date
         ' is applied.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
