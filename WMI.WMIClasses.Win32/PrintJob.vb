@@ -713,7 +713,7 @@ Public Class PrintJob
         Dim minute As Integer = initializer.Minute
         initializer = System.DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         initializer = System.DateTime.MinValue
         Dim dtNew As System.DateTime = initializer
@@ -759,7 +759,7 @@ Public Class PrintJob
             ' 5000 ticks.
             tempDate = tempString.Substring(15, 6)
             If ("******" <> tempDate) Then
-                microsec = (Long.Parse(tempDate) * 10)
+                ticks = (Long.Parse(tempDate) * 10)
             End If
             If ((((((((year < 0)  _
                         OrElse (month < 0)) _
@@ -768,7 +768,7 @@ Public Class PrintJob
                         OrElse (minute < 0)) _
                         OrElse (minute < 0)) _
                         OrElse (second < 0)) _
-                        OrElse (microsec < 0)) Then
+                        OrElse (ticks < 0)) Then
                 Throw New System.ArgumentOutOfRangeException
             End If
         Catch e As System.Exception
@@ -780,7 +780,7 @@ Public Class PrintJob
         ' month 13, throws from the DateTime constructor itself, also as
         ' ArgumentOutOfRangeException.
         dtNew = New System.DateTime(year, month, day, hour, minute, second, 0)
-        dtNew = dtNew.AddTicks(microsec)
+        dtNew = dtNew.AddTicks(ticks)
         ' The local offset is taken at the parsed moment rather than at the current time. Across a
         ' daylight-saving change, this gives the offset that applied at that moment.
         Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtNew)
