@@ -944,7 +944,7 @@ Public Class Refrigeration
         Dim hour As Integer = initializer.Hour
         Dim minute As Integer = initializer.Minute
         Dim second As Integer = initializer.Second
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = String.Empty
         Dim dtRet As DateTime = New DateTime
         tempString = dmtfDate
@@ -987,7 +987,7 @@ Public Class Refrigeration
             tempString = dmtfDate.Substring(15, 6)
             If (("******" = tempString) = False) Then
                 ' One microsecond is 10 ticks, so "000123" adds 1230 ticks.
-                microsec = (Int64.Parse(tempString) * 10)
+                ticks = (Int64.Parse(tempString) * 10)
             End If
             ' Int32.Parse accepts a leading minus, so negative fields are rejected here
             ' explicitly.
@@ -998,7 +998,7 @@ Public Class Refrigeration
                         OrElse (minute < 0)) _
                         OrElse (minute < 0)) _
                         OrElse (second < 0)) _
-                        OrElse (microsec < 0))) Then
+                        OrElse (ticks < 0))) Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -1010,7 +1010,7 @@ Public Class Refrigeration
         ' An out-of-range month, day or time throws from this constructor, which sits outside
         ' the try.
         dtRet = New DateTime(year, month, day, hour, minute, second, 0)
-        dtRet = dtRet.AddTicks(microsec)
+        dtRet = dtRet.AddTicks(ticks)
         ' The local offset is taken for the parsed wall-clock time, so daylight saving in
         ' force at that time applies.
         Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtRet)
