@@ -1152,7 +1152,7 @@ Public Class PortableBattery
 	Dim hour as integer = initializer.Hour
 	Dim minute as integer = initializer.Minute
 	Dim second as integer = initializer.Second
-	Dim millisec as long = 0
+	Dim ticks as long = 0
 	Dim strDmtfDate as string = dmtfDate
 	Dim value as DateTime = DateTime.MinValue
 	Dim tempString as String = String.Empty
@@ -1196,12 +1196,12 @@ Public Class PortableBattery
 			' The six digits after the dot count microseconds, and multiplying by ten turns them
 			' into 100-nanosecond ticks. For example, "250000" becomes 2,500,000 ticks, which is a
 			' quarter second.
-			millisec = long.Parse(tempString) * 10
+			ticks = long.Parse(tempString) * 10
 		End If
 		' Int32.Parse accepts a leading minus, such as "-1" in a two-character field, so negative
 		' parts are rejected here. The Catch below turns this and every parse error into
 		' ArgumentOutOfRangeException.
-		If year < 0 or month < 0 or day < 0 or hour < 0 or minute < 0 or minute < 0 or second < 0 or millisec < 0 Then
+		If year < 0 or month < 0 or day < 0 or hour < 0 or minute < 0 or minute < 0 or second < 0 or ticks < 0 Then
 			Throw New ArgumentOutOfRangeException
 		End If
 	Catch e As Exception
@@ -1210,7 +1210,7 @@ Public Class PortableBattery
 	' This runs outside the Try, so fields out of range for a date, such as month 00 or day 31 of
 	' a 30-day month, raise DateTime's own ArgumentOutOfRangeException.
 	value = new DateTime( year, month, day, hour, minute, second, 0 )
-	value = value.AddTicks (millisec)
+	value = value.AddTicks (ticks)
 	' This is the local zone's offset at that moment, daylight saving included, so the same string
 	' can convert differently at other times of year.
 	Dim tickOffset as TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(value)
