@@ -430,7 +430,7 @@ Public Class Registry
            Dim minute As Integer = initializer.Minute
            initializer = System.DateTime.MinValue
            Dim second As Integer = initializer.Second
-           Dim millisec As Long = 0
+           Dim ticks As Long = 0
            Dim tempString As String = dmtfDate
            Dim returnDateTime As DateTime = System.DateTime.MinValue
            Dim tString As String = String.Empty
@@ -474,7 +474,7 @@ Public Class Registry
                ' turns them into ticks of 100 ns, so "123456" adds 1234560 ticks.
                tString = tempString.Substring(15, 6)
                If (Not ("******" = tString)) Then
-                   millisec = Int64.Parse(tString) * 10
+                   ticks = Int64.Parse(tString) * 10
                End If
                If ((((((((year < 0) _
                                OrElse (month < 0)) _
@@ -483,7 +483,7 @@ Public Class Registry
                                OrElse (minute < 0)) _
                                OrElse (minute < 0)) _
                                OrElse (second < 0)) _
-                               OrElse (millisec < 0)) Then
+                               OrElse (ticks < 0)) Then
                    Throw (New ArgumentOutOfRangeException)
                End If
            Catch e As Exception
@@ -492,7 +492,7 @@ Public Class Registry
            ' The DateTime constructor can still throw for values such as month 13 or day 0. That
            ' happens outside the Try, so it surfaces as the constructor's own exception.
            returnDateTime = New DateTime(year, month, day, hour, minute, second, 0)
-           returnDateTime = returnDateTime.AddTicks(millisec)
+           returnDateTime = returnDateTime.AddTicks(ticks)
            ' The local offset is taken for the parsed moment, so it follows the daylight-saving
            ' rules in force on that date, not the current one.
            Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(returnDateTime)
