@@ -544,8 +544,8 @@ Public Class PortResource
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
         Dim UTCOffset As Integer = 0
         Dim OffsetToBeAdjusted As Long = 0
-        ' &H23C34600 is 600,000,000 ticks, which is one minute. An offset of +2 hours gives 120.
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / &H23C34600),Long)
+        ' Ticks divided by the ticks in a minute: an offset of +2 hours gives 120.
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute),Long)
         tempString = timeVal.Substring(22, 3)
         ' "***" in the offset field means no zone, and the time is returned as written. Otherwise
         ' the sign at index 21 and three digits are parsed together.
@@ -575,7 +575,7 @@ Public Class PortResource
         Dim initializer As DateTime = DateTime.MinValue
         Dim utcString As String = String.Empty
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType((tickOffset.Ticks / &H23C34600),Long)
+        Dim OffsetMins As Long = CType((tickOffset.Ticks / System.TimeSpan.TicksPerMinute),Long)
         ' Three digits hold at most 999 minutes. Beyond that, the value is converted to UTC and
         ' written with "+000".
         If (Math.Abs(OffsetMins) > 999) Then
@@ -584,7 +584,7 @@ Public Class PortResource
         Else
             If (tickOffset.Ticks >= 0) Then
                 ' For an offset of +60 minutes this yields "+060".
-                utcString = String.Concat("+", (tickOffset.Ticks / &H23C34600).ToString.PadLeft(3, ChrW(48)))
+                utcString = String.Concat("+", (tickOffset.Ticks / System.TimeSpan.TicksPerMinute).ToString.PadLeft(3, ChrW(48)))
             Else
                 tempString = OffsetMins.ToString
                 ' Drops the minus sign from, say, "-300" and adds it back in front of the padded
