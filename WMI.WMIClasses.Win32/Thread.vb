@@ -292,7 +292,7 @@ Public Class Thread
             ' them apart. DirectCast needs the boxed value to be a UInt64, which is how
             ' System.Management returns a WMI uint64.
             If (Me.curObj("ElapsedTime") Is Nothing) Then
-                Return CType(System.Convert.ToUInt64(0),ULong)
+                Return System.Convert.ToUInt64(0)
             Else
                 Return DirectCast(Me.curObj("ElapsedTime"),ULong)
             End If
@@ -392,7 +392,7 @@ Public Class Thread
     Public ReadOnly Property KernelModeTime() As ULong
         Get
             If (Me.curObj("KernelModeTime") Is Nothing) Then
-                Return CType(System.Convert.ToUInt64(0),ULong)
+                Return System.Convert.ToUInt64(0)
             Else
                 Return DirectCast(Me.curObj("KernelModeTime"),ULong)
             End If
@@ -455,7 +455,7 @@ Public Class Thread
             ' A missing value returns 0, which is also a valid priority; use IsPriorityNull to
             ' tell them apart.
             If (Me.curObj("Priority") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return DirectCast(Me.curObj("Priority"),UInteger)
             End If
@@ -485,7 +485,7 @@ Public Class Thread
     Public ReadOnly Property PriorityBase() As UInteger
         Get
             If (Me.curObj("PriorityBase") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return DirectCast(Me.curObj("PriorityBase"),UInteger)
             End If
@@ -535,7 +535,7 @@ Public Class Thread
             ' DirectCast requires the boxed value to be a UInt32, matching the UInteger return
             ' type.
             If (Me.curObj("StartAddress") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0),UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 Return DirectCast(Me.curObj("StartAddress"),UInteger)
             End If
@@ -651,7 +651,7 @@ Public Class Thread
     Public ReadOnly Property UserModeTime() As ULong
         Get
             If (Me.curObj("UserModeTime") Is Nothing) Then
-                Return CType(System.Convert.ToUInt64(0),ULong)
+                Return System.Convert.ToUInt64(0)
             Else
                 Return DirectCast(Me.curObj("UserModeTime"),ULong)
             End If
@@ -780,7 +780,7 @@ Public Class Thread
                 ' From here on Microsecond holds ticks, not microseconds. One microsecond is
                 ' ten 100-ns ticks, so "250000" becomes 2,500,000 ticks (0.25 s), which is
                 ' added by AddTicks below.
-                Microsecond = CType(((Long.Parse(tempString) * 10)),Long)
+                Microsecond = (Long.Parse(tempString) * 10)
             End If
             ' Integer.Parse accepts a leading minus sign, so a field such as "-1" parses. This
             ' check rejects any negative component.
@@ -871,8 +871,8 @@ Public Class Thread
         ' The sub-second remainder in ticks, times 1000 and divided by TicksPerMillisecond, is
         ' the remainder divided by ten, i.e. microseconds: 2,500,000 ticks gives 250000. The
         ' result is cut to six digits and left-padded with zeros, so 500 µs becomes "000500".
-        Dim microsec As Long = CType((((([date].Ticks - datetime2.Ticks) * 1000) _
-                        \ TimeSpan.TicksPerMillisecond)),Long)
+        Dim microsec As Long = ((([date].Ticks - datetime2.Ticks) * 1000) _
+                        \ TimeSpan.TicksPerMillisecond)
         tempString = microsec.ToString
         If (tempString.Length > 6) Then
             tempString = tempString.Substring(0, 6)
