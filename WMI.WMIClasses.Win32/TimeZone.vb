@@ -218,7 +218,7 @@ Public Class TimeZone
     <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), TypeConverter(GetType(WMIValueTypeConverter)), Description("The Bias property specifies the current bias for local time translation. The bias is the difference between Coordinated Universal Time (UTC) and local time. All translations between UTC and local time are based on the following formula: UTC = local time + bias. This member is required.")> Public ReadOnly Property Bias() As Integer
         Get
             If curObj("Bias") Is Nothing Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(curObj("Bias"), Integer)
             End If
@@ -249,7 +249,7 @@ Public Class TimeZone
     <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), TypeConverter(GetType(WMIValueTypeConverter)), Description("The DaylightBias property specifies a bias value to be used during local time translations that occur during daylight time. This member is ignored if a value for the DaylightDay member is not supplied. The value of this member is added to the Bias member to form the bias used during daylight time. In most time zones, the value of this member is -60.")> Public ReadOnly Property DaylightBias() As Integer
         Get
             If curObj("DaylightBias") Is Nothing Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(curObj("DaylightBias"), Integer)
             End If
