@@ -161,7 +161,7 @@ Public Class UninterruptiblePowerSupply
 	Public ReadOnly Property LateBoundObject() As ManagementBaseObject
 		Get
 			' Gives the embedded object when embedded, otherwise the bound ManagementObject.
-			Return CType(curObj,ManagementBaseObject)
+			Return curObj
 		End Get
 	End Property
 
