@@ -1429,8 +1429,7 @@ Public Shared Function ToDateTime(dmtfDate As String) As DateTime
  Catch e As Exception
   ' Any failure in the block, including a FormatException from Int32.Parse, is rethrown as
   ' ArgumentOutOfRangeException without the original exception attached.
-  Dim converterException As New ArgumentOutOfRangeException()
-  Throw converterException
+  Throw (New ArgumentOutOfRangeException())
  End Try
  ' Out-of-range parts such as month 13 or hour 25 pass the checks above. They are rejected here
  ' by the DateTime constructor, which also throws ArgumentOutOfRangeException.
@@ -1459,8 +1458,7 @@ Public Shared Function ToDateTime(dmtfDate As String) As DateTime
    tickOffset = Int32.Parse(tempString)
   Catch e As Exception
    ' A malformed offset such as "+0x1" ends in the same exception type as every other bad field.
-   Dim converterException As New ArgumentOutOfRangeException()
-   Throw converterException
+   Throw (New ArgumentOutOfRangeException())
   End Try
   ' Moves the value from the string's zone into local time. Example: a string offset of +060 and
   ' a local offset of +120 give 120 - 60 = 60, so 60 minutes are added.
