@@ -1109,8 +1109,8 @@ Public Class USBHub
         Dim tempDate As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Remainder ticks × 1000 / TicksPerMillisecond is ticks divided by 10, which is
         ' microseconds. For example 1,234,560 ticks gives 123456 and is written as ".123456".
-        Dim microsec As Long = CType((([date].Ticks - tempDate.Ticks)  _
-                    * 1000 \ TimeSpan.TicksPerMillisecond),Long)
+        Dim microsec As Long = (([date].Ticks - tempDate.Ticks)  _
+                    * 1000 \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
