@@ -682,16 +682,16 @@ Public Class USBHub
             If (arrEnumAry Is Nothing) Then
                 Return Nothing
             End If
-            Dim arrEnum As Integer
+            Dim i As Integer
             ' VB array bounds are upper indexes, so Length - 1 gives exactly one slot per
             ' source element.
             Dim retEnumAry(arrEnumAry.Length - 1) As PowerManagementCapabilitiesValues
-            arrEnum = 0
-            Do While (arrEnum < arrEnumAry.Length)
+            i = 0
+            Do While (i < arrEnumAry.Length)
                 ' Each element goes through Convert.ToInt32, so any integer type stored by the
                 ' service is accepted.
-                retEnumAry(arrEnum) = CType(System.Convert.ToInt32(arrEnumAry.GetValue(arrEnum)),PowerManagementCapabilitiesValues)
-                arrEnum = (arrEnum + 1)
+                retEnumAry(i) = CType(System.Convert.ToInt32(arrEnumAry.GetValue(i)),PowerManagementCapabilitiesValues)
+                i = (i + 1)
             Loop
             Return retEnumAry
         End Get
@@ -901,13 +901,13 @@ Public Class USBHub
             ' Win32_USBHub is also accepted.
             parentClasses = CType(theObj("__DERIVATION"),System.Array)
             If (Not (parentClasses) Is Nothing) Then
-                Dim parentClass As Integer
-                parentClass = 0
-                Do While (parentClass < parentClasses.Length)
-                    If (String.Compare(CType(parentClasses.GetValue(parentClass),String), Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0) Then
+                Dim i As Integer
+                i = 0
+                Do While (i < parentClasses.Length)
+                    If (String.Compare(CType(parentClasses.GetValue(i),String), Me.ManagementClassName, true, CultureInfo.InvariantCulture) = 0) Then
                         Return true
                     End If
-                    parentClass = (parentClass + 1)
+                    i = (i + 1)
                 Loop
             End If
         End If
