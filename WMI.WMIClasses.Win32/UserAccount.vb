@@ -988,7 +988,7 @@ Public Class UserAccount
         ' Multiplying by 1000 and dividing by 10000 divides ticks by 10, giving microseconds, so
         ' 2500 ticks become 250, written as "000250". Integer division drops any part of a
         ' microsecond.
-        Dim tempMicrosec As Long = CType(((([date].Ticks - tempDate.Ticks) * Long.Parse("1000")) \ Long.Parse("10000")),Long)
+        Dim tempMicrosec As Long = ((([date].Ticks - tempDate.Ticks) * Long.Parse("1000")) \ Long.Parse("10000"))
         tempString = tempMicrosec.ToString
         ' Keeps the microsecond field at six characters so the total length stays 25.
         If (tempString.Length > 6) Then
