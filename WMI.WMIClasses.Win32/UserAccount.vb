@@ -983,8 +983,7 @@ Public Class UserAccount
         dmtfDateTime = (dmtfDateTime + ".")
         ' The same instant cut to whole seconds; the tick difference from the original is the
         ' fraction of a second.
-        Dim initializer As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        tempDate = initializer
+        tempDate = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Multiplying by 1000 and dividing by 10000 divides ticks by 10, giving microseconds, so
         ' 2500 ticks become 250, written as "000250". Integer division drops any part of a
         ' microsecond.
@@ -1259,8 +1258,7 @@ Public Class UserAccount
         Dim mgmtClass As New System.Management.ManagementClass(mgmtScope, mgmtPath, Nothing)
         ' CreateInstance on the class returns a ManagementObject, so the bound constructor is
         ' chosen and the result is not embedded.
-        Dim instance As UserAccount = New UserAccount(mgmtClass.CreateInstance)
-        Return instance
+        Return New UserAccount(mgmtClass.CreateInstance)
     End Function
 
     '/ <summary>
