@@ -424,23 +424,19 @@ Public Class UserDesktop
 	'WMI objects currently in the WMI repository
 	'*************************************************************
 	Public Shared Function GetInstances() As UserDesktopCollection
-		Dim arrObjCollection As UserDesktopCollection = GetInstances(CType(Nothing, ManagementScope), CType(Nothing, EnumerationOptions))
-		Return arrObjCollection
+		Return GetInstances(CType(Nothing, ManagementScope), CType(Nothing, EnumerationOptions))
 	End Function
 	
 	Public Shared Function GetInstances(ByVal condition As String) As UserDesktopCollection
-		Dim arrObjCollection As UserDesktopCollection = GetInstances(Nothing, condition, Nothing)
-		Return arrObjCollection
+		Return GetInstances(Nothing, condition, Nothing)
 	End Function
 	
 	Public Shared Function GetInstances(ByVal selectedProperties() As String) As UserDesktopCollection
-		Dim arrObjCollection As UserDesktopCollection = GetInstances(Nothing, Nothing, selectedProperties)
-		Return arrObjCollection
+		Return GetInstances(Nothing, Nothing, selectedProperties)
 	End Function
 	
 	Public Shared Function GetInstances(ByVal condition As String, ByVal selectedProperties() As String) As UserDesktopCollection
-		Dim arrObjCollection As UserDesktopCollection = GetInstances(Nothing, condition, selectedProperties)
-		Return arrObjCollection
+		Return GetInstances(Nothing, condition, selectedProperties)
 	End Function
 	
 	Public Shared Function GetInstances(ByVal mgmtScope As ManagementScope, ByVal enumOptions As EnumerationOptions) As UserDesktopCollection
