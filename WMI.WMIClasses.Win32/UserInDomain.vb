@@ -312,17 +312,17 @@ Public Class UserInDomain
                Return true
 		Else
 			Dim parents As Array = CType(theObj("__DERIVATION"),System.Array)
-			Dim i2 As Integer
+			Dim i As Integer
 			If (Not parents Is Nothing) Then
-				i2 = 0
-				Do While (i2 < parents.Length)
+				i = 0
+				Do While (i < parents.Length)
                        If _
                            (String.Compare _
-                                       (CType(parents.GetValue(i2),String), ManagementClassName, _
+                                       (CType(parents.GetValue(i),String), ManagementClassName, _
                                         true, CultureInfo.InvariantCulture) = 0) Then
                            Return true
                        End If
-                       i2 = (i2 + 1)
+                       i = (i + 1)
                    Loop
                End If
            End If
