@@ -643,8 +643,7 @@ Public Class UTCTime
         ' ManagementClass.CreateInstance returns a ManagementObject, so the ManagementObject
         ' overload is chosen, not the embedded one. The new, unsaved instance therefore
         ' supports CommitObject, which writes it with Put, and Delete.
-        Dim newObj As UTCTime = New UTCTime(tmpMgmtClass.CreateInstance)
-        Return newObj
+        Return New UTCTime(tmpMgmtClass.CreateInstance)
     End Function
     
     <Browsable(true)>  _
