@@ -784,8 +784,7 @@ Public Class VideoSettings
         ' ManagementClass.CreateInstance returns a ManagementObject, so this call uses the
         ' bound, non-embedded constructor. The new instance exists only in memory until
         ' CommitObject writes it with Put.
-        Dim WMIObject As VideoSettings = New VideoSettings(ObjectClass.CreateInstance)
-        Return WMIObject
+        Return New VideoSettings(ObjectClass.CreateInstance)
     End Function
     
     ' <summary>Deletes instance of the WMI class</summary>
