@@ -270,7 +270,7 @@ Public Class VoltageProbe
         Get
             ' Hundredths of a percent: 150 means plus or minus 1.5%.
             If (Me.curObj("Accuracy") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("Accuracy"), Integer)
             End If
@@ -448,7 +448,7 @@ Public Class VoltageProbe
             If (Me.curObj("ConfigManagerUserConfig") Is Nothing) Then
                 ' Convert.ToBoolean(0) is False, so a null value and a real False read the
                 ' same here.
-                Return CType(System.Convert.ToBoolean(0), Boolean)
+                Return System.Convert.ToBoolean(0)
             Else
                 Return CType(Me.curObj("ConfigManagerUserConfig"), Boolean)
             End If
@@ -488,7 +488,7 @@ Public Class VoltageProbe
     Public ReadOnly Property CurrentReading() As Integer
         Get
             If (Me.curObj("CurrentReading") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 ' CType from Object converts any boxed numeric type to Integer. A value above
                 ' Integer.MaxValue throws OverflowException.
@@ -539,7 +539,7 @@ Public Class VoltageProbe
     Public ReadOnly Property ErrorCleared() As Boolean
         Get
             If (Me.curObj("ErrorCleared") Is Nothing) Then
-                Return CType(System.Convert.ToBoolean(0), Boolean)
+                Return System.Convert.ToBoolean(0)
             Else
                 Return CType(Me.curObj("ErrorCleared"), Boolean)
             End If
@@ -610,7 +610,7 @@ Public Class VoltageProbe
     Public ReadOnly Property IsLinear() As Boolean
         Get
             If (Me.curObj("IsLinear") Is Nothing) Then
-                Return CType(System.Convert.ToBoolean(0), Boolean)
+                Return System.Convert.ToBoolean(0)
             Else
                 Return CType(Me.curObj("IsLinear"), Boolean)
             End If
@@ -638,7 +638,7 @@ Public Class VoltageProbe
     Public ReadOnly Property LastErrorCode() As UInteger
         Get
             If (Me.curObj("LastErrorCode") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0), UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 ' DirectCast requires the boxed value to be exactly UInteger. A value boxed as
                 ' any other numeric type throws InvalidCastException instead of being
@@ -672,7 +672,7 @@ Public Class VoltageProbe
     Public ReadOnly Property LowerThresholdCritical() As Integer
         Get
             If (Me.curObj("LowerThresholdCritical") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("LowerThresholdCritical"), Integer)
             End If
@@ -703,7 +703,7 @@ Public Class VoltageProbe
     Public ReadOnly Property LowerThresholdFatal() As Integer
         Get
             If (Me.curObj("LowerThresholdFatal") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("LowerThresholdFatal"), Integer)
             End If
@@ -736,7 +736,7 @@ Public Class VoltageProbe
     Public ReadOnly Property LowerThresholdNonCritical() As Integer
         Get
             If (Me.curObj("LowerThresholdNonCritical") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("LowerThresholdNonCritical"), Integer)
             End If
@@ -765,7 +765,7 @@ Public Class VoltageProbe
     Public ReadOnly Property MaxReadable() As Integer
         Get
             If (Me.curObj("MaxReadable") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("MaxReadable"), Integer)
             End If
@@ -794,7 +794,7 @@ Public Class VoltageProbe
     Public ReadOnly Property MinReadable() As Integer
         Get
             If (Me.curObj("MinReadable") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("MinReadable"), Integer)
             End If
@@ -833,7 +833,7 @@ Public Class VoltageProbe
     Public ReadOnly Property NominalReading() As Integer
         Get
             If (Me.curObj("NominalReading") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("NominalReading"), Integer)
             End If
@@ -862,7 +862,7 @@ Public Class VoltageProbe
     Public ReadOnly Property NormalMax() As Integer
         Get
             If (Me.curObj("NormalMax") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("NormalMax"), Integer)
             End If
@@ -891,7 +891,7 @@ Public Class VoltageProbe
     Public ReadOnly Property NormalMin() As Integer
         Get
             If (Me.curObj("NormalMin") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("NormalMin"), Integer)
             End If
@@ -970,7 +970,7 @@ Public Class VoltageProbe
     Public ReadOnly Property PowerManagementSupported() As Boolean
         Get
             If (Me.curObj("PowerManagementSupported") Is Nothing) Then
-                Return CType(System.Convert.ToBoolean(0), Boolean)
+                Return System.Convert.ToBoolean(0)
             Else
                 Return CType(Me.curObj("PowerManagementSupported"), Boolean)
             End If
@@ -1000,7 +1000,7 @@ Public Class VoltageProbe
     Public ReadOnly Property Resolution() As UInteger
         Get
             If (Me.curObj("Resolution") Is Nothing) Then
-                Return CType(System.Convert.ToUInt32(0), UInteger)
+                Return System.Convert.ToUInt32(0)
             Else
                 ' Same exact-type rule as LastErrorCode: only a boxed UInteger passes
                 ' DirectCast.
@@ -1104,7 +1104,7 @@ Public Class VoltageProbe
     Public ReadOnly Property Tolerance() As Integer
         Get
             If (Me.curObj("Tolerance") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("Tolerance"), Integer)
             End If
@@ -1135,7 +1135,7 @@ Public Class VoltageProbe
     Public ReadOnly Property UpperThresholdCritical() As Integer
         Get
             If (Me.curObj("UpperThresholdCritical") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("UpperThresholdCritical"), Integer)
             End If
@@ -1166,7 +1166,7 @@ Public Class VoltageProbe
     Public ReadOnly Property UpperThresholdFatal() As Integer
         Get
             If (Me.curObj("UpperThresholdFatal") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("UpperThresholdFatal"), Integer)
             End If
@@ -1200,7 +1200,7 @@ Public Class VoltageProbe
     Public ReadOnly Property UpperThresholdNonCritical() As Integer
         Get
             If (Me.curObj("UpperThresholdNonCritical") Is Nothing) Then
-                Return CType(0, Integer)
+                Return 0
             Else
                 Return CType(Me.curObj("UpperThresholdNonCritical"), Integer)
             End If
@@ -1454,8 +1454,8 @@ Public Class VoltageProbe
         Dim dtTemp As Date = initializer
         ' Sub-second ticks times 1000, divided by ticks per millisecond, equals ticks / 10,
         ' the microsecond count. 1234560 leftover ticks give 123456.
-        Dim microsec As Long = CType((CType((([date].Ticks - dtTemp.Ticks) _
-                                * 1000), Long) \ TimeSpan.TicksPerMillisecond), Long)
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) _
+                                * 1000) \ TimeSpan.TicksPerMillisecond)
         strValue = CType(microsec, String)
         ' Keeps the microsecond field at six characters so the whole string stays 25 long, the
         ' length ToDateTime requires.
