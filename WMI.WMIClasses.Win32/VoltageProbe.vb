@@ -1444,14 +1444,13 @@ Public Class VoltageProbe
         strValue = CType([date].Second, String)
         dmtfDateTime = String.Concat(dmtfDateTime, strValue.PadLeft(2, "0"c))
         dmtfDateTime = (dmtfDateTime + ".")
-        Dim initializer As Date = New Date([date].Year, _
+        Dim dtTemp As Date = New Date([date].Year, _
                     [date].Month, _
                     [date].Day, _
                     [date].Hour, _
                     [date].Minute, _
                     [date].Second, _
                     0)
-        Dim dtTemp As Date = initializer
         ' Sub-second ticks times 1000, divided by ticks per millisecond, equals ticks / 10,
         ' the microsecond count. 1234560 leftover ticks give 123456.
         Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) _
