@@ -221,8 +221,7 @@ Public Class VolumeQuotaSetting
                ' Each read parses a new ManagementPath from the stored reference. Changing the
                ' returned path does not change the object. A null reference yields Nothing.
                If (Not (curObj("Element")) Is Nothing) Then
-                   Dim tmpPath As ManagementPath = New ManagementPath(curObj("Element").ToString())
-                   Return tmpPath
+                   Return New ManagementPath(curObj("Element").ToString())
                Else
                    Return Nothing
                End If
@@ -237,8 +236,7 @@ Public Class VolumeQuotaSetting
                ' Same rules as Element: a new path per read, and Nothing when the reference is
                ' null.
                If (Not (curObj("Setting")) Is Nothing) Then
-                   Dim tmpPath As ManagementPath = New ManagementPath(curObj("Setting").ToString())
-                   Return tmpPath
+                   Return New ManagementPath(curObj("Setting").ToString())
                Else
                    Return Nothing
                End If
