@@ -407,8 +407,7 @@ Public Class DeviceSettings
         ' tmpMgmtClass.CreateInstance returns a ManagementObject, so the bound (non-embedded)
         ' constructor is chosen. Setters then Put when AutoCommit is on. The new instance exists
         ' only in memory until the first Put.
-        Dim tmpObj As DeviceSettings = New DeviceSettings(tmpMgmtClass.CreateInstance)
-        Return tmpObj
+        Return New DeviceSettings(tmpMgmtClass.CreateInstance)
     End Function
     
     <System.ComponentModel.BrowsableAttribute(true)> _
