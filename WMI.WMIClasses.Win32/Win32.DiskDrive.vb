@@ -2191,7 +2191,7 @@ Public Class DiskDrive
 			' The WMI Reset method takes no inputs, so Nothing is passed. The ReturnValue from
 			' the method is passed back unchanged.
 			Reset_outParams = PrivateLateBoundObject.InvokeMethod("Reset", mthReset, Nothing)
-			Return CType(Convert.ToUInt32(Reset_outParams.Properties("ReturnValue").Value),System.UInt32)
+			Return Convert.ToUInt32(Reset_outParams.Properties("ReturnValue").Value)
 		Else
 			Return Convert.ToUInt32(0)
 		End If
@@ -2212,7 +2212,7 @@ Public Class DiskDrive
 			' overload leaves it out.
 			SetPowerState_inParams("Time") = ToDmtfDateTime(Time)
 			SetPowerState_outParams = PrivateLateBoundObject.InvokeMethod("SetPowerState", SetPowerState_inParams, Nothing)
-			Return CType(Convert.ToUInt32(SetPowerState_outParams.Properties("ReturnValue").Value),System.UInt32)
+			Return Convert.ToUInt32(SetPowerState_outParams.Properties("ReturnValue").Value)
 		Else
 			Return Convert.ToUInt32(0)
 		End If
