@@ -1832,10 +1832,10 @@ Public Class DiskDrive
 		' This is the local zone's offset on the given date, daylight saving included. It
 		' becomes the last four characters of the result.
 		Dim span As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		Dim minWithinLimits As Long = (span.Ticks / 600000000)
+		Dim tzOffsetMins As Long = (span.Ticks / 600000000)
 		' The offset field has room for only three digits, so an offset above 999 minutes
 		' cannot be written. The date is then converted to UTC and written with a +000 offset.
-		If (System.Math.Abs(minWithinLimits) > 999) Then
+		If (System.Math.Abs(tzOffsetMins) > 999) Then
 			[date] = [date].ToUniversalTime
 			utcString = "+000"
 		Else
@@ -1844,7 +1844,7 @@ Public Class DiskDrive
 				' becomes "+060", and zero becomes "+000".
 				utcString = String.Format("+{0}",(span.Ticks / 600000000).ToString.PadLeft(3, Char.Parse("0")))
 			Else
-				tempString = minWithinLimits.ToString
+				tempString = tzOffsetMins.ToString
 				' For a negative offset, the minus sign is removed before padding and put back
 				' in front. So -30 becomes "-030", not "0-30".
 				utcString = String.Format("-{0}",tempString.Substring(1, (tempString.Length - 1)).PadLeft(3, Char.Parse("0")))
