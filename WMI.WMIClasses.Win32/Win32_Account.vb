@@ -319,7 +319,7 @@ Public Class [Account]
         Get
             ' A null value reads as False; IsLocalAccountNull tells the two cases apart.
             If (Me.curObj("LocalAccount") Is Nothing) Then
-                Return CType(false,Boolean)
+                Return false
             Else
                 Return CType(Me.curObj("LocalAccount"),Boolean)
             End If
@@ -594,8 +594,8 @@ Public Class [Account]
         ' This is the same instant cut to whole seconds. The leftover ticks divided by 10 are the
         ' microseconds, so 5,000,000 leftover ticks give 500000.
         Dim initializer As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        Dim microsec As Long = CType((([date].Ticks - initializer.Ticks) _
-                    * 1000 \ 10000), Long)
+        Dim microsec As Long = (([date].Ticks - initializer.Ticks) _
+                    * 1000 \ 10000)
         Dim microsecStr As String = microsec.ToString()
         ' Keeps the microsecond field at six characters so the offset starts at position 21.
         If (microsecStr.Length > 6) Then
