@@ -321,7 +321,7 @@ Description("Size in bytes of the blocks which form this StorageExtent. If varia
 Public ReadOnly Property BlockSize() As ULong
 Get
 If (Me.curObj("BlockSize") Is Nothing) Then
-	Return CType(System.Convert.ToUInt64(0),ULong)
+	Return System.Convert.ToUInt64(0)
 End If
 ' DirectCast requires the boxed value to be exactly ULong, as WMI uint64 values
 ' are. Any other boxed type throws InvalidCastException instead of being
@@ -350,7 +350,7 @@ Get
 If (Me.curObj("Bootable") Is Nothing) Then
 	' A missing flag reads as False. IsBootableNull separates that case from a
 	' stored False.
-	Return CType(System.Convert.ToBoolean(0),Boolean)
+	Return System.Convert.ToBoolean(0)
 End If
 Return CType(Me.curObj("Bootable"),Boolean)
 End Get
@@ -374,7 +374,7 @@ Description("The BootPartition property determines whether the partition is the 
 Public ReadOnly Property BootPartition() As Boolean
 Get
 If (Me.curObj("BootPartition") Is Nothing) Then
-	Return CType(System.Convert.ToBoolean(0),Boolean)
+	Return System.Convert.ToBoolean(0)
 End If
 Return CType(Me.curObj("BootPartition"),Boolean)
 End Get
@@ -435,7 +435,7 @@ Description("Indicates whether the device is using a user-defined configuration.
 Public ReadOnly Property ConfigManagerUserConfig() As Boolean
 Get
 If (Me.curObj("ConfigManagerUserConfig") Is Nothing) Then
-	Return CType(System.Convert.ToBoolean(0),Boolean)
+	Return System.Convert.ToBoolean(0)
 End If
 Return CType(Me.curObj("ConfigManagerUserConfig"),Boolean)
 End Get
@@ -489,7 +489,7 @@ Description("The DiskIndex property indicates the index number of the disk conta
 Public ReadOnly Property DiskIndex() As UInteger
 Get
 If (Me.curObj("DiskIndex") Is Nothing) Then
-	Return CType(System.Convert.ToUInt32(0),UInteger)
+	Return System.Convert.ToUInt32(0)
 End If
 ' DirectCast requires a boxed UInteger here. Another numeric type throws
 ' InvalidCastException rather than converting.
@@ -515,7 +515,7 @@ Description("ErrorCleared is a boolean property indicating that the error report
 Public ReadOnly Property ErrorCleared() As Boolean
 Get
 If (Me.curObj("ErrorCleared") Is Nothing) Then
-	Return CType(System.Convert.ToBoolean(0),Boolean)
+	Return System.Convert.ToBoolean(0)
 End If
 Return CType(Me.curObj("ErrorCleared"),Boolean)
 End Get
@@ -559,7 +559,7 @@ Description("The HiddenSectors property indicates the number of hidden sectors i
 Public ReadOnly Property HiddenSectors() As UInteger
 Get
 If (Me.curObj("HiddenSectors") Is Nothing) Then
-	Return CType(System.Convert.ToUInt32(0),UInteger)
+	Return System.Convert.ToUInt32(0)
 End If
 Return DirectCast(Me.curObj("HiddenSectors"),UInteger)
 End Get
@@ -583,7 +583,7 @@ Description("The Index property indicates the index number of the partition." & 
 Public ReadOnly Property Index() As UInteger
 Get
 If (Me.curObj("Index") Is Nothing) Then
-	Return CType(System.Convert.ToUInt32(0),UInteger)
+	Return System.Convert.ToUInt32(0)
 End If
 Return DirectCast(Me.curObj("Index"),UInteger)
 End Get
@@ -612,7 +612,7 @@ Get
 If (Not (Me.curObj("InstallDate")) Is Nothing) Then
 	Return ToDateTime(CType(Me.curObj("InstallDate"),String))
 Else
-	Return CType(System.DateTime.MinValue,DateTime)
+	Return System.DateTime.MinValue
 End If
 End Get
 End Property
@@ -635,7 +635,7 @@ Description("LastErrorCode captures the last error code reported by the logical 
 Public ReadOnly Property LastErrorCode() As UInteger
 Get
 If (Me.curObj("LastErrorCode") Is Nothing) Then
-	Return CType(System.Convert.ToUInt32(0),UInteger)
+	Return System.Convert.ToUInt32(0)
 End If
 Return DirectCast(Me.curObj("LastErrorCode"),UInteger)
 End Get
@@ -671,7 +671,7 @@ Get
 ' Per the description, the extent's byte size is BlockSize times this count. For
 ' example, 512 × 2068448 = 1059045376.
 If (Me.curObj("NumberOfBlocks") Is Nothing) Then
-	Return CType(System.Convert.ToUInt64(0),ULong)
+	Return System.Convert.ToUInt64(0)
 End If
 Return DirectCast(Me.curObj("NumberOfBlocks"),ULong)
 End Get
@@ -727,7 +727,7 @@ Description("Boolean indicating that the Device can be power managed - ie, put i
 Public ReadOnly Property PowerManagementSupported() As Boolean
 Get
 If (Me.curObj("PowerManagementSupported") Is Nothing) Then
-	Return CType(System.Convert.ToBoolean(0),Boolean)
+	Return System.Convert.ToBoolean(0)
 End If
 Return CType(Me.curObj("PowerManagementSupported"),Boolean)
 End Get
@@ -751,7 +751,7 @@ Description("Boolean indicating that the DiskPartition is labelled as the primar
 Public ReadOnly Property PrimaryPartition() As Boolean
 Get
 If (Me.curObj("PrimaryPartition") Is Nothing) Then
-	Return CType(System.Convert.ToBoolean(0),Boolean)
+	Return System.Convert.ToBoolean(0)
 End If
 Return CType(Me.curObj("PrimaryPartition"),Boolean)
 End Get
@@ -785,7 +785,7 @@ Description("The RewritePartition property specifies whether the partition infor
 Public ReadOnly Property RewritePartition() As Boolean
 Get
 If (Me.curObj("RewritePartition") Is Nothing) Then
-	Return CType(System.Convert.ToBoolean(0),Boolean)
+	Return System.Convert.ToBoolean(0)
 End If
 Return CType(Me.curObj("RewritePartition"),Boolean)
 End Get
@@ -809,7 +809,7 @@ Description("The Size property indicates the total size (in bytes) of the partit
 Public ReadOnly Property Size() As ULong
 Get
 If (Me.curObj("Size") Is Nothing) Then
-	Return CType(System.Convert.ToUInt64(0),ULong)
+	Return System.Convert.ToUInt64(0)
 End If
 Return DirectCast(Me.curObj("Size"),ULong)
 End Get
@@ -833,7 +833,7 @@ Description("The StartingOffset property indicates the starting offset (in bytes
 Public ReadOnly Property StartingOffset() As ULong
 Get
 If (Me.curObj("StartingOffset") Is Nothing) Then
-	Return CType(System.Convert.ToUInt64(0),ULong)
+	Return System.Convert.ToUInt64(0)
 End If
 Return DirectCast(Me.curObj("StartingOffset"),ULong)
 End Get
@@ -1131,7 +1131,7 @@ tickOffset = (tickOffset1 - utcOffset)
 ' local offset of +60 and a suffix of -300, 60 - (-300) = 360 minutes are added.
 dtTemp = dtTemp.AddMinutes(tickOffset)
 End If
-Return CType(dtTemp,DateTime)
+Return dtTemp
 End Function
 
 'Converts to DMTF from DateTime
@@ -1172,10 +1172,10 @@ Dim dtTemp As DateTime = secondsWithFraction
 ' Ticks past the whole second times 1000, divided by 10, divided by 1000, comes to
 ' ticks divided by ten, which is microseconds. For example, 1234560 leftover ticks
 ' become 123456.
-Dim microsec As Long = CLng((((([date].Ticks - dtTemp.Ticks)  _
+Dim microsec As Long = (((([date].Ticks - dtTemp.Ticks)  _
 			* 1000) _
 			\ (TimeSpan.TicksPerMillisecond \ 1000)) _
-			\ 1000))
+			\ 1000)
 Dim valueStr As String = microsec.ToString
 ' Caps the microsecond field at six characters so the result keeps the fixed DMTF
 ' layout.
@@ -1384,11 +1384,11 @@ Dim inParams As System.Management.ManagementBaseObject = (Nothing)
 ' Reset takes no input parameters, so no parameter object is built. ReturnValue is
 ' passed back exactly as the WMI method reports it.
 Dim outParams As System.Management.ManagementBaseObject = Me.PrivateLateBoundObject.InvokeMethod("Reset", inParams, (Nothing))
-Return CType(System.Convert.ToUInt32(outParams.Properties("ReturnValue").Value),UInteger)
+Return System.Convert.ToUInt32(outParams.Properties("ReturnValue").Value)
 Else
 ' An embedded wrapper returns 0 without any call, so a result of 0 alone does not
 ' prove that the method ran.
-Return CType(System.Convert.ToUInt32(0),UInteger)
+Return System.Convert.ToUInt32(0)
 End If
 End Function
 
@@ -1397,15 +1397,15 @@ Public Shadows Function SetPowerState(ByVal PowerState As UShort, ByVal Time As 
 If (Me.isEmbedded = false) Then
 Dim inParams As System.Management.ManagementBaseObject = (Nothing)
 inParams = Me.PrivateLateBoundObject.GetMethodParameters("SetPowerState")
-inParams("PowerState") = CType(PowerState,System.UInt16)
+inParams("PowerState") = PowerState
 ' Time is sent as a DMTF string carrying the local offset. ToDmtfDateTime explains
 ' how an offset beyond 999 minutes is written.
-inParams("Time") = CType(ToDmtfDateTime(Time),System.String)
+inParams("Time") = ToDmtfDateTime(Time)
 Dim outParams As System.Management.ManagementBaseObject = Me.PrivateLateBoundObject.InvokeMethod("SetPowerState", inParams, (Nothing))
-Return CType(System.Convert.ToUInt32(outParams.Properties("ReturnValue").Value),UInteger)
+Return System.Convert.ToUInt32(outParams.Properties("ReturnValue").Value)
 Else
 ' As with Reset, an embedded wrapper returns 0 without calling WMI.
-Return CType(System.Convert.ToUInt32(0),UInteger)
+Return System.Convert.ToUInt32(0)
 End If
 End Function
 
