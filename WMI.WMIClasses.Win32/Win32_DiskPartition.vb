@@ -1167,8 +1167,7 @@ dmtfDateTime = String.Concat(dmtfDateTime, [date].Hour.ToString.PadLeft(2, Micro
 dmtfDateTime = String.Concat(dmtfDateTime, [date].Minute.ToString.PadLeft(2, Microsoft.VisualBasic.ChrW(48)))
 dmtfDateTime = String.Concat(dmtfDateTime, [date].Second.ToString.PadLeft(2, Microsoft.VisualBasic.ChrW(48)))
 dmtfDateTime = (dmtfDateTime + ".")
-Dim secondsWithFraction As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-Dim dtTemp As DateTime = secondsWithFraction
+Dim dtTemp As DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 ' Ticks past the whole second times 1000, divided by 10, divided by 1000, comes to
 ' ticks divided by ten, which is microseconds. For example, 1234560 leftover ticks
 ' become 123456.
