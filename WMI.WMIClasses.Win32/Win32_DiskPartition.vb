@@ -1112,7 +1112,7 @@ Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtTe
 Dim utcOffset As Integer = 0
 Dim tickOffset As Long = 0
 ' Local offset in whole minutes, e.g. a +5:30 zone gives 330.
-Dim tickOffset1 As Long = CLng((tempTimeSpan.Ticks / TimeSpan.TicksPerMinute))
+Dim OffsetMins As Long = CLng((tempTimeSpan.Ticks / TimeSpan.TicksPerMinute))
 tempMil = tempString.Substring(22, 3)
 ' "***" in the offset field means no zone was given, so the value is returned
 ' unshifted and treated as local time.
@@ -1126,7 +1126,7 @@ Catch e As System.Exception
 	e = e
 	Throw New System.ArgumentOutOfRangeException
 End Try
-tickOffset = (tickOffset1 - utcOffset)
+tickOffset = (OffsetMins - utcOffset)
 ' Moves the value from the zone written in the string to the local zone. With a
 ' local offset of +60 and a suffix of -300, 60 - (-300) = 360 minutes are added.
 dtTemp = dtTemp.AddMinutes(tickOffset)
