@@ -521,7 +521,6 @@ Public Class IP4RouteTableEvent
 		End If
 		
 		Dim objectSearcher As ManagementObjectSearcher
-		Dim results As IP4RouteTableEventCollection
 		
 		' A Nothing condition or property list selects every instance and property. When a
 		' property list is given, the properties left out come back null, so their getters
@@ -532,8 +531,7 @@ Public Class IP4RouteTableEvent
 		' so that the results stay locatable.
 		enumOptions.EnsureLocatable = true
 		objectSearcher.Options = enumOptions
-		results = New IP4RouteTableEventCollection(objectSearcher.Get)
-		Return results
+		Return New IP4RouteTableEventCollection(objectSearcher.Get)
 	End Function
 	
 	'''<summary>
