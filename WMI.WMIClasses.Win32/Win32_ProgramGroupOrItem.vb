@@ -522,8 +522,7 @@ Public Class ProgramGroupOrItem
     '''<para>Converts a given System.DateTime object to a datetime in DMTF format.</para>
     '''</summary>
     Public Shared Function ToDmtfDateTime(ByVal [date] As System.DateTime) As String
-        Dim initializer As String = String.Empty
-        Dim dmtfDateTime As String = initializer
+        Dim dmtfDateTime As String = String.Empty
         Dim tempDate As System.DateTime = System.DateTime.MinValue
         Dim strTempDateTime As String = String.Empty
         Dim microsec As Long = 0
