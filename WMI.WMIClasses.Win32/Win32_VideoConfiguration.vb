@@ -627,12 +627,10 @@ Public Class VideoConfiguration
         "Win32_VideoController, Win32_DesktopMonitor and//or CIM_VideoControllerResolution")> _
     Public ReadOnly Property DriverDate() As System.DateTime
         Get
-            Dim strRet As String
             ' A null date reads as DateTime.MinValue. A non-null value that is not a
             ' 25-character DMTF string throws ArgumentOutOfRangeException from ToDateTime.
             If Me.curObj("DriverDate") Is Nothing = False Then
-                strRet = CStr(Me.curObj("DriverDate"))
-                Return ToDateTime(strRet)
+                Return ToDateTime(CStr(Me.curObj("DriverDate")))
             End If
             Return System.DateTime.MinValue
         End Get
@@ -1066,8 +1064,7 @@ Public Class VideoConfiguration
         ' Otherwise the object is bound so that its __CLASS and __DERIVATION can be read.
         ' Reading them goes to WMI, so a path that WMI cannot resolve can fail here with a WMI
         ' error rather than the "Class name does not match" message.
-        Dim Obj As New System.Management.ManagementObject(mgmtScope, path, OptionsParam)
-        Return CheckIfProperClass(Obj)
+        Return CheckIfProperClass(New System.Management.ManagementObject(mgmtScope, path, OptionsParam))
 
     End Function
 
