@@ -669,10 +669,10 @@ Public Shared Function GetInstances(ByVal mgmtScope As ManagementScope, ByVal en
       mgmtScope = statMgmtScope
     End If
   End If
-  Dim ctrl As New ManagementPath
-  ctrl.ClassName = "Win32_VolumeChangeEvent"
-  ctrl.NamespacePath = "root\CimV2"
-  Dim clsObject As New ManagementClass(mgmtScope, ctrl, Nothing)
+  Dim pathObj As New ManagementPath
+  pathObj.ClassName = "Win32_VolumeChangeEvent"
+  pathObj.NamespacePath = "root\CimV2"
+  Dim clsObject As New ManagementClass(mgmtScope, pathObj, Nothing)
   ' Only the default options get EnsureLocatable. Options passed by the caller are used
   ' exactly as given.
   If enumOptions Is Nothing Then
