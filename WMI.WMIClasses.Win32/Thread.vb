@@ -734,7 +734,7 @@ Public Class Thread
         Dim Minute As Integer = initializer.Minute
         initializer = DateTime.MinValue
         Dim Second As Integer = initializer.Second
-        Dim Microsecond As Long = 0
+        Dim ticks As Long = 0
         Dim strDmtf As String = dmtfDate
         Dim datetime2 As DateTime = DateTime.MinValue
         Dim tempString As String = String.Empty
@@ -777,10 +777,9 @@ Public Class Thread
             End If
             tempString = strDmtf.Substring(15, 6)
             If (tempString <> "******") Then
-                ' From here on Microsecond holds ticks, not microseconds. One microsecond is
-                ' ten 100-ns ticks, so "250000" becomes 2,500,000 ticks (0.25 s), which is
-                ' added by AddTicks below.
-                Microsecond = (Long.Parse(tempString) * 10)
+                ' One microsecond is ten 100-ns ticks, so "250000" becomes 2,500,000 ticks
+                ' (0.25 s), which is added by AddTicks below.
+                ticks = (Long.Parse(tempString) * 10)
             End If
             ' Integer.Parse accepts a leading minus sign, so a field such as "-1" parses. This
             ' check rejects any negative component.
@@ -791,7 +790,7 @@ Public Class Thread
                         OrElse (Minute < 0))  _
                         OrElse (Minute < 0))  _
                         OrElse (Second < 0))  _
-                        OrElse (Microsecond < 0)) = true) Then
+                        OrElse (ticks < 0)) = true) Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -802,13 +801,13 @@ Public Class Thread
         ' ArgumentOutOfRangeException.
         initializer = New DateTime(Year, Month, Day, Hour, Minute, Second, 0)
         datetime2 = initializer
-        datetime2 = datetime2.AddTicks(Microsecond)
+        datetime2 = datetime2.AddTicks(ticks)
         ' The local offset is looked up for the time as written, before the zone shift below
         ' is applied.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(datetime2)
-        Dim OffsetToBeAdjusted As Integer = 0
-        Dim OffsetMins As Long = 0
-        Dim OffsetToBeAdjustedTick As Long = CType(((tickOffset.Ticks / TimeSpan.TicksPerMinute)),Long)
+        Dim UTCOffset As Integer = 0
+        Dim OffsetToBeAdjusted As Long = 0
+        Dim OffsetMins As Long = CType(((tickOffset.Ticks / TimeSpan.TicksPerMinute)),Long)
         ' Only the three offset digits are tested for the "***" wildcard. When they are
         ' wildcards, the parsed time is returned unshifted and treated as local.
         tempString = strDmtf.Substring(22, 3)
@@ -817,16 +816,16 @@ Public Class Thread
             ' three digits: "-300" gives -300 minutes and "+060" gives 60.
             tempString = strDmtf.Substring(21, 4)
             Try
-                OffsetToBeAdjusted = Integer.Parse(tempString)
+                UTCOffset = Integer.Parse(tempString)
             Catch e As Exception
                 Throw New ArgumentOutOfRangeException
             End Try
-            ' OffsetToBeAdjustedTick is the local UTC offset in minutes and OffsetToBeAdjusted
+            ' OffsetMins is the local UTC offset in minutes and UTCOffset
             ' is the offset written in the string, so their difference moves the time from the
             ' string's zone into local time. Example: "...120000.000000+060" read on a machine
             ' at UTC-5 gives -300 - 60 = -360 minutes, so 12:00 at UTC+1 becomes 06:00 local.
-            OffsetMins = (OffsetToBeAdjustedTick - OffsetToBeAdjusted)
-            datetime2 = datetime2.AddMinutes(CType(OffsetMins,Double))
+            OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+            datetime2 = datetime2.AddMinutes(CType(OffsetToBeAdjusted,Double))
         End If
         Return datetime2
     End Function
