@@ -1438,14 +1438,14 @@ Public Shared Function ToDateTime(dmtfDate As String) As DateTime
  ' The fraction is added after construction because the constructor only takes whole milliseconds
  ' and would drop microseconds.
  parsedDate = parsedDate.AddTicks(ticks)
- Dim tickOffset As Integer = 0
+ Dim UTCOffset As Integer = 0
  ' This offset belongs to the machine running this code, taken at the parsed date. It is not the
  ' WMI server's offset, so the result is expressed in this machine's local time even when the
  ' string came from a remote scope.
- Dim utcOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
+ Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
  ' Whole minutes of the local offset. For a local offset of two hours: 72,000,000,000 ticks /
  ' 600,000,000 ticks per minute = 120.
- Dim OffsetMins As Long = (utcOffset.Ticks / TimeSpan.TicksPerMinute)
+ Dim OffsetMins As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
  Dim OffsetToBeAdjusted As Long = 0
  ' Characters 22 to 24 hold the offset minutes. "***" means no offset was given, and then the
  ' date is returned as parsed with no shift.
@@ -1455,14 +1455,14 @@ Public Shared Function ToDateTime(dmtfDate As String) As DateTime
   ' "+060" yields 60.
   tempString = dmtf.Substring(21, 4)
   Try
-   tickOffset = Int32.Parse(tempString)
+   UTCOffset = Int32.Parse(tempString)
   Catch e As Exception
    ' A malformed offset such as "+0x1" ends in the same exception type as every other bad field.
    Throw (New ArgumentOutOfRangeException())
   End Try
   ' Moves the value from the string's zone into local time. Example: a string offset of +060 and
   ' a local offset of +120 give 120 - 60 = 60, so 60 minutes are added.
-  OffsetToBeAdjusted = (OffsetMins - tickOffset)
+  OffsetToBeAdjusted = (OffsetMins - UTCOffset)
   parsedDate = parsedDate.AddMinutes(CDbl(OffsetToBeAdjusted))
  End If
  Return parsedDate
