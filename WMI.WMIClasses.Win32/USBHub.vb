@@ -966,7 +966,7 @@ Public Class USBHub
         Dim minute As Integer = initializer4.Minute
         Dim initializer5 As DateTime = DateTime.MinValue
         Dim second As Integer = initializer5.Second
-        Dim milliseconds As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim dtmRet As DateTime = DateTime.MinValue
         Dim tempDate As DateTime = DateTime.MinValue
@@ -1019,8 +1019,8 @@ Public Class USBHub
             If (Not (strTempBuff = "******")) Then
                 ' The six-digit field holds microseconds, and a tick is 100 ns, so multiplying
                 ' by 10 gives ticks. For example "500000" gives 5,000,000 ticks, which is half
-                ' a second. The variable holds ticks despite its name.
-                milliseconds = (Long.Parse(strTempBuff) * 10)
+                ' a second.
+                ticks = (Long.Parse(strTempBuff) * 10)
             End If
             
             If ((((((((year < 0) _
@@ -1030,7 +1030,7 @@ Public Class USBHub
                         OrElse (minute < 0)) _
                         OrElse (minute < 0)) _
                         OrElse (second < 0)) _
-                        OrElse (milliseconds < 0)) Then
+                        OrElse (ticks < 0)) Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -1043,7 +1043,7 @@ Public Class USBHub
         ' the exception type seen by callers stays the same.
         tempDate = New DateTime(year, month, day, hour, minute, second, 0)
         dtmRet = tempDate
-        dtmRet = dtmRet.AddTicks(milliseconds)
+        dtmRet = dtmRet.AddTicks(ticks)
         ' The local offset is taken at the parsed moment itself, so daylight saving in force
         ' at that moment is included.
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtmRet)
