@@ -956,16 +956,11 @@ Public Class USBHub
     Public Shared Function ToDateTime(ByVal dmtfDate As String) As DateTime
         Dim initializer As DateTime = DateTime.MinValue
         Dim year As Integer = initializer.Year
-        Dim initializer1 As DateTime = DateTime.MinValue
-        Dim month As Integer = initializer1.Month
-        Dim initializer2 As DateTime = DateTime.MinValue
-        Dim day As Integer = initializer2.Day
-        Dim initializer3 As DateTime = DateTime.MinValue
-        Dim hour As Integer = initializer3.Hour
-        Dim initializer4 As DateTime = DateTime.MinValue
-        Dim minute As Integer = initializer4.Minute
-        Dim initializer5 As DateTime = DateTime.MinValue
-        Dim second As Integer = initializer5.Second
+        Dim month As Integer = initializer.Month
+        Dim day As Integer = initializer.Day
+        Dim hour As Integer = initializer.Hour
+        Dim minute As Integer = initializer.Minute
+        Dim second As Integer = initializer.Second
         Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim dtmRet As DateTime = DateTime.MinValue
