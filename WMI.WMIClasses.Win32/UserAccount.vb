@@ -850,7 +850,7 @@ Public Class UserAccount
         Dim minute As Integer = initializer.Minute
         initializer = DateTime.MinValue
         Dim second As Integer = initializer.Second
-        Dim millisec As Long = 0
+        Dim ticks As Long = 0
         Dim dmtf As String = dmtfDate
         Dim tempDate As DateTime = DateTime.MinValue
         Dim tempString As String = String.Empty
@@ -898,7 +898,7 @@ Public Class UserAccount
             ' ticks.
             tempString = dmtf.Substring(15, 6)
             If (String.CompareOrdinal("******", tempString) <> 0) Then
-                millisec = (Int64.Parse(tempString) * 10)
+                ticks = (Int64.Parse(tempString) * 10)
             End If
             If ((((((((year < 0)  _
                         OrElse (month < 0))  _
@@ -907,7 +907,7 @@ Public Class UserAccount
                         OrElse (minute < 0))  _
                         OrElse (minute < 0))  _
                         OrElse (second < 0))  _
-                        OrElse (millisec < 0)) Then
+                        OrElse (ticks < 0)) Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -917,7 +917,7 @@ Public Class UserAccount
         ' month 13 or hour 25, are rejected here by the DateTime constructor, outside the catch.
         initializer = New DateTime(year, month, day, hour, minute, second, 0)
         tempDate = initializer
-        tempDate = tempDate.AddTicks(millisec)
+        tempDate = tempDate.AddTicks(ticks)
         ' The local offset is taken for the parsed wall-clock time itself, so near a daylight
         ' saving change it is the offset in force at that moment.
         Dim tempTimespan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDate)
