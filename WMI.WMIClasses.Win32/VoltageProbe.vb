@@ -1378,7 +1378,7 @@ Public Class VoltageProbe
         ' offset used is therefore the one in force at that instant, daylight saving included,
         ' not the offset at the moment of the call.
         Dim utcOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(tempDateTime)
-        Dim offsetToBeAdjusted As Integer = 0
+        Dim dmtfOffsetInMinutes As Integer = 0
         Dim differenceInMinutes As Long = 0
         ' Ticks divided by ticks per minute; a +2 hour offset gives 72,000,000,000 /
         ' 600,000,000 = 120.
@@ -1391,14 +1391,14 @@ Public Class VoltageProbe
             ' -300 minutes.
             tempString = dmtf.Substring(21, 4)
             Try
-                offsetToBeAdjusted = Integer.Parse(tempString)
+                dmtfOffsetInMinutes = Integer.Parse(tempString)
             Catch e As Exception
                 Throw New System.ArgumentOutOfRangeException
             End Try
             ' Shifts the value from the offset written in the string to the local offset.
             ' Example: a string ending "+060", read where the local offset is +120 minutes,
             ' gives 120 - 60 = 60, so one hour is added.
-            differenceInMinutes = (utcOffsetInMinutes - offsetToBeAdjusted)
+            differenceInMinutes = (utcOffsetInMinutes - dmtfOffsetInMinutes)
             tempDateTime = tempDateTime.AddMinutes(CType(differenceInMinutes, Double))
         End If
         Return tempDateTime
