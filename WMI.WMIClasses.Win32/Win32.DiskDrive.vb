@@ -1798,7 +1798,7 @@ Public Class DiskDrive
 		' on that date decides the shift.
 		Dim tzOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(parsedDate)
 		Dim tzDispOffset As Integer = 0
-		Dim tzDispSign As Long = 0
+		Dim OffsetToBeAdjusted As Long = 0
 		' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60), so this is
 		' the local UTC offset in minutes, for example 120 for a zone two hours ahead of UTC.
 		Dim tzOffsetMins As Long = (tzOffset.Ticks / 600000000)
@@ -1818,8 +1818,8 @@ Public Class DiskDrive
 			' offset. With a string offset of +060 and a local offset of +120, 120 - 60 = 60
 			' minutes are added. With a string offset of -300 and a local offset of +060, 60 -
 			' (-300) = 360 minutes are added.
-			tzDispSign = (tzOffsetMins - tzDispOffset)
-			parsedDate = parsedDate.AddMinutes(CType(tzDispSign,Double))
+			OffsetToBeAdjusted = (tzOffsetMins - tzDispOffset)
+			parsedDate = parsedDate.AddMinutes(CType(OffsetToBeAdjusted,Double))
 		End If
 		Return parsedDate
 	End Function
