@@ -1801,7 +1801,7 @@ Public Class DiskDrive
 		Dim OffsetToBeAdjusted As Long = 0
 		' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60), so this is
 		' the local UTC offset in minutes, for example 120 for a zone two hours ahead of UTC.
-		Dim tzOffsetMins As Long = (tzOffset.Ticks / 600000000)
+		Dim tzOffsetMins As Long = (tzOffset.Ticks / TimeSpan.TicksPerMinute)
 		' Characters 22 to 24 are the offset digits. Three asterisks mean the string carries
 		' no offset, and the clock time is then returned as parsed, with no shift.
 		tempString = dmtf.Substring(22, 3)
@@ -1832,7 +1832,7 @@ Public Class DiskDrive
 		' This is the local zone's offset on the given date, daylight saving included. It
 		' becomes the last four characters of the result.
 		Dim span As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-		Dim tzOffsetMins As Long = (span.Ticks / 600000000)
+		Dim tzOffsetMins As Long = (span.Ticks / TimeSpan.TicksPerMinute)
 		' The offset field has room for only three digits, so an offset above 999 minutes
 		' cannot be written. The date is then converted to UTC and written with a +000 offset.
 		If (System.Math.Abs(tzOffsetMins) > 999) Then
@@ -1842,7 +1842,7 @@ Public Class DiskDrive
 			If (span.Ticks >= 0) Then
 				' A positive offset is padded to three digits after the sign: 60 minutes
 				' becomes "+060", and zero becomes "+000".
-				utcString = String.Format("+{0}",(span.Ticks / 600000000).ToString.PadLeft(3, Char.Parse("0")))
+				utcString = String.Format("+{0}",(span.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, Char.Parse("0")))
 			Else
 				tempString = tzOffsetMins.ToString
 				' For a negative offset, the minus sign is removed before padding and put back
@@ -1862,7 +1862,7 @@ Public Class DiskDrive
 		Dim tempDate As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' The ticks past the whole second, divided by ten, give microseconds: 2,500,000 ticks
 		' become 250000.
-		Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ 10000)
+		Dim microsec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
 		tempString = microsec.ToString
 		' Caps the microsecond field at six digits so the result stays 25 characters long, the
 		' length ToDateTime requires.
