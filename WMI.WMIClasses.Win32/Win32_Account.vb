@@ -537,7 +537,7 @@ Public Class [Account]
         ' ticks, so a +1 hour offset of 36,000,000,000 ticks gives 60. Because the offset is
         ' looked up for the parsed date, any daylight saving rule in force on that date is
         ' included.
-        Dim tickOffsetAsLong As Long = CType(System.Math.Truncate(tempTimeSpan.Ticks / 600000000.0R), Long)
+        Dim tickOffsetAsLong As Long = CType(System.Math.Truncate(tempTimeSpan.Ticks / TimeSpan.TicksPerMinute), Long)
         ' The value is shifted only when the three offset digits are not "***"; otherwise it is
         ' returned as written with no zone adjustment. The sign at position 21 is read together
         ' with the digits, so "-300" parses as -300.
@@ -565,7 +565,7 @@ Public Class [Account]
         ' This is the local offset in minutes for this date, and CType to Long rounds the Double
         ' quotient. The result of this function is always 25 characters, the layout ToDateTime
         ' reads back.
-        Dim tickOffset As Long = CType((tempTimeSpan.Ticks / 600000000.0R), Long)
+        Dim tickOffset As Long = CType((tempTimeSpan.Ticks / TimeSpan.TicksPerMinute), Long)
         ' Three digits hold at most 999 minutes, so a larger offset cannot be written. In that
         ' case the value is moved to UTC and written with "+000" instead.
         If (System.Math.Abs(tickOffset) > 999) Then
@@ -575,7 +575,7 @@ Public Class [Account]
             If (tempTimeSpan.Ticks >= 0) Then
                 ' Positive offsets are padded to three digits after the sign, so 60 minutes
                 ' becomes "+060".
-                tickOffsetStr = ("+" + (tempTimeSpan.Ticks / 600000000.0R).ToString().PadLeft(3, "0"c))
+                tickOffsetStr = ("+" + (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute).ToString().PadLeft(3, "0"c))
             Else
                 ' The Long text of a negative offset starts with "-". That sign is dropped before
                 ' padding and put back in front, so -60 becomes "-060".
@@ -595,7 +595,7 @@ Public Class [Account]
         ' microseconds, so 5,000,000 leftover ticks give 500000.
         Dim initializer As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         Dim microsec As Long = (([date].Ticks - initializer.Ticks) _
-                    * 1000 \ 10000)
+                    * 1000 \ TimeSpan.TicksPerMillisecond)
         Dim microsecStr As String = microsec.ToString()
         ' Keeps the microsecond field at six characters so the offset starts at position 21.
         If (microsecStr.Length > 6) Then
