@@ -497,7 +497,7 @@ Public Class ProgramGroupOrItem
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60), so an
         ' offset of one hour gives 60 here.
-        Dim OrgDateInMinutes As Long = (tickOffset.Ticks / 600000000)
+        Dim OrgDateInMinutes As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         ' Three asterisks in the last field mean the string carries no zone, and the parsed
         ' value is returned as written, without any adjustment.
         strTemp = tempString.Substring(22, 3)
@@ -529,7 +529,7 @@ Public Class ProgramGroupOrItem
         Dim strMicrosec As String = String.Empty
         Dim UTCOffset As Long = 0
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OrgDateInMinutes As Long = (tickOffset.Ticks / 600000000)
+        Dim OrgDateInMinutes As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         ' An offset larger than 999 minutes cannot fit the three offset digits, so the value
         ' is converted to universal time and written with "+000" instead.
         If (System.Math.Abs(OrgDateInMinutes) > 999) Then
@@ -538,7 +538,7 @@ Public Class ProgramGroupOrItem
         Else
             If (tickOffset.Ticks >= 0) Then
                 ' The offset is padded to three digits, so +60 minutes becomes "+060".
-                strTempDateTime = String.Concat("+", CType((tickOffset.Ticks / 600000000),Long).ToString.PadLeft(3, "0"c))
+                strTempDateTime = String.Concat("+", CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long).ToString.PadLeft(3, "0"c))
             Else
                 ' The minus sign is stripped from the number's text and written once in front,
                 ' so -300 minutes becomes "-300" and -5 becomes "-005".
@@ -560,7 +560,7 @@ Public Class ProgramGroupOrItem
         ' Ticks times one tenth gives microseconds: 1,234,560 ticks past the second become
         ' 123456.
         microsec = (([date].Ticks - tempDate.Ticks)  _
-                    * 1000 \ 10000)
+                    * 1000 \ TimeSpan.TicksPerMillisecond)
         strMicrosec = microsec.ToString
         If (strMicrosec.Length > 6) Then
             strMicrosec = strMicrosec.Substring(0, 6)
