@@ -1263,7 +1263,7 @@ Public Class VideoConfiguration
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (60 seconds × 10,000,000 ticks), so this is the
         ' local offset in whole minutes; UTC+05:30 gives 330.
-        Dim OffsetMins As Long = (tickOffset.Ticks \ CType(600000000, Long))
+        Dim OffsetMins As Long = (tickOffset.Ticks \ TimeSpan.TicksPerMinute)
         ' Only the three digits after the sign are tested for asterisks. When they are "***",
         ' no shift is applied and the result is the wall-clock time exactly as written in the
         ' string.
@@ -1296,7 +1296,7 @@ Public Class VideoConfiguration
         ' result has exactly the length ToDateTime requires.
         Dim utcString As String = String.Empty
         Dim tickOffset As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = (tickOffset.Ticks \ CType(600000000, Long))
+        Dim OffsetMins As Long = (tickOffset.Ticks \ TimeSpan.TicksPerMinute)
         ' The offset field has room for only three digits, so an offset beyond 999 minutes
         ' either way cannot be written. The date is then converted to UTC and labelled "+000"
         ' instead.
@@ -1307,7 +1307,7 @@ Public Class VideoConfiguration
             If (tickOffset.Ticks >= 0) = True Then
                 ' Positive offsets are written as "+" followed by zero-padded minutes: one
                 ' hour ahead of UTC gives "+060", and a zero offset gives "+000".
-                utcString = String.Concat("+", (tickOffset.Ticks \ CType(600000000, Long)).ToString.PadLeft(3, CType("0", Char)))
+                utcString = String.Concat("+", (tickOffset.Ticks \ TimeSpan.TicksPerMinute).ToString.PadLeft(3, CType("0", Char)))
             Else
                 ' The string form of a negative offset carries its own minus sign, which
                 ' Substring(1) strips before padding. For example, -60 becomes "-60", then
@@ -1328,7 +1328,7 @@ Public Class VideoConfiguration
         Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks × 1000 ÷ 10000 equals ticks ÷ 10, which is microseconds. For example,
         ' 1,234,567 ticks give 123456, and integer division drops the sub-microsecond digit.
-        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * CType(1000, Long)) \ CType(10000, Long))
+        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * CType(1000, Long)) \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the microsecond field to at most six characters so the total length stays at
         ' 25.
