@@ -530,14 +530,13 @@ Public Class [Account]
         datetime = New System.DateTime(year, month, day, hour, minute, second, 0)
         datetime = datetime.AddTicks(ticks)
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(datetime)
-        Dim tickOffset As Long = 0
-        Dim UTCtickOffset As Long = 0
+        Dim OffsetToBeAdjusted As Long = 0
         Dim UTCOffset As Integer = 0
         ' Converts the local offset for this date to whole minutes. One minute is 600,000,000
         ' ticks, so a +1 hour offset of 36,000,000,000 ticks gives 60. Because the offset is
         ' looked up for the parsed date, any daylight saving rule in force on that date is
         ' included.
-        Dim tickOffsetAsLong As Long = CType(System.Math.Truncate(tempTimeSpan.Ticks / TimeSpan.TicksPerMinute), Long)
+        Dim OffsetMins As Long = CType(System.Math.Truncate(tempTimeSpan.Ticks / TimeSpan.TicksPerMinute), Long)
         ' The value is shifted only when the three offset digits are not "***"; otherwise it is
         ' returned as written with no zone adjustment. The sign at position 21 is read together
         ' with the digits, so "-300" parses as -300.
@@ -552,35 +551,35 @@ Public Class [Account]
             ' The shift is the local offset minus the string's offset, which moves a time written
             ' for another zone into local time. With a local offset of 60 and a string ending
             ' "+000", 60 minutes are added.
-            UTCtickOffset = (tickOffsetAsLong - UTCOffset)
-            datetime = datetime.AddMinutes(CType(UTCtickOffset, Double))
+            OffsetToBeAdjusted = (OffsetMins - UTCOffset)
+            datetime = datetime.AddMinutes(CType(OffsetToBeAdjusted, Double))
         End If
         Return datetime
     End Function
     
     ' Convert a given System.DateTime object to DMTF datetime format.
     Public Shared Function ToDmtfDateTime(ByVal [date] As DateTime) As String
-        Dim tickOffsetStr As String = String.Empty
+        Dim utcString As String = String.Empty
         Dim tempTimeSpan As System.TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
         ' This is the local offset in minutes for this date, and CType to Long rounds the Double
         ' quotient. The result of this function is always 25 characters, the layout ToDateTime
         ' reads back.
-        Dim tickOffset As Long = CType((tempTimeSpan.Ticks / TimeSpan.TicksPerMinute), Long)
+        Dim OffsetMins As Long = CType((tempTimeSpan.Ticks / TimeSpan.TicksPerMinute), Long)
         ' Three digits hold at most 999 minutes, so a larger offset cannot be written. In that
         ' case the value is moved to UTC and written with "+000" instead.
-        If (System.Math.Abs(tickOffset) > 999) Then
+        If (System.Math.Abs(OffsetMins) > 999) Then
             [date] = [date].ToUniversalTime()
-            tickOffsetStr = "+000"
+            utcString = "+000"
         Else
             If (tempTimeSpan.Ticks >= 0) Then
                 ' Positive offsets are padded to three digits after the sign, so 60 minutes
                 ' becomes "+060".
-                tickOffsetStr = ("+" + (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute).ToString().PadLeft(3, "0"c))
+                utcString = ("+" + (tempTimeSpan.Ticks / TimeSpan.TicksPerMinute).ToString().PadLeft(3, "0"c))
             Else
                 ' The Long text of a negative offset starts with "-". That sign is dropped before
                 ' padding and put back in front, so -60 becomes "-060".
-                Dim tickOffsetStrTmp As String = tickOffset.ToString()
-                tickOffsetStr = ("-" + tickOffsetStrTmp.Substring(1, (tickOffsetStrTmp.Length - 1)).PadLeft(3, "0"c))
+                Dim strTemp As String = OffsetMins.ToString()
+                utcString = ("-" + strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, "0"c))
             End If
         End If
         Dim dmtfDateTime As String = [date].Year.ToString()
@@ -602,7 +601,7 @@ Public Class [Account]
             microsecStr = microsecStr.Substring(0, 6)
         End If
         dmtfDateTime = (dmtfDateTime + microsecStr.PadLeft(6, "0"c))
-        dmtfDateTime = (dmtfDateTime + tickOffsetStr)
+        dmtfDateTime = (dmtfDateTime + utcString)
         Return dmtfDateTime
     End Function
     
