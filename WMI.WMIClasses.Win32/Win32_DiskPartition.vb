@@ -1040,10 +1040,10 @@ initializer = System.DateTime.MinValue
 Dim minute As Integer = initializer.Minute
 initializer = System.DateTime.MinValue
 Dim second As Integer = initializer.Second
-Dim microsecond As Long = 0
+Dim ticks As Long = 0
 Dim tempString As String = dmtfDate
 Dim dt As System.DateTime = System.DateTime.MinValue
-Dim tempMil As String = String.Empty
+Dim fieldText As String = String.Empty
 If (tempString Is Nothing) Then
 Throw New System.ArgumentOutOfRangeException
 End If
@@ -1054,35 +1054,35 @@ If (tempString.Length <> 25) Then
 Throw New System.ArgumentOutOfRangeException
 End If
 Try
-tempMil = tempString.Substring(0, 4)
-If (String.Compare("****", tempMil, false) <> 0) Then
-	year = Int32.Parse(tempMil)
+fieldText = tempString.Substring(0, 4)
+If (String.Compare("****", fieldText, false) <> 0) Then
+	year = Int32.Parse(fieldText)
 End If
-tempMil = tempString.Substring(4, 2)
-If (String.Compare("**", tempMil, false) <> 0) Then
-	month = Int32.Parse(tempMil)
+fieldText = tempString.Substring(4, 2)
+If (String.Compare("**", fieldText, false) <> 0) Then
+	month = Int32.Parse(fieldText)
 End If
-tempMil = tempString.Substring(6, 2)
-If (String.Compare("**", tempMil, false) <> 0) Then
-	day = Int32.Parse(tempMil)
+fieldText = tempString.Substring(6, 2)
+If (String.Compare("**", fieldText, false) <> 0) Then
+	day = Int32.Parse(fieldText)
 End If
-tempMil = tempString.Substring(8, 2)
-If (String.Compare("**", tempMil, false) <> 0) Then
-	hour = Int32.Parse(tempMil)
+fieldText = tempString.Substring(8, 2)
+If (String.Compare("**", fieldText, false) <> 0) Then
+	hour = Int32.Parse(fieldText)
 End If
-tempMil = tempString.Substring(10, 2)
-If (String.Compare("**", tempMil, false) <> 0) Then
-	minute = Int32.Parse(tempMil)
+fieldText = tempString.Substring(10, 2)
+If (String.Compare("**", fieldText, false) <> 0) Then
+	minute = Int32.Parse(fieldText)
 End If
-tempMil = tempString.Substring(12, 2)
-If (String.Compare("**", tempMil, false) <> 0) Then
-	second = Int32.Parse(tempMil)
+fieldText = tempString.Substring(12, 2)
+If (String.Compare("**", fieldText, false) <> 0) Then
+	second = Int32.Parse(fieldText)
 End If
-tempMil = tempString.Substring(15, 6)
-If (String.Compare("******", tempMil, false) <> 0) Then
+fieldText = tempString.Substring(15, 6)
+If (String.Compare("******", fieldText, false) <> 0) Then
 	' One microsecond is ten 100-nanosecond ticks, so a field of "000250" becomes
 	' 2500 ticks, added after the whole seconds.
-	microsecond = (Int64.Parse(tempMil) * 10.0)
+	ticks = (Int64.Parse(fieldText) * 10.0)
 End If
 If ((year < 0)  _
 			OrElse ((month < 0)  _
@@ -1091,7 +1091,7 @@ If ((year < 0)  _
 			OrElse ((minute < 0)  _
 			OrElse ((minute < 0)  _
 			OrElse ((second < 0)  _
-			OrElse (microsecond < 0)))))))) Then
+			OrElse (ticks < 0)))))))) Then
 	Throw New System.ArgumentOutOfRangeException
 End If
 Catch e As System.Exception
@@ -1105,31 +1105,31 @@ End Try
 ' ArgumentOutOfRangeException.
 dt = New System.DateTime(year, month, day, hour, minute, second, 0)
 Dim dtTemp As DateTime = dt
-dtTemp = dtTemp.AddTicks(microsecond)
+dtTemp = dtTemp.AddTicks(ticks)
 ' The local offset is taken at the parsed moment, not at the current time, so daylight
 ' saving is applied as it stood on that date.
 Dim tempTimeSpan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset(dtTemp)
 Dim utcOffset As Integer = 0
-Dim tickOffset As Long = 0
+Dim OffsetToBeAdjusted As Long = 0
 ' Local offset in whole minutes, e.g. a +5:30 zone gives 330.
 Dim OffsetMins As Long = CLng((tempTimeSpan.Ticks / TimeSpan.TicksPerMinute))
-tempMil = tempString.Substring(22, 3)
+fieldText = tempString.Substring(22, 3)
 ' "***" in the offset field means no zone was given, so the value is returned
 ' unshifted and treated as local time.
-If (String.Compare(tempMil, "***", false) <> 0) Then
+If (String.Compare(fieldText, "***", false) <> 0) Then
 ' Reads from position 21 so the sign is part of the number. Int32.Parse turns
 ' "+060" into 60 and "-300" into -300.
-tempMil = tempString.Substring(21, 4)
+fieldText = tempString.Substring(21, 4)
 Try
-	utcOffset = Int32.Parse(tempMil)
+	utcOffset = Int32.Parse(fieldText)
 Catch e As System.Exception
 	e = e
 	Throw New System.ArgumentOutOfRangeException
 End Try
-tickOffset = (OffsetMins - utcOffset)
+OffsetToBeAdjusted = (OffsetMins - utcOffset)
 ' Moves the value from the zone written in the string to the local zone. With a
 ' local offset of +60 and a suffix of -300, 60 - (-300) = 360 minutes are added.
-dtTemp = dtTemp.AddMinutes(tickOffset)
+dtTemp = dtTemp.AddMinutes(OffsetToBeAdjusted)
 End If
 Return dtTemp
 End Function
@@ -1140,24 +1140,24 @@ Public Shared Function ToDmtfDateTime(ByVal [date] As System.DateTime) As String
 ' and a signed three-digit offset in minutes. The offset is the local time zone's
 ' offset at the given date.
 Dim tempString As String = String.Empty
-Dim initializer As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-Dim tickOffset As Long = CLng((initializer.Ticks / TimeSpan.TicksPerMinute))
-Dim tickOffsetStr As String = tickOffset.ToString
+Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
+Dim OffsetMins As Long = CLng((tickOffset.Ticks / TimeSpan.TicksPerMinute))
+Dim strTemp As String = OffsetMins.ToString
 ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the
 ' value is converted to UTC and marked "+000" instead.
-If (Math.Abs(tickOffset) > 999) Then
+If (Math.Abs(OffsetMins) > 999) Then
 [date] = [date].ToUniversalTime
 tempString = "+000"
 Else
-If (initializer.Ticks >= 0) Then
+If (tickOffset.Ticks >= 0) Then
 	' A zero offset also takes this branch and is written "+000". 330 minutes is
 	' written "+330" and 60 is written "+060".
-	tempString = String.Concat("+", CLng((initializer.Ticks / TimeSpan.TicksPerMinute)).ToString.PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
+	tempString = String.Concat("+", CLng((tickOffset.Ticks / TimeSpan.TicksPerMinute)).ToString.PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
 Else
-	tickOffsetStr = tickOffset.ToString
+	strTemp = OffsetMins.ToString
 	' Strips the leading minus from the string form and pads the digits that
 	' remain, so -300 becomes "-300" and -60 becomes "-060".
-	tempString = String.Concat("-", tickOffsetStr.Substring(1, (tickOffsetStr.Length - 1)).PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
+	tempString = String.Concat("-", strTemp.Substring(1, (strTemp.Length - 1)).PadLeft(3, Microsoft.VisualBasic.ChrW(48)))
 End If
 End If
 Dim dmtfDateTime As String = [date].Year.ToString.PadLeft(4, Microsoft.VisualBasic.ChrW(48))
