@@ -418,7 +418,7 @@ Public Class ProgramGroupOrItem
         Dim minute As Integer = initializer
         initializer = System.DateTime.MinValue.Second
         Dim second As Integer = initializer
-        Dim microsec As Long = 0
+        Dim ticks As Long = 0
         Dim tempString As String = dmtfDate
         Dim dtmRet As System.DateTime = System.DateTime.MinValue
         Dim tempDate As System.DateTime = System.DateTime.MinValue
@@ -467,7 +467,7 @@ Public Class ProgramGroupOrItem
             If (Not ("******" = strTemp)) Then
                 ' Microseconds become ticks (100 ns each), so "123456" adds 1,234,560 ticks,
                 ' that is 0.123456 of a second.
-                microsec = (Long.Parse(strTemp) * 10)
+                ticks = (Long.Parse(strTemp) * 10)
             End If
             If (((((((year < 0)  _
                         OrElse (month < 0))  _
@@ -478,7 +478,7 @@ Public Class ProgramGroupOrItem
                         OrElse (second < 0)) Then
                 Throw New ArgumentOutOfRangeException
             End If
-            If (microsec < 0) Then
+            If (ticks < 0) Then
                 Throw New ArgumentOutOfRangeException
             End If
         Catch e As Exception
@@ -488,7 +488,7 @@ Public Class ProgramGroupOrItem
         ' 13, fails here in the DateTime constructor.
         tempDate = New System.DateTime(year, month, day, hour, minute, second, 0)
         dtmRet = tempDate
-        dtmRet = dtmRet.AddTicks(microsec)
+        dtmRet = dtmRet.AddTicks(ticks)
         
         ' The local offset is taken at the parsed moment itself, so daylight saving in force
         ' on that date is counted, not the offset in force today.
@@ -497,7 +497,7 @@ Public Class ProgramGroupOrItem
         Dim OffsetToBeAdjusted As Long = 0
         ' 600,000,000 ticks make one minute (10,000,000 ticks per second times 60), so an
         ' offset of one hour gives 60 here.
-        Dim OrgDateInMinutes As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
+        Dim OffsetMins As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         ' Three asterisks in the last field mean the string carries no zone, and the parsed
         ' value is returned as written, without any adjustment.
         strTemp = tempString.Substring(22, 3)
@@ -512,7 +512,7 @@ Public Class ProgramGroupOrItem
             End Try
             ' Shifts the value from the string's zone into local time: with a string offset of
             ' -300 and a local offset of +60, 60 - (-300) = 360 minutes are added.
-            OffsetToBeAdjusted = (OrgDateInMinutes - UTCOffset)
+            OffsetToBeAdjusted = (OffsetMins - UTCOffset)
             dtmRet = dtmRet.AddMinutes(CType(OffsetToBeAdjusted,Double))
         End If
         Return dtmRet
@@ -524,25 +524,24 @@ Public Class ProgramGroupOrItem
     Public Shared Function ToDmtfDateTime(ByVal [date] As System.DateTime) As String
         Dim dmtfDateTime As String = String.Empty
         Dim tempDate As System.DateTime = System.DateTime.MinValue
-        Dim strTempDateTime As String = String.Empty
+        Dim utcString As String = String.Empty
         Dim microsec As Long = 0
         Dim strMicrosec As String = String.Empty
-        Dim UTCOffset As Long = 0
         Dim tickOffset As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OrgDateInMinutes As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
+        Dim OffsetMins As Long = (tickOffset.Ticks / TimeSpan.TicksPerMinute)
         ' An offset larger than 999 minutes cannot fit the three offset digits, so the value
         ' is converted to universal time and written with "+000" instead.
-        If (System.Math.Abs(OrgDateInMinutes) > 999) Then
+        If (System.Math.Abs(OffsetMins) > 999) Then
             [date] = [date].ToUniversalTime
-            strTempDateTime = "+000"
+            utcString = "+000"
         Else
             If (tickOffset.Ticks >= 0) Then
                 ' The offset is padded to three digits, so +60 minutes becomes "+060".
-                strTempDateTime = String.Concat("+", CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long).ToString.PadLeft(3, "0"c))
+                utcString = String.Concat("+", CType((tickOffset.Ticks / TimeSpan.TicksPerMinute),Long).ToString.PadLeft(3, "0"c))
             Else
                 ' The minus sign is stripped from the number's text and written once in front,
                 ' so -300 minutes becomes "-300" and -5 becomes "-005".
-                strTempDateTime = ("-" + OrgDateInMinutes.ToString.Substring(1, (OrgDateInMinutes.ToString.Length - 1)).PadLeft(3, "0"c))
+                utcString = ("-" + OffsetMins.ToString.Substring(1, (OffsetMins.ToString.Length - 1)).PadLeft(3, "0"c))
             End If
         End If
         ' Every field is zero-padded to a fixed width so the result is 25 characters long, the
@@ -566,7 +565,7 @@ Public Class ProgramGroupOrItem
             strMicrosec = strMicrosec.Substring(0, 6)
         End If
         dmtfDateTime = (dmtfDateTime + strMicrosec.PadLeft(6, "0"c))
-        dmtfDateTime = (dmtfDateTime + strTempDateTime)
+        dmtfDateTime = (dmtfDateTime + utcString)
         Return dmtfDateTime
     End Function
     
