@@ -661,8 +661,7 @@ Public Class ThreadStartTrace
 	
 	Private Shared Function ConstructPath() As String
 		' The namespace and class are joined by a colon into a WMI class path.
-		Dim strPath As String = "root\CimV2:Win32_ThreadStartTrace"
-		Return strPath
+		Return "root\CimV2:Win32_ThreadStartTrace"
 	End Function
 	
 	'''<summary>Returns a collection of all the instances of the class that resides in the WMI namespace.</summary>
