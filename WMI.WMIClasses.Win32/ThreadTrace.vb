@@ -459,8 +459,7 @@ Public Class ThreadTrace
     End Sub
 
     Private Shared Function ConstructPath() As String
-        Dim strPath As String = "root\CimV2:Win32_ThreadTrace"
-        Return strPath
+        Return "root\CimV2:Win32_ThreadTrace"
     End Function
 
     '''<summary>
