@@ -362,8 +362,7 @@ Public Class TokenGroups
     End Sub
     
     Private Shared Function ConstructPath() As String
-        Dim strRet As String = "root\CimV2:Win32_TokenGroups"
-        return strRet
+        return "root\CimV2:Win32_TokenGroups"
     End Function
     
     '''<SUMMARY>Enumerates all the instances of the WMI class.</SUMMARY>
