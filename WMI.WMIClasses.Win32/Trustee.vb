@@ -416,9 +416,7 @@ Public Class Trustee
     End Sub
     
     Private Shared Function ConstructPath() As String
-        Dim strPath as String
-        strPath = "root\CimV2:Win32_Trustee"
-        return strPath
+        return "root\CimV2:Win32_Trustee"
     End Function
     
     Public Shared Function GetInstances() As TrusteeCollection
