@@ -423,8 +423,7 @@ Public Class IP4RouteTableEvent
 	End Sub
 	
 	Private Shared Function ConstructPath() As String
-		Dim strPath As String = "root\CimV2:Win32_IP4RouteTableEvent"
-		Return strPath
+		Return "root\CimV2:Win32_IP4RouteTableEvent"
 	End Function
 	
 	Private Shared CreatedWmiNamespace As String = "root\CimV2"
