@@ -593,8 +593,7 @@ Public Class ProgramGroupOrItem
     End Sub
     
     Private Shared Function ConstructPath() As String
-        Dim strRet As String = "root\CimV2:Win32_ProgramGroupOrItem"
-        Return strRet
+        Return "root\CimV2:Win32_ProgramGroupOrItem"
     End Function
     
     '''<summary>
