@@ -638,9 +638,7 @@ Public ReadOnly Property ManagementClassName() As String
 End Property
 
 Private Shared Function ConstructPath() As String
-  Dim strRet As String
-  strRet = "root\CimV2:Win32_VolumeChangeEvent"
-  Return strRet
+  Return "root\CimV2:Win32_VolumeChangeEvent"
 End Function
 
 Public Shared Function GetInstances() As VolumeChangeEventCollection
