@@ -638,11 +638,11 @@ Public Class TimeZone
         If ((Not (theObj) Is Nothing) AndAlso String.Compare(CType(theObj("__CLASS"), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
             Return True
         Else
-            Dim elems As System.Array = CType(theObj("__DERIVATION"), System.Array)
-            If (elems Is Nothing = False) Then
+            Dim parentClasses As System.Array = CType(theObj("__DERIVATION"), System.Array)
+            If (parentClasses Is Nothing = False) Then
                 Dim i As Integer = 0
-                For i = 0 To elems.Length - 1
-                    If (String.Compare(CType(elems.GetValue(i), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+                For i = 0 To parentClasses.Length - 1
+                    If (String.Compare(CType(parentClasses.GetValue(i), String), Me.ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
                         Return True
                     End If
                 Next i
