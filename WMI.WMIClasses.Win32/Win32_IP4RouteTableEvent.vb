@@ -360,11 +360,11 @@ Public Class IP4RouteTableEvent
 		Else
 			' __DERIVATION lists the ancestor classes, so an instance of a class derived from
 			' Win32_IP4RouteTableEvent is accepted as well.
-			Dim ar As System.Array = CType(theObj("__DERIVATION"),System.Array)
-			If ((Not (ar) Is Nothing)) Then
+			Dim parentClasses As System.Array = CType(theObj("__DERIVATION"),System.Array)
+			If ((Not (parentClasses) Is Nothing)) Then
 				Dim i As Integer = 0
-				For i = 0 To ar.Length - 1
-					If (String.Compare(CType(ar.GetValue(i),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+				For i = 0 To parentClasses.Length - 1
+					If (String.Compare(CType(parentClasses.GetValue(i),String), Me.ManagementClassName, true, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
 						Return true
 					End If
 				Next i
