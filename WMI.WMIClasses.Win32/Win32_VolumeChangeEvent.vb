@@ -373,11 +373,11 @@ Private Function CheckIfProperClass(ByVal theObj As ManagementBaseObject) As Boo
   End If
   ' __DERIVATION lists every ancestor class. An object whose class derives from this one is
   ' therefore accepted.
-  Dim theDerivedClasses As System.Array = CType(theObj("__DERIVATION"), System.Array)
-  If (Not theDerivedClasses Is Nothing) Then
+  Dim parentClasses As System.Array = CType(theObj("__DERIVATION"), System.Array)
+  If (Not parentClasses Is Nothing) Then
     Dim count As Integer = 0
-    For count = 0 To theDerivedClasses.Length - 1
-      If (String.Compare(CType(theDerivedClasses.GetValue(count), String), ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
+    For count = 0 To parentClasses.Length - 1
+      If (String.Compare(CType(parentClasses.GetValue(count), String), ManagementClassName, True, System.Globalization.CultureInfo.InvariantCulture) = 0) Then
         Return True
       End If
     Next
