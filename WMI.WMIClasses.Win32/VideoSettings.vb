@@ -720,10 +720,10 @@ Public Class VideoSettings
                 mgmtScope = statMgmtScope
             End If
         End If
-        Dim ManagementPath As Management.ManagementPath = New Management.ManagementPath
-        ManagementPath.ClassName = "Win32_VideoSettings"
-        ManagementPath.NamespacePath = "root\CimV2"
-        Dim ObjectClass As Management.ManagementClass = New Management.ManagementClass(mgmtScope, ManagementPath, Nothing)
+        Dim pathObj As Management.ManagementPath = New Management.ManagementPath
+        pathObj.ClassName = "Win32_VideoSettings"
+        pathObj.NamespacePath = "root\CimV2"
+        Dim ObjectClass As Management.ManagementClass = New Management.ManagementClass(mgmtScope, pathObj, Nothing)
         If (enumOptions Is Nothing) Then
             enumOptions = New Management.EnumerationOptions()
             ' EnsureLocatable makes each returned instance carry enough path information to be
