@@ -866,11 +866,11 @@ Public Class Thread
         dmtfDateTime = (dmtfDateTime + [date].Minute.ToString.PadLeft(2, Microsoft.VisualBasic.ChrW(48)))
         dmtfDateTime = (dmtfDateTime + [date].Second.ToString.PadLeft(2, Microsoft.VisualBasic.ChrW(48)))
         dmtfDateTime = (dmtfDateTime + ".")
-        Dim datetime2 As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
+        Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' The sub-second remainder in ticks, times 1000 and divided by TicksPerMillisecond, is
         ' the remainder divided by ten, i.e. microseconds: 2,500,000 ticks gives 250000. The
         ' result is cut to six digits and left-padded with zeros, so 500 µs becomes "000500".
-        Dim microsec As Long = ((([date].Ticks - datetime2.Ticks) * 1000) _
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * 1000) _
                         \ TimeSpan.TicksPerMillisecond)
         tempString = microsec.ToString
         If (tempString.Length > 6) Then
