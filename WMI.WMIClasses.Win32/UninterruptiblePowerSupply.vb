@@ -1501,9 +1501,9 @@ End Function
 		dmtfDateTime = (dmtfDateTime + ".")
 		' This is the same instant cut to whole seconds; the tick difference to [date] is the
 		' sub-second fraction.
-		Dim initializer As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
+		Dim dtTemp As New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
 		' Ticks to microseconds: 2,500 ticks * 1000 / 10,000 = 250, later written "000250".
-		Dim microsec As Long = (((([date].Ticks - initializer.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond))
+		Dim microsec As Long = (((([date].Ticks - dtTemp.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond))
 		Dim strMicrosec As String = microsec.ToString()
 		' Keeps the microsecond field at six characters so the total length stays 25.
 		If (strMicrosec.Length > 6) Then
