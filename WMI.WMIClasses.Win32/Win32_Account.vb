@@ -592,8 +592,8 @@ Public Class [Account]
         dmtfDateTime = (dmtfDateTime + ".")
         ' This is the same instant cut to whole seconds. The leftover ticks divided by 10 are the
         ' microseconds, so 5,000,000 leftover ticks give 500000.
-        Dim initializer As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
-        Dim microsec As Long = (([date].Ticks - initializer.Ticks) _
+        Dim dtTemp As System.DateTime = New System.DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
+        Dim microsec As Long = (([date].Ticks - dtTemp.Ticks) _
                     * 1000 \ TimeSpan.TicksPerMillisecond)
         Dim microsecStr As String = microsec.ToString()
         ' Keeps the microsecond field at six characters so the offset starts at position 21.
