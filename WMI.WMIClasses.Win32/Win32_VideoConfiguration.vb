@@ -1325,10 +1325,10 @@ Public Class VideoConfiguration
         dmtfDateTime = String.Concat(dmtfDateTime, ".")
         ' This is the same date truncated to whole seconds. The tick difference below is
         ' therefore only the sub-second part, from 0 to 9,999,999 ticks.
-        Dim initializer As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
+        Dim dtTemp As DateTime = New DateTime([date].Year, [date].Month, [date].Day, [date].Hour, [date].Minute, [date].Second, 0)
         ' Ticks × 1000 ÷ 10000 equals ticks ÷ 10, which is microseconds. For example,
         ' 1,234,567 ticks give 123456, and integer division drops the sub-microsecond digit.
-        Dim microsec As Long = ((([date].Ticks - initializer.Ticks) * CType(1000, Long)) \ TimeSpan.TicksPerMillisecond)
+        Dim microsec As Long = ((([date].Ticks - dtTemp.Ticks) * CType(1000, Long)) \ TimeSpan.TicksPerMillisecond)
         Dim strMicrosec As String = microsec.ToString
         ' Keeps the microsecond field to at most six characters so the total length stays at
         ' 25.
