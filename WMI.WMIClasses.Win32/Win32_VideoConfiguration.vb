@@ -1670,10 +1670,10 @@ Public Class VideoConfiguration
             ' by wrappers. The array's element type must therefore accept both, which in
             ' practice means Object().
             Me.ObjectCollection.CopyTo(array, index)
-            Dim tmp As Integer
-            For tmp = index To index + Me.ObjectCollection.Count - 1
-                array.SetValue(New VideoConfiguration(CType(array.GetValue(tmp), System.Management.ManagementObject)), tmp)
-            Next tmp
+            Dim i As Integer
+            For i = index To index + Me.ObjectCollection.Count - 1
+                array.SetValue(New VideoConfiguration(CType(array.GetValue(i), System.Management.ManagementObject)), i)
+            Next i
 
         End Sub
 
