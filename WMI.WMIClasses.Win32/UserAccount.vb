@@ -925,7 +925,7 @@ Public Class UserAccount
         Dim OffsetToBeAdjusted As Long = 0
         ' One minute is 600,000,000 ticks, so a local offset of one hour, 36,000,000,000 ticks,
         ' gives 60.
-        Dim OffsetMins As Long = CType((tempTimespan.Ticks / Long.Parse("600000000")),Long)
+        Dim OffsetMins As Long = CType((tempTimespan.Ticks / TimeSpan.TicksPerMinute),Long)
         ' Only the three offset digits are tested for asterisks. When they are asterisks the time
         ' is returned as written, with no zone shift. Otherwise the sign at position 21 is parsed
         ' together with the digits.
@@ -957,17 +957,17 @@ Public Class UserAccount
         Dim tempDate As DateTime
         Dim utcString As String = String.Empty
         Dim tempTimespan As TimeSpan = System.TimeZone.CurrentTimeZone.GetUtcOffset([date])
-        Dim OffsetMins As Long = CType((tempTimespan.Ticks / Long.Parse("600000000")),Long)
+        Dim OffsetMins As Long = CType((tempTimespan.Ticks / TimeSpan.TicksPerMinute),Long)
         Dim tempString As String
         ' Three digits hold at most 999 minutes. A larger offset cannot be written, so the value
         ' is converted to UTC and stamped +000 instead.
-        If (Math.Abs(OffsetMins) > Long.Parse("999")) Then
+        If (Math.Abs(OffsetMins) > 999) Then
             [date] = [date].ToUniversalTime
             utcString = "+000"
         ElseIf (tempTimespan.Ticks >= 0) Then
             ' Ticks divided by ticks per minute gives minutes, so a one-hour offset is written as
             ' "+060".
-            utcString = String.Concat("+", (tempTimespan.Ticks / Long.Parse("600000000")).ToString.PadLeft(3, "0"c))
+            utcString = String.Concat("+", (tempTimespan.Ticks / TimeSpan.TicksPerMinute).ToString.PadLeft(3, "0"c))
         Else
             ' OffsetMins is negative here, so its text starts with a minus sign. That sign is
             ' dropped and the digits padded, so -300 becomes "-300" and -60 becomes "-060".
@@ -987,7 +987,7 @@ Public Class UserAccount
         ' Multiplying by 1000 and dividing by 10000 divides ticks by 10, giving microseconds, so
         ' 2500 ticks become 250, written as "000250". Integer division drops any part of a
         ' microsecond.
-        Dim tempMicrosec As Long = ((([date].Ticks - tempDate.Ticks) * Long.Parse("1000")) \ Long.Parse("10000"))
+        Dim tempMicrosec As Long = ((([date].Ticks - tempDate.Ticks) * 1000) \ TimeSpan.TicksPerMillisecond)
         tempString = tempMicrosec.ToString
         ' Keeps the microsecond field at six characters so the total length stays 25.
         If (tempString.Length > 6) Then
